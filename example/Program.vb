@@ -1,0 +1,48 @@
+Imports System.Windows.Forms
+Imports System.Xml
+Imports com.sap.bi.et.common
+Imports com.sap.bi.et.wad.wadconst
+Imports com.sap.bi.et.wad.wiz
+
+''' <summary>
+''' The host's part: a main window, the template named on the command line, one job run on it,
+''' and the resulting template printed to standard output.
+'''   example functionname TEMPLATE PARAMNAME   the "Choose Function" dialog on that bi:param
+''' </summary>
+Module Program
+
+    Sub Main(ByVal args As String())
+        If args.Length < 2 Then
+            Console.Error.WriteLine("usage: example JOB TEMPLATE [ARGS...]")
+            Environment.Exit(2)
+        End If
+        Application.EnableVisualStyles()
+        BExWindowController.MainForm = New Form With {.Text = "Web Template Designer"}
+        Dim tDoc As New XmlDocument
+        tDoc.Load(args(1))
+
+        Select Case args(0).ToLowerInvariant
+            Case "functionname"
+                Dim tParam As XmlElement = FindParam(tDoc, args(2))
+                WADdlgFunctionName.Run(tDoc, tParam, CType(tParam.ParentNode, XmlElement), BExWindowController.MainForm)
+            Case Else
+                Console.Error.WriteLine("unknown job: " & args(0))
+                Environment.Exit(2)
+        End Select
+
+        Print(tDoc)
+    End Sub
+
+    Private Function FindParam(ByVal iDoc As XmlDocument, ByVal iName As String) As XmlElement
+        Return CType(iDoc.SelectSingleNode("//bi:param[@name='" & iName & "']", BINamespaceManager.xmlnsmgr), XmlElement)
+    End Function
+
+    Private Sub Print(ByVal iNode As XmlNode)
+        Dim tSettings As New XmlWriterSettings With {.Indent = True, .OmitXmlDeclaration = True}
+        Using tWriter As XmlWriter = XmlWriter.Create(Console.Out, tSettings)
+            iNode.WriteTo(tWriter)
+        End Using
+        Console.WriteLine()
+    End Sub
+
+End Module
