@@ -6,7 +6,7 @@ Namespace Global.com.sap.bi.et.wad.wadconst
     ''' <summary>
     ''' The designer's metadata, read from data\metadata.xml beside the library:
     ''' mitem elements are the web items (class ITE), data providers (DP) and commands (CMD) with
-    ''' their parameters; nonmitem elements the patterns (PAT, IPA), templates (TPL) and web
+    ''' their parameters (param elements, described in the file); nonmitem elements the patterns (PAT, IPA), templates (TPL) and web
     ''' applications (NTA) that a new template can start from; itemdata elements further data of
     ''' a type, such as the transform (PTT) that expands a pattern.
     ''' </summary>
@@ -52,6 +52,20 @@ Namespace Global.com.sap.bi.et.wad.wadconst
             Public ReadOnly Property Groupname() As String
                 Get
                     Return Node.GetAttribute("group")
+                End Get
+            End Property
+
+            ''' <summary>For a command that sets the parameters of its target: the class (ITE, DP) of the target.</summary>
+            Friend ReadOnly Property SetsClass() As String
+                Get
+                    Return Node.GetAttribute("sets")
+                End Get
+            End Property
+
+            ''' <summary>The param elements of the type: its parameters, nested as in the template.</summary>
+            Friend ReadOnly Property ParamNodes() As XmlNodeList
+                Get
+                    Return Node.SelectNodes("param")
                 End Get
             End Property
         End Class
