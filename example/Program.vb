@@ -8,6 +8,7 @@ Imports com.sap.bi.et.wad.wiz
 ''' The host's part: a main window, the template named on the command line, one job run on it,
 ''' and the resulting template printed to standard output.
 '''   example functionname TEMPLATE PARAMNAME   the "Choose Function" dialog on that bi:param
+'''   example maintainitem TEMPLATE ITEMNAME     the parameters of that bi:item in the property grid
 ''' </summary>
 Module Program
 
@@ -25,6 +26,8 @@ Module Program
             Case "functionname"
                 Dim tParam As XmlElement = FindParam(tDoc, args(2))
                 WADdlgFunctionName.Run(tDoc, tParam, CType(tParam.ParentNode, XmlElement), BExWindowController.MainForm)
+            Case "maintainitem"
+                WADdlgMaintainMItem.MaintainItem(FindNamed(tDoc, "item", args(2)), BExWindowController.MainForm)
             Case Else
                 Console.Error.WriteLine("unknown job: " & args(0))
                 Environment.Exit(2)
@@ -35,6 +38,10 @@ Module Program
 
     Private Function FindParam(ByVal iDoc As XmlDocument, ByVal iName As String) As XmlElement
         Return CType(iDoc.SelectSingleNode("//bi:param[@name='" & iName & "']", BINamespaceManager.xmlnsmgr), XmlElement)
+    End Function
+
+    Private Function FindNamed(ByVal iDoc As XmlDocument, ByVal iKind As String, ByVal iName As String) As XmlElement
+        Return CType(iDoc.SelectSingleNode("//bi:" & iKind & "[@name='" & iName & "']", BINamespaceManager.xmlnsmgr), XmlElement)
     End Function
 
     Private Sub Print(ByVal iNode As XmlNode)
