@@ -676,6 +676,7 @@ Public Class WADdlgCommandSequence
         If iNode.LocalName = "param" Then
             lCnt = WADsBIXDoc.countCommandChildren(iNode)
         End If
+        If iNode.LocalName = "param" AndAlso lCnt = 0 AndAlso Not iNode.HasAttribute("value") Then iNode.SetAttribute("value", "%NV%")
 
     End Sub
     Private Shared Sub RaiseAfterChangeEvent(ByVal iNode As XmlNode)

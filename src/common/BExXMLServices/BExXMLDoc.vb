@@ -38,6 +38,11 @@ Namespace Global.com.sap.bi.et.common.BExXMLServices
             Me.LoadXml(tOut.ToString)
         End Sub
 
+        ''' <summary>Transforms the document in place by one of the designer's rules (a stylesheet document).</summary>
+        Public Sub TransformInplaceByRule(ByVal iRule As Object, ByVal iArgs As BExXSLTArgumentList)
+            TransformInplace(CType(iRule, XmlDocument), iArgs)
+        End Sub
+
         Public Sub LoadFileFN(ByVal iFileName As String)
             Me.Load(BExFileServices.ResolveFilename(iFileName))
         End Sub
