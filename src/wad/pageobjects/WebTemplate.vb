@@ -9,6 +9,7 @@ Namespace Global.com.sap.bi.et.wad.pageobjects
     ''' bi:data_provider ... elements) and what the designer knows about it.
     ''' </summary>
     Public Class WebTemplate
+        Implements IWebTemplate
 
         Public Class TemplateChangedEventArgs
             Inherits EventArgs
@@ -18,6 +19,10 @@ Namespace Global.com.sap.bi.et.wad.pageobjects
 
         Private WithEvents mXML As New BExXMLDoc
         Friend mIsNew As Boolean = True
+        Private mSteps As New ArrayList
+        Private mIncludeSources As New Hashtable
+
+        Public Property ObtainRepresentationCallBackAT() As IWebTemplate.DelegObtainRepresentationCallback Implements IWebTemplate.ObtainRepresentationCallBackAT
 
         Public Property TechName() As String = ""
 
@@ -53,15 +58,54 @@ Namespace Global.com.sap.bi.et.wad.pageobjects
             End Get
         End Property
 
-        ''' <summary>The document as the text of a file.</summary>
+        ''' <summary>
+        ''' The pattern (wizard) type of the template: the type of its bi:pattern, "" without one.
+        ''' The template's file keeps it.
+        ''' </summary>
+        Public Property CWTypeName() As String
+            Get
+                Return BExXMLShared.ParseStringVal(mXML, "//bi:pattern/@type", BINamespaceManager.xmlnsmgr, "")
+            End Get
+            Friend Set(ByVal Value As String)
+                CType(mXML.SelectSingleNode("//bi:pattern", BINamespaceManager.xmlnsmgr), XmlElement).SetAttribute("type", Value)
+            End Set
+        End Property
+
+        ''' <summary>True while the template is the pattern the wizard started from (it holds a bi:initialpattern).</summary>
+        Public Function isInitialPattern() As Boolean
+            Return mXML.SelectSingleNode("//bi:initialpattern", BINamespaceManager.xmlnsmgr) IsNot Nothing
+        End Function
+
+        ''' <summary>
+        ''' The document as the text of a file. A view that blocks the template is asked first to
+        ''' write its representation back.
+        ''' </summary>
         Public ReadOnly Property ValidDocumentText() As String
             Get
+                If ObtainRepresentationCallBackAT IsNot Nothing Then ObtainRepresentationCallBackAT.Invoke(True)
                 Return BExXMLShared.IndentString(mXML)
             End Get
         End Property
 
         Public Sub SetXMLFromStringDirect(ByVal iXML As String)
             mXML.LoadXml(iXML)
+        End Sub
+
+        ''' <summary>Stores a step of the template's editing (an undo step).</summary>
+        Public Sub StoreStep(ByVal iSnapshot As WADSnapShots.UDController.Snapshot)
+            mSteps.Add(iSnapshot)
+        End Sub
+
+        ''' <summary>The texts of the templates this one includes, by technical name, as fetched from the server for it.</summary>
+        Friend ReadOnly Property IncludeTemplateSources() As Hashtable
+            Get
+                Return mIncludeSources
+            End Get
+        End Property
+
+        ''' <summary>Forgets the fetched texts of included templates, so that they are fetched anew.</summary>
+        Public Sub ResetIncludeTemplateSourcesChache()
+            mIncludeSources.Clear()
         End Sub
 
         Public Sub RaiseEventTemplateChanged()

@@ -1,4 +1,7 @@
+Imports System.IO
 Imports System.Xml
+Imports com.sap.bi.et.common
+Imports com.sap.bi.et.wad.wadconst
 Imports com.sap.bi.et.wad.WADSnapShots
 
 Namespace Global.com.sap.bi.et.wad.pageobjects
@@ -48,9 +51,31 @@ Namespace Global.com.sap.bi.et.wad.pageobjects
             Return Register(tTemplate)
         End Function
 
-        Friend Shared Function Register(ByVal iTemplate As WebTemplate) As WebTemplate
+        ''' <summary>
+        ''' A template for the pattern: its folder's &lt;TYPE&gt;.xml with the type and version set on its
+        ''' bi:pattern; "_BLANK" a blank template. Nothing when the pattern has no such file.
+        ''' </summary>
+        Public Function CreateNewPatternTMPLTemplate(ByVal iTypeName As String, ByVal iVersion As String, ByVal iArg3 As String, ByVal iArg4 As String) As WebTemplate
+            If iTypeName = "_BLANK" Then Return CreateNewTemplate(False, "", "")
+            Dim tFile As String = BExFileServices.ResolveFilename(wiz.WADWizTemplateShared.MakePatternTMPLFileName(iTypeName))
+            If Not File.Exists(tFile) Then Return Nothing
+            Dim tTemplate As WebTemplate = CreateTemplateFromFile(tFile)
+            tTemplate.CWTypeName = iTypeName
+            CType(tTemplate.XML.SelectSingleNode("//bi:pattern", BINamespaceManager.xmlnsmgr), XmlElement).SetAttribute("version", iVersion)
+            Return tTemplate
+        End Function
+
+        ''' <summary>A template with the document of the file; throws when the file cannot be read.</summary>
+        Friend Function CreateTemplateFromFile(ByVal iFileName As String, Optional ByVal iSetCurrent As Boolean = True) As WebTemplate
+            Dim tTemplate As New WebTemplate
+            tTemplate.XML.LoadFileFN(iFileName)
+            Return Register(tTemplate, iSetCurrent)
+        End Function
+
+        ''' <summary>Every creation path registers its template; iSetCurrent makes it the current one.</summary>
+        Friend Shared Function Register(ByVal iTemplate As WebTemplate, Optional ByVal iSetCurrent As Boolean = True) As WebTemplate
             mTemplates.Add(iTemplate)
-            mCurTemplate = iTemplate
+            If iSetCurrent Then mCurTemplate = iTemplate
             Return iTemplate
         End Function
 
