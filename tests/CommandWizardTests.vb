@@ -1,0 +1,82 @@
+Imports com.sap.bi.et.wad.wadconst
+Imports com.sap.bi.et.wad.wiz
+Imports Result = com.sap.bi.et.wad.wiz.WADdlgCommandSequence.EnumCommandEditResult
+
+''' <summary>Job 2: the command wizard on a parameter of command type.</summary>
+Public Class CommandWizardTests
+
+    Private Const Template As String =
+        "<bi:bisp xmlns:bi=""http://xml.sap.com/2005/01/bi/wad/bisp""><bi:item type=""ANALYSIS_ITEM"" name=""TABLE"" />" &
+        "<bi:item type=""BUTTON_GROUP_ITEM"" name=""B""><bi:param name=""ACTION"" value=""%NV%"">{0}</bi:param></bi:item></bi:bisp>"
+    Private Const Url As String = "<bi:command type=""OPEN_URL""><bi:param name=""URL"" value=""u"" /></bi:command>"
+
+    Private Shared Function Param(ByVal iCommands As String) As XmlElement
+        Return CType(LoadDoc(String.Format(Template, iCommands)).SelectSingleNode("//bi:param[@name='ACTION']", BINamespaceManager.xmlnsmgr), XmlElement)
+    End Function
+
+    ' Sets a value in the grid of the wizard page named, as an edit of its cell does.
+    Private Shared Sub SetValue(ByVal iWizard As Form, ByVal iPage As String, ByVal iRow As Integer, ByVal iValue As String)
+        Find(Of DataGridView)(Find(Of Control)(iWizard, iPage), "grdParameters").Rows(iRow).Cells(1).Value = iValue
+    End Sub
+
+    Private Shared Sub PickCommand(ByVal iWizard As WADdlgBICommandWizard, ByVal iType As String)
+        Find(Of WADctlSelectCommand)(iWizard, "ctlSelectCommand").SelectedTypeName = iType
+        iWizard.btnNext.Enabled = True
+        iWizard.btnNext.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub ACommandChosenTargetedAndParameterisedGoesIntoTheParameter()
+        Dim tParam As XmlElement = Param("")
+        Dim tNode As XmlElement = Nothing
+        WhenShown(Of WADdlgBICommandWizard)(
+            Sub(f)
+                PickCommand(f, "SET_ITEM_VISIBILITY")
+                SetValue(f, "ctlCommandTarget", 0, "TABLE")
+                f.btnNext.PerformClick()
+                SetValue(f, "ctlCommandParameter", 0, "false")
+                f.btnNext.PerformClick()
+            End Sub)
+        Assert.Equal(Result.Finished, WADdlgBICommandWizard.Run(tNode, tParam, True, True, Nothing, Nothing))
+        Assert.Equal("<bi:param name=""ACTION"" xmlns:bi=""http://xml.sap.com/2005/01/bi/wad/bisp""><bi:command type=""SET_ITEM_VISIBILITY"">" &
+                     "<bi:param name=""TARGET_ITEM_REF"" value=""TABLE"" /><bi:param name=""VISIBLE"" value=""false"" /></bi:command></bi:param>", tParam.OuterXml)
+        Assert.Same(tParam.FirstChild, tNode)
+    End Sub
+
+    <Theory>
+    <InlineData(0, "OPEN_URL,SET_ITEM_VISIBILITY")>
+    <InlineData(-1, "SET_ITEM_VISIBILITY,OPEN_URL")>
+    Public Sub ACommandWithoutTargetSkipsTheTargetPageAndGoesToTheIndexOrTheEnd(ByVal iIndex As Integer, ByVal iOrder As String)
+        Dim tParam As XmlElement = Param("<bi:command type=""SET_ITEM_VISIBILITY"" />")
+        Dim tParameterPageShown As Boolean
+        WhenShown(Of WADdlgBICommandWizard)(
+            Sub(f)
+                PickCommand(f, "OPEN_URL")
+                tParameterPageShown = Find(Of Control)(f, "ctlCommandParameter").Visible
+                f.btnNext.PerformClick()
+            End Sub)
+        Assert.Equal(Result.Finished, WADdlgBICommandWizard.Run(Nothing, tParam, True, True, Nothing, Nothing, iIndex))
+        Assert.True(tParameterPageShown)
+        Assert.Equal(iOrder, String.Join(",", tParam.ChildNodes.Cast(Of XmlElement).Select(Function(c) c.GetAttribute("type"))))
+    End Sub
+
+    <Fact>
+    Public Sub AnEditedCommandIsMergedIntoItsElementAndDeleteRemovesIt()
+        Dim tParam As XmlElement = Param(Url)
+        Dim tCommand As XmlElement = CType(tParam.FirstChild, XmlElement), tNode As XmlElement = tCommand
+        WhenShown(Of WADdlgBICommandWizard)(
+            Sub(f)
+                SetValue(f, "ctlCommandParameter", 1, "true")
+                f.btnNext.PerformClick()
+            End Sub)
+        Assert.Equal(Result.Finished, WADdlgBICommandWizard.Run(tNode, tParam, True, True, Nothing, Nothing, 0))
+        Assert.Same(tCommand, tNode)
+        Assert.Same(tCommand, tParam.FirstChild)
+        Assert.Equal("<bi:param name=""URL"" value=""u"" xmlns:bi=""http://xml.sap.com/2005/01/bi/wad/bisp"" /><bi:param name=""NEW_WINDOW"" value=""true"" xmlns:bi=""http://xml.sap.com/2005/01/bi/wad/bisp"" />",
+                     String.Concat(tCommand.ChildNodes.Cast(Of XmlNode).Select(Function(c) c.OuterXml)))
+        WhenShown(Of WADdlgBICommandWizard)(Sub(f) Find(Of Button)(f, "btnDelete").PerformClick())
+        Assert.Equal(Result.Deleted, WADdlgBICommandWizard.Run(tNode, tParam, True, True, Nothing, Nothing))
+        Assert.False(tParam.HasChildNodes)
+    End Sub
+
+End Class
