@@ -235,6 +235,7 @@ Public Class WADdlgBIText
                     txtOrig.Text = ""
                 Else
                     txtOrig.Text = text
+                    mOrigTextIsValid = True
                 End If
             End If
         End If
@@ -272,7 +273,7 @@ Public Class WADdlgBIText
         ' The parent is emptied first. mbiTextNode keeps its reference and is reinserted by
         ' CreateBiTextNodeIfNecessary, because the child count is then zero.
         mParentNode.RemoveAttribute("value")
-        For Each nd As XmlNode In mParentNode.ChildNodes
+        For Each nd As XmlNode In mParentNode.ChildNodes.Cast(Of XmlNode).ToList()
             mParentNode.RemoveChild(nd)
         Next
         Select Case Me.mType
@@ -605,6 +606,7 @@ Public Class WADdlgBIText
                                                                                         "Text or key not present (in Language) ")))
                 Else
                     txtOrig.Text = text
+                    mOrigTextIsValid = True
                 End If
             End If
         End If
@@ -702,6 +704,7 @@ Public Class WADdlgBIText
         Else
             ' A found translation is shown read-only.
             txtOrig.Text = rw._TEXT
+            mOrigTextIsValid = True
             SetOrigInput(False)
         End If
     End Sub
@@ -716,6 +719,7 @@ Public Class WADdlgBIText
             txtOrig.Text = "%NO_TRANS% " & WADR3Text.WADText("X23", "Translation in this language Missing!")
         Else
             txtOrig.Text = row.TEXT
+            mOrigTextIsValid = True
         End If
         SetOrigInput(False)
         cmbBExTextpoolKey.RegSetValue()
