@@ -25,7 +25,17 @@ Namespace Syncfusion.Windows.Forms
             End Get
             Set(ByVal Value As ButtonAppearance)
                 mAppearance = Value
-                If Value = ButtonAppearance.Flat Then Me.FlatStyle = FlatStyle.Flat
+                If Value = ButtonAppearance.Flat Then MyBase.FlatStyle = FlatStyle.Flat
+            End Set
+        End Property
+
+        ' The button draws its own face, so its image shows even where the system look is asked for.
+        Public Shadows Property FlatStyle() As FlatStyle
+            Get
+                Return MyBase.FlatStyle
+            End Get
+            Set(ByVal Value As FlatStyle)
+                MyBase.FlatStyle = If(Value = FlatStyle.System, FlatStyle.Standard, Value)
             End Set
         End Property
 
