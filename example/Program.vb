@@ -1,7 +1,12 @@
 Imports System.Windows.Forms
 Imports System.Xml
 Imports com.sap.bi.et.common
+Imports com.sap.bi.et.common.bicommon
+Imports com.sap.bi.et.selector.api
+Imports com.sap.bi.et.wad.pageobjects
+Imports com.sap.bi.et.wad.WADBackend
 Imports com.sap.bi.et.wad.wadconst
+Imports com.sap.bi.et.wad.WADServices
 Imports com.sap.bi.et.wad.wiz
 
 ''' <summary>
@@ -9,6 +14,7 @@ Imports com.sap.bi.et.wad.wiz
 ''' and the resulting template printed to standard output.
 '''   example functionname TEMPLATE PARAMNAME   the "Choose Function" dialog on that bi:param
 '''   example maintainitem TEMPLATE ITEMNAME     the parameters of that bi:item in the property grid
+'''   example selector TEMPLATE ITEMNAME PARAMNAME  the member selector for that parameter of the item
 ''' </summary>
 Module Program
 
@@ -18,8 +24,11 @@ Module Program
             Environment.Exit(2)
         End If
         Application.EnableVisualStyles()
+        Handlers.RegisterUnhandledExceptionsHandlers()
+        If Environment.GetEnvironmentVariable("WAD_REPOSITORY") Is Nothing Then Environment.SetEnvironmentVariable("WAD_REPOSITORY", IO.Path.Combine(BExFileServices.GetEntryAssemblyDirectory, "repository"))
+        WADOSDialogues.InitRfcConnection(False)
         BExWindowController.MainForm = New Form With {.Text = "Web Template Designer"}
-        Dim tDoc As New XmlDocument
+        Dim tDoc As XmlDocument = WebTemplateFactory.DefInstance.CreateNewTemplate(False, "", "").XML
         tDoc.Load(args(1))
 
         Select Case args(0).ToLowerInvariant
@@ -28,6 +37,8 @@ Module Program
                 WADdlgFunctionName.Run(tDoc, tParam, CType(tParam.ParentNode, XmlElement), BExWindowController.MainForm)
             Case "maintainitem"
                 WADdlgMaintainMItem.MaintainItem(FindNamed(tDoc, "item", args(2)), BExWindowController.MainForm)
+            Case "selector"
+                SelectMember(FindNamed(tDoc, "item", args(2)), args(3))
             Case Else
                 Console.Error.WriteLine("unknown job: " & args(0))
                 Environment.Exit(2)
@@ -43,6 +54,20 @@ Module Program
     Private Function FindNamed(ByVal iDoc As XmlDocument, ByVal iKind As String, ByVal iName As String) As XmlElement
         Return CType(iDoc.SelectSingleNode("//bi:" & iKind & "[@name='" & iName & "']", BINamespaceManager.xmlnsmgr), XmlElement)
     End Function
+
+    ''' <summary>What the property grid's F4 does for a parameter that triggers the member selector: the member picked becomes its value.</summary>
+    Private Sub SelectMember(ByVal iItem As XmlElement, ByVal iParamName As String)
+        Dim tParam As WADcParameterInstance = WADcParameterSet.getParameterSet(iItem, Nothing, WebTemplateFactory.CurTemplate).getParameterInstanceOfChildNode(iItem.SelectSingleNode(".//bi:param[@name='" & iParamName & "']", BINamespaceManager.xmlnsmgr))
+        If Not WADSelectorIntegration.IsSelectorTriggerParameter(iItem.GetAttribute("type"), tParam, False) OrElse Not WADSelectorIntegration.IsSelectorContextProvided(tParam) Then Return
+        Dim tQuery As String = Nothing, tStructure As Boolean = False
+        Dim tContext As SelContext = WADSelectorHost.MapParameterTreeToSelectorContext(tParam, tQuery)
+        If tContext Is Nothing Then Return
+        Dim tResult As ISelFullSelectedValues = WADSelectorHost.CallSelectorForContext(tContext, tStructure, tQuery)
+        If tStructure Then Console.Error.WriteLine("a structure: its members are asked for when the page runs")
+        If tResult Is Nothing Then Return
+        Dim tValue As String = WADSelectorHost.MapSelectorResultToParameterValue(tResult, tParam)
+        tParam.setValue(tValue, tValue)
+    End Sub
 
     Private Sub Print(ByVal iNode As XmlNode)
         Dim tSettings As New XmlWriterSettings With {.Indent = True, .OmitXmlDeclaration = True}
