@@ -63,7 +63,7 @@ Module Program
         Dim tContext As SelContext = WADSelectorHost.MapParameterTreeToSelectorContext(tParam, tQuery)
         If tContext Is Nothing Then Return
         Dim tResult As ISelFullSelectedValues = WADSelectorHost.CallSelectorForContext(tContext, tStructure, tQuery)
-        If tStructure Then Console.Error.WriteLine("a structure: its members are asked for when the page runs")
+        If tStructure Then Console.Error.WriteLine("a structure: no member selector, it asks for the dynamic call")
         If tResult Is Nothing Then Return
         Dim tValue As String = WADSelectorHost.MapSelectorResultToParameterValue(tResult, tParam)
         tParam.setValue(tValue, tValue)
