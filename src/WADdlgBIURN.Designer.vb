@@ -259,7 +259,7 @@ Partial Class WADdlgBIURN
         Me.pnlBottom.Controls.Add(Me.btnHelp)
         Me.pnlBottom.Controls.Add(Me.btnOK)
         Me.pnlBottom.Controls.Add(Me.btnCancel)
-        Me.pnlBottom.Location = New System.Drawing.Point(-1, 230)
+        Me.pnlBottom.Location = New System.Drawing.Point(-1, 300)
         Me.pnlBottom.Name = "pnlBottom"
         Me.pnlBottom.Size = New System.Drawing.Size(700, 55)
         Me.pnlBottom.TabIndex = 30
@@ -284,7 +284,7 @@ Partial Class WADdlgBIURN
         Me.AcceptButton = Me.btnOK
         Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
         Me.CancelButton = Me.btnCancel
-        Me.ClientSize = New System.Drawing.Size(692, 276)
+        Me.ClientSize = New System.Drawing.Size(692, 346)
         Me.Controls.Add(Me.grpType)
         Me.Controls.Add(Me.pnlTop)
         Me.Controls.Add(Me.pnlBottom)

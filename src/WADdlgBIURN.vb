@@ -156,6 +156,7 @@ Public Class WADdlgBIURN
 
     Private Sub rbnDirectText_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbnURL.CheckedChanged
         If Me.rbnURL.Checked Then
+            Me.rbnCommand.Checked = False
             Me.txtURLDirect.Enabled = True
         Else
             Me.txtURLDirect.Enabled = False
@@ -164,6 +165,7 @@ Public Class WADdlgBIURN
 
     Private Sub rbnMime_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbnMime.CheckedChanged
         If Me.rbnMime.Checked Then
+            Me.rbnCommand.Checked = False
             Me.txtMime.Enabled = True
         Else
             Me.txtMime.Enabled = False
@@ -172,6 +174,8 @@ Public Class WADdlgBIURN
 
     Private Sub rbnCommand_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbnCommand.CheckedChanged
         If Me.rbnCommand.Checked Then
+            Me.rbnURL.Checked = False
+            Me.rbnMime.Checked = False
             Me.txtCommand.Enabled = True
             Me.btnEditCommand.Enabled = True
         Else
@@ -224,8 +228,6 @@ Public Class WADdlgBIURN
     End Function
 
     Public Shared Function Run(ByVal iDoc As System.Xml.XmlDocument, ByRef cURNText As String, ByVal iParentForm As System.Windows.Forms.Form) As Boolean
-        Log.Trace.Fail("Not Implemented. Check it.", "")
-
         If iDoc Is Nothing Then
             iDoc = New BExXMLDoc
             iDoc.LoadXml("<bi:tmpdoc xmlns:bi=""http://xml.sap.com/2005/01/bi/wad/bisp"" />")
@@ -274,6 +276,7 @@ Public Class WADdlgBIURN
                     cURNText = tmpValue.OuterXml
                 End If
             End If
+            Return True
         Else
             Return False
         End If

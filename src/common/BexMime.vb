@@ -18,10 +18,7 @@ Namespace Global.com.sap.bi.et.common.BexMime
         Public Property Path() As String = "/"
 
         Public ReadOnly Property SelectedImage() As Services.BExMimeFile
-            Get
-                Return New Services.BExMimeFile(MimePath(trvMime.SelectedNode))
-            End Get
-        End Property
+
 
         Public Sub New()
             Text = WADR3Text.WADText("A18", "Mime Repository Resource")
@@ -43,6 +40,7 @@ Namespace Global.com.sap.bi.et.common.BexMime
                 Dim tNode As TreeNode = tNodes.Cast(Of TreeNode).FirstOrDefault(Function(n) String.Equals(n.Text.TrimEnd("/"c), tName, StringComparison.OrdinalIgnoreCase))
                 If tNode Is Nothing Then Exit For
                 trvMime.SelectedNode = tNode
+                tNode.Expand()
                 tNodes = tNode.Nodes
             Next
         End Sub
@@ -55,13 +53,10 @@ Namespace Global.com.sap.bi.et.common.BexMime
             Next
         End Sub
 
-        Private Shared Function MimePath(ByVal iNode As TreeNode) As String
-            Return "/" & iNode.FullPath.Replace("//", "/")
-        End Function
-
         ''' <summary>Only a file can be taken.</summary>
         Private Sub trvMime_AfterSelect(ByVal sender As Object, ByVal e As TreeViewEventArgs) Handles trvMime.AfterSelect
             btnOK.Enabled = Not e.Node.Text.EndsWith("/")
+            _SelectedImage = New Services.BExMimeFile("/" & e.Node.FullPath.Replace("//", "/"))
         End Sub
 
         Private Sub trvMime_NodeMouseDoubleClick(ByVal sender As Object, ByVal e As TreeNodeMouseClickEventArgs) Handles trvMime.NodeMouseDoubleClick
