@@ -32,7 +32,7 @@ Public Class ScriptDialogTests
     Public Sub TheWizardsCommandsAreInsertedAtTheCaretAsScript()
         Dim tParam As XmlElement = Edit("function a() {  }", "", Sub(f)
                                                                    Dim tText As TextBox = Find(Of TextBox)(f, "txtContent")
-                                                                   tText.SelectionStart = 16
+                                                                   tText.SelectionStart = 15
                                                                    WhenShown(Of WADdlgBICommandWizard)(
                                                                        Sub(w)
                                                                            Find(Of WADctlSelectCommand)(w, "ctlSelectCommand").SelectedTypeName = "OPEN_URL"

@@ -67,6 +67,24 @@ Public Class URIDialogTests
     End Sub
 
     <Fact>
+    Public Sub ACommandMadeInTheWizardReplacesTheURL()
+        Dim tParam As XmlElement = Edit("<bi:param name=""LINK_TARGET"" value=""http://example.org/sales"" />",
+                                        Sub(f)
+                                            Find(Of RadioButton)(f, "rbnCommand").Checked = True
+                                            WhenShown(Of WADdlgBICommandWizard)(
+                                                Sub(w)
+                                                    Find(Of WADctlSelectCommand)(w, "ctlSelectCommand").SelectedTypeName = "OPEN_URL"
+                                                    w.btnNext.Enabled = True
+                                                    w.btnNext.PerformClick()
+                                                    Find(Of DataGridView)(Find(Of Control)(w, "ctlCommandParameter"), "grdParameters").Rows(0).Cells(1).Value = "http://example.org/help"
+                                                    w.btnNext.PerformClick()
+                                                End Sub)
+                                            Find(Of Button)(f, "btnEditCommand").PerformClick()
+                                        End Sub)
+        Assert.Equal("<bi:param name=""LINK_TARGET"" value=""%NV%"" xmlns:bi=""http://xml.sap.com/2005/01/bi/wad/bisp""><bi:command type=""OPEN_URL""><bi:param name=""URL"" value=""http://example.org/help"" /></bi:command></bi:param>", tParam.OuterXml)
+    End Sub
+
+    <Fact>
     Public Sub TheStringFormReturnsTheURI()
         Dim tURI As String = "http://example.org/sales"
         WhenShown(Of WADdlgBIURN)(Sub(f)
