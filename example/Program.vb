@@ -1,47 +1,69 @@
+Imports System.IO
 Imports System.Windows.Forms
 Imports System.Xml
 Imports com.sap.bi.et.common
+Imports com.sap.bi.et.wad.pageobjects
+Imports com.sap.bi.et.wad.WADBackend
 Imports com.sap.bi.et.wad.wadconst
 Imports com.sap.bi.et.wad.wiz
 
 ''' <summary>
-''' The host's part: a main window, the template named on the command line, one job run on it,
-''' and the resulting template printed to standard output.
-'''   example functionname TEMPLATE PARAMNAME   the "Choose Function" dialog on that bi:param
+''' The host's part: a main window, the backend stand-in pointed at a repository (WAD_REPOSITORY, by
+''' default the one beside the example), the template named on the command line, one job run on it,
+''' and the resulting template (or value) printed to standard output. The jobs: see README.md.
 ''' </summary>
 Module Program
 
     Sub Main(ByVal args As String())
-        If args.Length < 2 Then
-            Console.Error.WriteLine("usage: example JOB TEMPLATE [ARGS...]")
+        If args.Length < 1 Then
+            Console.Error.WriteLine("usage: example JOB [TEMPLATE] [ARGS...]")
             Environment.Exit(2)
         End If
         Application.EnableVisualStyles()
         BExWindowController.MainForm = New Form With {.Text = "Web Template Designer"}
+        If Environment.GetEnvironmentVariable("WAD_REPOSITORY") Is Nothing Then Environment.SetEnvironmentVariable("WAD_REPOSITORY", BExFileServices.ResolveFilename("repository"))
+        WADOSDialogues.InitRfcConnection(False)
+        WADWizTemplateShared.Init()
         Dim tDoc As New XmlDocument
-        tDoc.Load(args(1))
+        Dim tFile As String = If(args.Length > 1, Path.GetFullPath(args(1)), Nothing)
+        Dim tResult As Object = "", tMsg As String = "", tName As String = "", tSecond As String = ""
 
         Select Case args(0).ToLowerInvariant
             Case "functionname"
+                tDoc.Load(tFile)
                 Dim tParam As XmlElement = FindParam(tDoc, args(2))
                 WADdlgFunctionName.Run(tDoc, tParam, CType(tParam.ParentNode, XmlElement), BExWindowController.MainForm)
+                tResult = tDoc
+            Case "loadtemplate" : tResult = If(CObj(WADWizTemplateShared.LoadTemplate(tFile, tMsg)), tMsg)
+            Case "generatetemplate" : tResult = WADWizTemplateShared.GenerateTemplate(WADWizTemplateShared.LoadTemplate(tFile, tMsg), Path.GetFullPath(args(2)), tMsg) & " " & tMsg
+            Case "templatetype" : tResult = If(WADWizTemplateShared.FindTemplateType(tFile)?.CWTypeName, "unknown type")
+            Case "opentemplate" : tResult = If(CObj(WADWizTemplateShared.OpenTemplate(tMsg)), tMsg)
+            Case "uploadtemplate" : WADWizTemplateShared.UploadTemplate(WADWizTemplateShared.LoadTemplate(tFile, tMsg), tMsg, tName, BExWindowController.MainForm) : tResult = tMsg & " " & tName
+            Case "openquery" : tResult = If(WADWizTemplateShared.OpenQuery(tName, tSecond), tName & " " & tSecond, "cancelled")
+            Case "openview" : tResult = If(WADWizTemplateShared.OpenView(tName), tName, "cancelled")
             Case Else
                 Console.Error.WriteLine("unknown job: " & args(0))
                 Environment.Exit(2)
         End Select
 
-        Print(tDoc)
+        Print(tResult)
     End Sub
 
     Private Function FindParam(ByVal iDoc As XmlDocument, ByVal iName As String) As XmlElement
         Return CType(iDoc.SelectSingleNode("//bi:param[@name='" & iName & "']", BINamespaceManager.xmlnsmgr), XmlElement)
     End Function
 
-    Private Sub Print(ByVal iNode As XmlNode)
-        Dim tSettings As New XmlWriterSettings With {.Indent = True, .OmitXmlDeclaration = True}
-        Using tWriter As XmlWriter = XmlWriter.Create(Console.Out, tSettings)
-            iNode.WriteTo(tWriter)
-        End Using
+    ''' <summary>A template or document as indented XML, anything else as its text.</summary>
+    Private Sub Print(ByVal iResult As Object)
+        If TypeOf iResult Is WebTemplate Then iResult = CType(iResult, WebTemplate).XML
+        If TypeOf iResult Is XmlNode Then
+            Dim tSettings As New XmlWriterSettings With {.Indent = True, .OmitXmlDeclaration = True}
+            Using tWriter As XmlWriter = XmlWriter.Create(Console.Out, tSettings)
+                CType(iResult, XmlNode).WriteTo(tWriter)
+            End Using
+        Else
+            Console.Write(iResult)
+        End If
         Console.WriteLine()
     End Sub
 

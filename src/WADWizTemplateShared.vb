@@ -60,7 +60,12 @@ Public Class WADWizTemplateShared
     Public Shared sFileVersion As String
 
     Public Shared Function FindTemplateType(ByVal iFilename As String) As WebTemplate
-
+        Dim lEmsg As String = ""
+        Dim lNewTypename As String = ""
+        Dim lTemplate As WebTemplate = LoadTemplate(iFilename, lEmsg)
+        If lTemplate Is Nothing OrElse Not IsKnownInputTypeName(lTemplate.CWTypeName, lNewTypename) Then Return Nothing
+        lTemplate.CWTypeName = lNewTypename
+        Return lTemplate
     End Function 'FindType
 
 
@@ -128,6 +133,12 @@ Public Class WADWizTemplateShared
     End Sub ' ResetTempDir
 
     Public Shared Function LoadTemplate(ByVal iFileName As String, ByRef iErrMsg As String) As WebTemplate
+        Try
+            Return msTemplateFactory.CreateTemplateFromFile(iFileName)
+        Catch ex As Exception
+            iErrMsg = ex.Message
+            Return Nothing
+        End Try
     End Function 'LoadTemplate
 
     Private Shared Function IsKnownTypeName(ByVal iTypename As String) As Boolean
@@ -199,8 +210,13 @@ Public Class WADWizTemplateShared
     End Sub 'GenerateTemplate
 
     Public Shared Function GenerateTemplate(ByVal iWorksetPage As WebTemplate, ByVal iFileName As String, ByRef EMessage As String, Optional ByVal iToBW As Boolean = False) As Boolean
-
-
+        Try
+            BExFileServices.StringToFileFN(iFileName, iWorksetPage.ValidDocumentText)
+            Return True
+        Catch ex As Exception
+            EMessage = ex.Message
+            Return False
+        End Try
     End Function 'GenerateTemplate
 
     Private Shared Function GetOutputGenerator(ByVal iType As String) As String

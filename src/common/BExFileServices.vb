@@ -12,8 +12,9 @@ Namespace Global.com.sap.bi.et.common
         ''' <summary>URN prefix (such as "bwtwizrootdir://") to the folder it stands for.</summary>
         Public Shared BExURNs As New Hashtable
 
+        ''' <summary>The folder the library was loaded from (not that of a shadow copy).</summary>
         Public Shared Function GetEntryAssemblyDirectory() As String
-            Return Path.GetDirectoryName(GetType(BExFileServices).Assembly.Location) & Path.DirectorySeparatorChar
+            Return Path.GetDirectoryName(New Uri(GetType(BExFileServices).Assembly.CodeBase).LocalPath) & Path.DirectorySeparatorChar
         End Function
 
         Public Shared Function ResolveFilename(ByVal iFileName As String) As String
