@@ -11,6 +11,8 @@ Imports com.sap.bi.et.wad.wiz
 ''' The host's part: a main window, the backend stand-in pointed at a repository (WAD_REPOSITORY, by
 ''' default the one beside the example), the template named on the command line, one job run on it,
 ''' and the resulting template (or value) printed to standard output. The jobs: see README.md.
+'''   example functionname TEMPLATE PARAMNAME   the "Choose Function" dialog on that bi:param
+'''   example maintainitem TEMPLATE ITEMNAME     the parameters of that bi:item in the property grid
 ''' </summary>
 Module Program
 
@@ -26,14 +28,15 @@ Module Program
         WADWizTemplateShared.Init()
         Dim tDoc As New XmlDocument
         Dim tFile As String = If(args.Length > 1, Path.GetFullPath(args(1)), Nothing)
-        Dim tResult As Object = "", tMsg As String = "", tName As String = "", tSecond As String = ""
+        If File.Exists(tFile) Then tDoc.Load(tFile)
+        Dim tResult As Object = tDoc, tMsg As String = "", tName As String = "", tSecond As String = ""
 
         Select Case args(0).ToLowerInvariant
             Case "functionname"
-                tDoc.Load(tFile)
                 Dim tParam As XmlElement = FindParam(tDoc, args(2))
                 WADdlgFunctionName.Run(tDoc, tParam, CType(tParam.ParentNode, XmlElement), BExWindowController.MainForm)
-                tResult = tDoc
+            Case "maintainitem"
+                WADdlgMaintainMItem.MaintainItem(FindNamed(tDoc, "item", args(2)), BExWindowController.MainForm)
             Case "loadtemplate" : tResult = If(CObj(WADWizTemplateShared.LoadTemplate(tFile, tMsg)), tMsg)
             Case "generatetemplate" : tResult = WADWizTemplateShared.GenerateTemplate(WADWizTemplateShared.LoadTemplate(tFile, tMsg), Path.GetFullPath(args(2)), tMsg) & " " & tMsg
             Case "templatetype" : tResult = If(WADWizTemplateShared.FindTemplateType(tFile)?.CWTypeName, "unknown type")
@@ -51,6 +54,10 @@ Module Program
 
     Private Function FindParam(ByVal iDoc As XmlDocument, ByVal iName As String) As XmlElement
         Return CType(iDoc.SelectSingleNode("//bi:param[@name='" & iName & "']", BINamespaceManager.xmlnsmgr), XmlElement)
+    End Function
+
+    Private Function FindNamed(ByVal iDoc As XmlDocument, ByVal iKind As String, ByVal iName As String) As XmlElement
+        Return CType(iDoc.SelectSingleNode("//bi:" & iKind & "[@name='" & iName & "']", BINamespaceManager.xmlnsmgr), XmlElement)
     End Function
 
     ''' <summary>A template or document as indented XML, anything else as its text.</summary>
