@@ -89,6 +89,8 @@ Public Class TemplateTests
         Assert.True(WADWizTemplateShared.UploadTemplate(tTemplate, tMsg, tName, Nothing))
         Assert.Equal("Template Saved NEW_PAGE NEW_PAGE", tMsg & " " & tName & " " & tTemplate.TechName)
         Assert.Equal(tTemplate.ValidDocumentText, File.ReadAllText(Path.Combine(tRepository, "TEMPLATE", "NEW_PAGE.xml")))
+        Connect()
+        Directory.Delete(tRepository, True)
     End Sub
 
     <Fact>
