@@ -2,9 +2,12 @@ Imports System.IO
 Imports System.Windows.Forms
 Imports System.Xml
 Imports com.sap.bi.et.common
+Imports com.sap.bi.et.common.bicommon
+Imports com.sap.bi.et.selector.api
 Imports com.sap.bi.et.wad.pageobjects
 Imports com.sap.bi.et.wad.WADBackend
 Imports com.sap.bi.et.wad.wadconst
+Imports com.sap.bi.et.wad.WADServices
 Imports com.sap.bi.et.wad.wiz
 
 ''' <summary>
@@ -13,6 +16,7 @@ Imports com.sap.bi.et.wad.wiz
 ''' and the resulting template (or value) printed to standard output. The jobs: see README.md.
 '''   example functionname TEMPLATE PARAMNAME   the "Choose Function" dialog on that bi:param
 '''   example maintainitem TEMPLATE ITEMNAME     the parameters of that bi:item in the property grid
+'''   example selector TEMPLATE ITEMNAME PARAMNAME  the member selector for that parameter of the item
 ''' </summary>
 Module Program
 
@@ -22,11 +26,12 @@ Module Program
             Environment.Exit(2)
         End If
         Application.EnableVisualStyles()
-        BExWindowController.MainForm = New Form With {.Text = "Web Template Designer"}
-        If Environment.GetEnvironmentVariable("WAD_REPOSITORY") Is Nothing Then Environment.SetEnvironmentVariable("WAD_REPOSITORY", BExFileServices.ResolveFilename("repository"))
+        Handlers.RegisterUnhandledExceptionsHandlers()
+        If Environment.GetEnvironmentVariable("WAD_REPOSITORY") Is Nothing Then Environment.SetEnvironmentVariable("WAD_REPOSITORY", IO.Path.Combine(BExFileServices.GetEntryAssemblyDirectory, "repository"))
         WADOSDialogues.InitRfcConnection(False)
+        BExWindowController.MainForm = New Form With {.Text = "Web Template Designer"}
         WADWizTemplateShared.Init()
-        Dim tDoc As New XmlDocument
+        Dim tDoc As XmlDocument = WebTemplateFactory.DefInstance.CreateNewTemplate(False, "", "").XML
         Dim tFile As String = If(args.Length > 1, Path.GetFullPath(args(1)), Nothing)
         If File.Exists(tFile) Then tDoc.Load(tFile)
         Dim tResult As Object = tDoc, tMsg As String = "", tName As String = "", tSecond As String = ""
@@ -37,6 +42,8 @@ Module Program
                 WADdlgFunctionName.Run(tDoc, tParam, CType(tParam.ParentNode, XmlElement), BExWindowController.MainForm)
             Case "maintainitem"
                 WADdlgMaintainMItem.MaintainItem(FindNamed(tDoc, "item", args(2)), BExWindowController.MainForm)
+            Case "selector"
+                SelectMember(FindNamed(tDoc, "item", args(2)), args(3))
             Case "loadtemplate" : tResult = If(CObj(WADWizTemplateShared.LoadTemplate(tFile, tMsg)), tMsg)
             Case "generatetemplate" : tResult = WADWizTemplateShared.GenerateTemplate(WADWizTemplateShared.LoadTemplate(tFile, tMsg), Path.GetFullPath(args(2)), tMsg) & " " & tMsg
             Case "templatetype" : tResult = If(WADWizTemplateShared.FindTemplateType(tFile)?.CWTypeName, "unknown type")
@@ -59,6 +66,20 @@ Module Program
     Private Function FindNamed(ByVal iDoc As XmlDocument, ByVal iKind As String, ByVal iName As String) As XmlElement
         Return CType(iDoc.SelectSingleNode("//bi:" & iKind & "[@name='" & iName & "']", BINamespaceManager.xmlnsmgr), XmlElement)
     End Function
+
+    ''' <summary>What the property grid's F4 does for a parameter that triggers the member selector: the member picked becomes its value.</summary>
+    Private Sub SelectMember(ByVal iItem As XmlElement, ByVal iParamName As String)
+        Dim tParam As WADcParameterInstance = WADcParameterSet.getParameterSet(iItem, Nothing, WebTemplateFactory.CurTemplate).getParameterInstanceOfChildNode(iItem.SelectSingleNode(".//bi:param[@name='" & iParamName & "']", BINamespaceManager.xmlnsmgr))
+        If Not WADSelectorIntegration.IsSelectorTriggerParameter(iItem.GetAttribute("type"), tParam, False) OrElse Not WADSelectorIntegration.IsSelectorContextProvided(tParam) Then Return
+        Dim tQuery As String = Nothing, tStructure As Boolean = False
+        Dim tContext As SelContext = WADSelectorHost.MapParameterTreeToSelectorContext(tParam, tQuery)
+        If tContext Is Nothing Then Return
+        Dim tResult As ISelFullSelectedValues = WADSelectorHost.CallSelectorForContext(tContext, tStructure, tQuery)
+        If tStructure Then Console.Error.WriteLine("a structure: no member selector, it asks for the dynamic call")
+        If tResult Is Nothing Then Return
+        Dim tValue As String = WADSelectorHost.MapSelectorResultToParameterValue(tResult, tParam)
+        tParam.setValue(tValue, tValue)
+    End Sub
 
     ''' <summary>A template or document as indented XML, anything else as its text.</summary>
     Private Sub Print(ByVal iResult As Object)
