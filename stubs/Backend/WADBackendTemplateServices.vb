@@ -59,6 +59,15 @@ Namespace Global.com.sap.bi.et.wad.WADBackend
             Message.MsgBox(If(tHelp Is Nothing, "No help is available for " & iHelpId, tHelp.DocumentElement.InnerText), MsgBoxStyle.Information)
         End Sub
 
+        Public Enum EnumHelpServiceType
+            Online
+        End Enum
+
+        ''' <summary>Shows the documentation of an object, such as a command type: the help text under its name.</summary>
+        Public Shared Sub LaunchBIDocu(ByVal iObjectName As String, ByVal iType As EnumHelpServiceType)
+            LaunchDisplayHelp(iObjectName)
+        End Sub
+
     End Class
 
 End Namespace
