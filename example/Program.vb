@@ -1,6 +1,7 @@
 Imports System.Windows.Forms
 Imports System.Xml
 Imports com.sap.bi.et.common
+Imports com.sap.bi.et.wad.pageobjects
 Imports com.sap.bi.et.wad.wadconst
 Imports com.sap.bi.et.wad.wiz
 
@@ -9,18 +10,21 @@ Imports com.sap.bi.et.wad.wiz
 ''' and the resulting template printed to standard output.
 '''   example functionname TEMPLATE PARAMNAME   the "Choose Function" dialog on that bi:param
 '''   example maintainitem TEMPLATE ITEMNAME     the parameters of that bi:item in the property grid
+'''   example newtemplate                         the "New Web Template" dialog; prints the template chosen
+'''   example wizard PATTERNTEMPLATE              the pattern wizard on that template; prints it expanded
 ''' </summary>
 Module Program
 
     Sub Main(ByVal args As String())
-        If args.Length < 2 Then
-            Console.Error.WriteLine("usage: example JOB TEMPLATE [ARGS...]")
+        If args.Length < 1 Then
+            Console.Error.WriteLine("usage: example JOB [TEMPLATE [ARGS...]]")
             Environment.Exit(2)
         End If
         Application.EnableVisualStyles()
         BExWindowController.MainForm = New Form With {.Text = "Web Template Designer"}
+        If Environment.GetEnvironmentVariable("WAD_REPOSITORY") Is Nothing Then Environment.SetEnvironmentVariable("WAD_REPOSITORY", IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "repository"))
         Dim tDoc As New XmlDocument
-        tDoc.Load(args(1))
+        If args.Length > 1 Then tDoc.Load(args(1))
 
         Select Case args(0).ToLowerInvariant
             Case "functionname"
@@ -28,6 +32,10 @@ Module Program
                 WADdlgFunctionName.Run(tDoc, tParam, CType(tParam.ParentNode, XmlElement), BExWindowController.MainForm)
             Case "maintainitem"
                 WADdlgMaintainMItem.MaintainItem(FindNamed(tDoc, "item", args(2)), BExWindowController.MainForm)
+            Case "newtemplate"
+                tDoc = XmlOf(WADdlgNewTemplate.Run(BExWindowController.MainForm))
+            Case "wizard"
+                tDoc = RunWizard(tDoc)
             Case Else
                 Console.Error.WriteLine("unknown job: " & args(0))
                 Environment.Exit(2)
@@ -42,6 +50,28 @@ Module Program
 
     Private Function FindNamed(ByVal iDoc As XmlDocument, ByVal iKind As String, ByVal iName As String) As XmlElement
         Return CType(iDoc.SelectSingleNode("//bi:" & iKind & "[@name='" & iName & "']", BINamespaceManager.xmlnsmgr), XmlElement)
+    End Function
+
+    Private Function XmlOf(ByVal iTemplate As WebTemplate) As XmlDocument
+        Return If(iTemplate Is Nothing, New XmlDocument, iTemplate.XML)
+    End Function
+
+    ''' <summary>The wizard in the main window on a template with the document; the template expanded on Finish, nothing on Cancel.</summary>
+    Private Function RunWizard(ByVal iDoc As XmlDocument) As XmlDocument
+        Dim tTemplate As WebTemplate = WebTemplateFactory.DefInstance.CreateNewTemplate(False, "", "")
+        tTemplate.SetXMLFromStringDirect(iDoc.OuterXml)
+        Dim tForm As Form = BExWindowController.MainForm
+        Dim tWizard As New WADctlEditViewTemplateWizard With {.Dock = DockStyle.Fill}
+        tForm.ClientSize = New Drawing.Size(700, 640)
+        tForm.Controls.Add(tWizard)
+        AddHandler tForm.Shown, Sub() tWizard.InitControl(tTemplate)
+        AddHandler tWizard.Wizard_Finished, Sub() tForm.DialogResult = DialogResult.OK
+        AddHandler tWizard.Wizard_Aborted, Sub() tForm.DialogResult = DialogResult.Cancel
+        Dim tOut As IO.TextWriter = Console.Out
+        Console.SetOut(Console.Error) ' what the runtime writes meanwhile does not belong to the printed template
+        Dim tResult As DialogResult = tForm.ShowDialog()
+        Console.SetOut(tOut)
+        Return If(tResult = DialogResult.OK, tTemplate.XML, New XmlDocument)
     End Function
 
     Private Sub Print(ByVal iNode As XmlNode)

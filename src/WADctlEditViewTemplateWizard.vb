@@ -251,7 +251,9 @@ Public Class WADctlEditViewTemplateWizard
 
 
     Private Sub Hideall(ByVal ictlHost As ui.Forms.Panel)
-
+        For Each lControl As System.Windows.Forms.Control In ictlHost.Controls
+            lControl.Visible = False
+        Next
     End Sub
 
     Private Sub SetCurrentStep()
