@@ -36,15 +36,18 @@ Namespace Global.com.sap.bi.et.wad.ui.Controls
                 Select Case tField.GetAttribute("type")
                     Case "CHECKBOX"
                         tControl = New Forms.CheckBox With {.Text = tCaption, .Location = New Point(12, tTop), .Width = 480}
+                        AddHandler CType(tControl, CheckBox).CheckedChanged, AddressOf Field_Changed
                     Case "CHOICE"
                         Dim tCombo As New ComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList, .Tag = New ArrayList}
                         For Each tOption As XmlElement In tField.SelectNodes("tw:option", BINamespaceManager.xmlnsmgr)
                             tCombo.Items.Add(tOption.GetAttribute("CAPTION"))
                             CType(tCombo.Tag, ArrayList).Add(tOption.GetAttribute("value"))
                         Next
+                        AddHandler tCombo.SelectedIndexChanged, AddressOf Field_Changed
                         tControl = tCombo
                     Case Else
                         tControl = New Forms.TextBox
+                        AddHandler tControl.TextChanged, AddressOf Field_Changed
                 End Select
                 If Not TypeOf tControl Is CheckBox Then
                     Controls.Add(New Forms.Label With {.Text = tCaption, .Location = New Point(12, tTop + 3), .Width = 170})
@@ -53,7 +56,6 @@ Namespace Global.com.sap.bi.et.wad.ui.Controls
                 End If
                 tControl.Name = tField.GetAttribute("name")
                 tControl.TabIndex = mParams.Count
-                AddHandler tControl.Validated, Sub(iSender As Object, iArgs As EventArgs) Commit(CType(iSender, Control))
                 Controls.Add(tControl)
                 mParams.Add(tControl, Nothing)
                 tTop += 30
@@ -62,8 +64,8 @@ Namespace Global.com.sap.bi.et.wad.ui.Controls
 
         ''' <summary>
         ''' Binds each field to the bi:param of its name below iDataNode and shows its value. A
-        ''' parameter the pattern lacks is added to its bi:pattern. Edits are written back when a
-        ''' field is left and by ValidateInput. The third argument is unused.
+        ''' parameter the pattern lacks is added to its bi:pattern. An edit is written back as it is
+        ''' made; ValidateInput writes all values. The third argument is unused.
         ''' </summary>
         Public Sub InitData(ByVal iDataNode As XmlElement, ByVal iNsMgr As XmlNamespaceManager, ByVal iReserved As Boolean)
             For Each tField As Control In New List(Of Control)(mParams.Keys)
@@ -75,7 +77,6 @@ Namespace Global.com.sap.bi.et.wad.ui.Controls
                     Dim tPattern As XmlNode = If(iDataNode.SelectSingleNode("descendant-or-self::bi:pattern", iNsMgr), iDataNode)
                     tPattern.AppendChild(tParam)
                 End If
-                mParams(tField) = tParam
                 If TypeOf tField Is CheckBox Then
                     CType(tField, CheckBox).Checked = BExXMLShared.ParseAttrBoolVal(tParam, "value", False)
                 ElseIf TypeOf tField Is ComboBox Then
@@ -83,6 +84,7 @@ Namespace Global.com.sap.bi.et.wad.ui.Controls
                 Else
                     tField.Text = tParam.GetAttribute("value")
                 End If
+                mParams(tField) = tParam
             Next
         End Sub
 
@@ -93,7 +95,11 @@ Namespace Global.com.sap.bi.et.wad.ui.Controls
             Next
         End Sub
 
-        ''' <summary>Writes the field's value to its parameter; a change is announced on the template's document.</summary>
+        Private Sub Field_Changed(ByVal iSender As Object, ByVal iArgs As EventArgs)
+            Commit(CType(iSender, Control))
+        End Sub
+
+        ''' <summary>Writes the value of a bound field to its parameter; a change is announced on the template's document.</summary>
         Private Sub Commit(ByVal iField As Control)
             Dim tParam As XmlElement = mParams(iField)
             Dim tValue As String = iField.Text

@@ -1,0 +1,97 @@
+Imports Microsoft.Win32
+Imports com.sap.bi.et.common
+Imports com.sap.bi.et.wad.pageobjects
+Imports com.sap.bi.et.wad.wadconst
+Imports com.sap.bi.et.wad.wiz
+
+''' <summary>Job 1: the "New Web Template" dialog and the favourites kept in the registry.</summary>
+Public Class NewTemplateTests
+    Implements IDisposable
+
+    Private Const cFavourites As String = "WAD\WAD_TMPL\\LISTSETTINGS"
+    Private Const cBlank As String = "<bi:bisp xmlns:bi=""http://xml.sap.com/2005/01/bi/wad/bisp"" />"
+
+    Public Sub New()
+        Dispose()
+        Environment.SetEnvironmentVariable("WAD_REPOSITORY", BExFileServices.ResolveFilename("repository"))
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Registry.CurrentUser.DeleteSubKeyTree("Software\WebTemplateDesigner\WAD\WAD_TMPL", False)
+    End Sub
+
+    Private Shared Sub DoubleClick(ByVal iControl As Control)
+        GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(iControl, New Object() {EventArgs.Empty})
+    End Sub
+
+    Private Shared Function Texts(ByVal iNodes As IEnumerable) As String()
+        Return (From tNode In iNodes Select CStr(CallByName(tNode, "Text", CallType.Get))).ToArray
+    End Function
+
+    <Fact>
+    Public Sub ATickedPatternJoinsTheFavouritesAndADoubleClickGivesItsTemplate()
+        Dim tTree As String() = Nothing, tPatterns As String() = Nothing, tList As String() = Nothing
+        WhenShown(Of WADdlgNewTemplate)(
+            Sub(f)
+                Dim tNodes As TreeNodeCollection = Find(Of TreeView)(f, "trvLayouts").Nodes
+                tTree = Texts(tNodes)
+                tPatterns = Texts(tNodes(1).Nodes)
+                tNodes(1).Nodes(1).Checked = True
+                Dim tLsv As ListView = Find(Of ListView)(f, "lsvLayouts")
+                tList = Texts(tLsv.Items)
+                tLsv.Items(0).Selected = True
+                DoubleClick(tLsv)
+            End Sub)
+        Dim tTemplate As WebTemplate = WADdlgNewTemplate.Run(Nothing)
+        Assert.Equal(New String() {"Blank Template", "Patterns", "Web Applications"}, tTree)
+        Assert.Equal(New String() {"Casual User Page", "Simple Page"}, tPatterns)
+        Assert.Equal(New String() {"Simple Page"}, tList)
+        Assert.Equal("1", BExRegistryServices.RegistryGet(cFavourites, "PT_SIMPLE_PAGE", "0"))
+        Assert.Equal(WebTemplateFactory.DefInstance.CreateNewPatternTMPLTemplate("PT_SIMPLE_PAGE", "1", "", "").XML.OuterXml, tTemplate.XML.OuterXml)
+    End Sub
+
+    ''' <summary>The skip setting gives the stored pattern's template without the dialog; without it the dialog shows and Blank Template gives an empty template.</summary>
+    <Fact>
+    Public Sub TheSkipSettingBypassesTheDialog()
+        WhenShown(Of WADdlgNewTemplate)(Sub(f) Find(Of Button)(f, "btnBlankTemplate").PerformClick())
+        PubSettings.AppSettings.NewTemplateSkipNewDialog = True
+        PubSettings.AppSettings.NewTemplateTypeName = "PT_SIMPLE_PAGE"
+        Try
+            Assert.True(WADdlgNewTemplate.Run(Nothing).isInitialPattern)
+        Finally
+            PubSettings.AppSettings.NewTemplateSkipNewDialog = False
+        End Try
+        Assert.Equal(cBlank, WADdlgNewTemplate.Run(Nothing).XML.OuterXml)
+    End Sub
+
+    ''' <summary>An existing web application gives a new template with the document of its template in the repository.</summary>
+    <Fact>
+    Public Sub AWebApplicationGivesANewCopyOfItsTemplate()
+        WhenShown(Of WADdlgNewTemplate)(
+            Sub(f)
+                Find(Of TabControl)(f, "tabObjectsSelection").SelectedIndex = 1
+                Find(Of TreeView)(f, "trvLayouts").SelectedNode = Find(Of TreeView)(f, "trvLayouts").Nodes(2).Nodes(0)
+                Find(Of Button)(f, "btnOK").PerformClick()
+            End Sub)
+        Dim tTemplate As WebTemplate = WADdlgNewTemplate.Run(Nothing)
+        Assert.True(tTemplate.IsNew)
+        Assert.Equal("Sales Overview", tTemplate.TxtLG)
+    End Sub
+
+    ''' <summary>The favourites-only selector lists the types the registry holds and raises LayoutChosen with the chosen one's template.</summary>
+    <Fact>
+    Public Sub TheFavouritesRaiseLayoutChosen()
+        BExRegistryServices.RegistrySet(cFavourites, "BI_BLANK", "1")
+        Dim tFavourites As New WADctlSelectFavouriteLayouts
+        Dim tChosen As WebTemplate = Nothing
+        AddHandler tFavourites.LayoutChosen, Sub(s, t) tChosen = t
+        tFavourites.Initialize()
+        tFavourites.CreateControl()
+        Dim tLsv As ListView = Find(Of ListView)(tFavourites, "lsvLayouts")
+        Assert.Equal(New String() {"Blank Template"}, Texts(tLsv.Items))
+        tLsv.Items(0).Selected = True
+        DoubleClick(tLsv)
+        Assert.Equal(cBlank, tChosen.XML.OuterXml)
+    End Sub
+
+End Class
