@@ -1,8 +1,12 @@
 Imports System.Windows.Forms
 Imports System.Xml
 Imports com.sap.bi.et.common
+Imports com.sap.bi.et.common.bicommon
+Imports com.sap.bi.et.selector.api
 Imports com.sap.bi.et.wad.pageobjects
+Imports com.sap.bi.et.wad.WADBackend
 Imports com.sap.bi.et.wad.wadconst
+Imports com.sap.bi.et.wad.WADServices
 Imports com.sap.bi.et.wad.wiz
 
 ''' <summary>
@@ -10,6 +14,7 @@ Imports com.sap.bi.et.wad.wiz
 ''' and the resulting template printed to standard output.
 '''   example functionname TEMPLATE PARAMNAME   the "Choose Function" dialog on that bi:param
 '''   example maintainitem TEMPLATE ITEMNAME     the parameters of that bi:item in the property grid
+'''   example selector TEMPLATE ITEMNAME PARAMNAME  the member selector for that parameter of the item
 '''   example newtemplate                         the "New Web Template" dialog; prints the template chosen
 '''   example wizard PATTERNTEMPLATE              the pattern wizard on that template; prints it expanded
 ''' </summary>
@@ -21,9 +26,11 @@ Module Program
             Environment.Exit(2)
         End If
         Application.EnableVisualStyles()
+        Handlers.RegisterUnhandledExceptionsHandlers()
+        If Environment.GetEnvironmentVariable("WAD_REPOSITORY") Is Nothing Then Environment.SetEnvironmentVariable("WAD_REPOSITORY", IO.Path.Combine(BExFileServices.GetEntryAssemblyDirectory, "repository"))
+        WADOSDialogues.InitRfcConnection(False)
         BExWindowController.MainForm = New Form With {.Text = "Web Template Designer"}
-        If Environment.GetEnvironmentVariable("WAD_REPOSITORY") Is Nothing Then Environment.SetEnvironmentVariable("WAD_REPOSITORY", IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "repository"))
-        Dim tDoc As New XmlDocument
+        Dim tDoc As XmlDocument = WebTemplateFactory.DefInstance.CreateNewTemplate(False, "", "").XML
         If args.Length > 1 Then tDoc.Load(args(1))
 
         Select Case args(0).ToLowerInvariant
@@ -32,10 +39,12 @@ Module Program
                 WADdlgFunctionName.Run(tDoc, tParam, CType(tParam.ParentNode, XmlElement), BExWindowController.MainForm)
             Case "maintainitem"
                 WADdlgMaintainMItem.MaintainItem(FindNamed(tDoc, "item", args(2)), BExWindowController.MainForm)
+            Case "selector"
+                SelectMember(FindNamed(tDoc, "item", args(2)), args(3))
             Case "newtemplate"
                 tDoc = XmlOf(WADdlgNewTemplate.Run(BExWindowController.MainForm))
             Case "wizard"
-                tDoc = RunWizard(tDoc)
+                tDoc = RunWizard(WebTemplateFactory.FindTemplateByOwnerDocument(tDoc))
             Case Else
                 Console.Error.WriteLine("unknown job: " & args(0))
                 Environment.Exit(2)
@@ -52,26 +61,38 @@ Module Program
         Return CType(iDoc.SelectSingleNode("//bi:" & iKind & "[@name='" & iName & "']", BINamespaceManager.xmlnsmgr), XmlElement)
     End Function
 
+    ''' <summary>What the property grid's F4 does for a parameter that triggers the member selector: the member picked becomes its value.</summary>
+    Private Sub SelectMember(ByVal iItem As XmlElement, ByVal iParamName As String)
+        Dim tParam As WADcParameterInstance = WADcParameterSet.getParameterSet(iItem, Nothing, WebTemplateFactory.CurTemplate).getParameterInstanceOfChildNode(iItem.SelectSingleNode(".//bi:param[@name='" & iParamName & "']", BINamespaceManager.xmlnsmgr))
+        If Not WADSelectorIntegration.IsSelectorTriggerParameter(iItem.GetAttribute("type"), tParam, False) OrElse Not WADSelectorIntegration.IsSelectorContextProvided(tParam) Then Return
+        Dim tQuery As String = Nothing, tStructure As Boolean = False
+        Dim tContext As SelContext = WADSelectorHost.MapParameterTreeToSelectorContext(tParam, tQuery)
+        If tContext Is Nothing Then Return
+        Dim tResult As ISelFullSelectedValues = WADSelectorHost.CallSelectorForContext(tContext, tStructure, tQuery)
+        If tStructure Then Console.Error.WriteLine("a structure: no member selector, it asks for the dynamic call")
+        If tResult Is Nothing Then Return
+        Dim tValue As String = WADSelectorHost.MapSelectorResultToParameterValue(tResult, tParam)
+        tParam.setValue(tValue, tValue)
+    End Sub
+
     Private Function XmlOf(ByVal iTemplate As WebTemplate) As XmlDocument
         Return If(iTemplate Is Nothing, New XmlDocument, iTemplate.XML)
     End Function
 
-    ''' <summary>The wizard in the main window on a template with the document; the template expanded on Finish, nothing on Cancel.</summary>
-    Private Function RunWizard(ByVal iDoc As XmlDocument) As XmlDocument
-        Dim tTemplate As WebTemplate = WebTemplateFactory.DefInstance.CreateNewTemplate(False, "", "")
-        tTemplate.SetXMLFromStringDirect(iDoc.OuterXml)
+    ''' <summary>The wizard in the main window on the template; its document expanded on Finish, nothing on Cancel.</summary>
+    Private Function RunWizard(ByVal iTemplate As WebTemplate) As XmlDocument
         Dim tForm As Form = BExWindowController.MainForm
         Dim tWizard As New WADctlEditViewTemplateWizard With {.Dock = DockStyle.Fill}
         tForm.ClientSize = New Drawing.Size(700, 640)
         tForm.Controls.Add(tWizard)
-        AddHandler tForm.Shown, Sub() tWizard.InitControl(tTemplate)
+        AddHandler tForm.Shown, Sub() tWizard.InitControl(iTemplate)
         AddHandler tWizard.Wizard_Finished, Sub() tForm.DialogResult = DialogResult.OK
         AddHandler tWizard.Wizard_Aborted, Sub() tForm.DialogResult = DialogResult.Cancel
         Dim tOut As IO.TextWriter = Console.Out
         Console.SetOut(Console.Error) ' what the runtime writes meanwhile does not belong to the printed template
         Dim tResult As DialogResult = tForm.ShowDialog()
         Console.SetOut(tOut)
-        Return If(tResult = DialogResult.OK, tTemplate.XML, New XmlDocument)
+        Return If(tResult = DialogResult.OK, iTemplate.XML, New XmlDocument)
     End Function
 
     Private Sub Print(ByVal iNode As XmlNode)
