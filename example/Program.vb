@@ -17,6 +17,8 @@ Imports com.sap.bi.et.wad.wiz
 '''   example functionname TEMPLATE PARAMNAME   the "Choose Function" dialog on that bi:param
 '''   example maintainitem TEMPLATE ITEMNAME     the parameters of that bi:item in the property grid
 '''   example selector TEMPLATE ITEMNAME PARAMNAME  the member selector for that parameter of the item
+'''   example newtemplate                         the "New Web Template" dialog; prints the template chosen
+'''   example wizard PATTERNTEMPLATE              the pattern wizard on that template; prints it expanded
 ''' </summary>
 Module Program
 
@@ -51,6 +53,8 @@ Module Program
             Case "uploadtemplate" : WADWizTemplateShared.UploadTemplate(WADWizTemplateShared.LoadTemplate(tFile, tMsg), tMsg, tName, BExWindowController.MainForm) : tResult = tMsg & " " & tName
             Case "openquery" : tResult = If(WADWizTemplateShared.OpenQuery(tName, tSecond), tName & " " & tSecond, "cancelled")
             Case "openview" : tResult = If(WADWizTemplateShared.OpenView(tName), tName, "cancelled")
+            Case "newtemplate" : tResult = WADdlgNewTemplate.Run(BExWindowController.MainForm)
+            Case "wizard" : tResult = RunWizard(WebTemplateFactory.FindTemplateByOwnerDocument(tDoc))
             Case Else
                 Console.Error.WriteLine("unknown job: " & args(0))
                 Environment.Exit(2)
@@ -80,6 +84,22 @@ Module Program
         Dim tValue As String = WADSelectorHost.MapSelectorResultToParameterValue(tResult, tParam)
         tParam.setValue(tValue, tValue)
     End Sub
+
+    ''' <summary>The wizard in the main window on the template; its document expanded on Finish, nothing on Cancel.</summary>
+    Private Function RunWizard(ByVal iTemplate As WebTemplate) As XmlDocument
+        Dim tForm As Form = BExWindowController.MainForm
+        Dim tWizard As New WADctlEditViewTemplateWizard With {.Dock = DockStyle.Fill}
+        tForm.ClientSize = New Drawing.Size(700, 640)
+        tForm.Controls.Add(tWizard)
+        AddHandler tForm.Shown, Sub() tWizard.InitControl(iTemplate)
+        AddHandler tWizard.Wizard_Finished, Sub() tForm.DialogResult = DialogResult.OK
+        AddHandler tWizard.Wizard_Aborted, Sub() tForm.DialogResult = DialogResult.Cancel
+        Dim tOut As IO.TextWriter = Console.Out
+        Console.SetOut(Console.Error) ' what the runtime writes meanwhile does not belong to the printed template
+        Dim tResult As DialogResult = tForm.ShowDialog()
+        Console.SetOut(tOut)
+        Return If(tResult = DialogResult.OK, iTemplate.XML, New XmlDocument)
+    End Function
 
     ''' <summary>A template or document as indented XML, anything else as its text.</summary>
     Private Sub Print(ByVal iResult As Object)
