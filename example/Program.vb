@@ -53,6 +53,8 @@ Module Program
             Case "uploadtemplate" : WADWizTemplateShared.UploadTemplate(WADWizTemplateShared.LoadTemplate(tFile, tMsg), tMsg, tName, BExWindowController.MainForm) : tResult = tMsg & " " & tName
             Case "openquery" : tResult = If(WADWizTemplateShared.OpenQuery(tName, tSecond), tName & " " & tSecond, "cancelled")
             Case "openview" : tResult = If(WADWizTemplateShared.OpenView(tName), tName, "cancelled")
+            Case "commandwizard" : Console.Error.WriteLine(WADdlgBICommandWizard.Run(Nothing, ItemParam(tDoc, args), True, True, BExWindowController.MainForm, Nothing).ToString)
+            Case "commandsequence" : Console.Error.WriteLine(WADdlgCommandSequence.Run(ItemParam(tDoc, args), BExWindowController.MainForm, Nothing).ToString)
             Case "newtemplate" : tResult = WADdlgNewTemplate.Run(BExWindowController.MainForm)
             Case "wizard" : tResult = RunWizard(WebTemplateFactory.FindTemplateByOwnerDocument(tDoc))
             Case Else
@@ -69,6 +71,11 @@ Module Program
 
     Private Function FindNamed(ByVal iDoc As XmlDocument, ByVal iKind As String, ByVal iName As String) As XmlElement
         Return CType(iDoc.SelectSingleNode("//bi:" & iKind & "[@name='" & iName & "']", BINamespaceManager.xmlnsmgr), XmlElement)
+    End Function
+
+    ''' <summary>The bi:param named args(3) of the bi:item named args(2).</summary>
+    Private Function ItemParam(ByVal iDoc As XmlDocument, ByVal args As String()) As XmlElement
+        Return CType(FindNamed(iDoc, "item", args(2)).SelectSingleNode("bi:param[@name='" & args(3) & "']", BINamespaceManager.xmlnsmgr), XmlElement)
     End Function
 
     ''' <summary>What the property grid's F4 does for a parameter that triggers the member selector: the member picked becomes its value.</summary>
