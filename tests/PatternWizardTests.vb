@@ -45,7 +45,7 @@ Public Class PatternWizardTests
         Assert.Equal(DialogResult.OK, tResult)
         Assert.Equal(6, tTemplate.TemplateType)
         Assert.Equal("Regional Sales", Value(tTemplate, "//h:title/text()"))
-        Assert.Equal("OPEN_ORDERS", Value(tTemplate, "//bi:data_provider/bi:param[@name='QUERY']/@value"))
+        Assert.Equal("OPEN_ORDERS", Value(tTemplate, "//bi:data_provider/bi:param/bi:param[@name='QUERY']/@value"))
         Assert.Null(tTemplate.XML.SelectSingleNode("//h:h1", BINamespaceManager.xmlnsmgr))
         Assert.Equal("text/html; charset=utf-8", Value(tTemplate, "//h:head/h:meta[@http-equiv='Content-Type']/@content"))
     End Sub
