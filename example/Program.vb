@@ -1,3 +1,4 @@
+Imports System.IO
 Imports System.Windows.Forms
 Imports System.Xml
 Imports com.sap.bi.et.common
@@ -11,18 +12,22 @@ Imports com.sap.bi.et.wad.wiz
 
 ''' <summary>
 ''' The host's part: a main window, the backend stand-in pointed at a repository (WAD_REPOSITORY, by
-''' default the one beside the example), the template named on the command line (the designer's
-''' current template), one job run on it, and the resulting template printed to standard output.
+''' default the one beside the example), the template named on the command line, one job run on it,
+''' and the resulting template (or value) printed to standard output. The jobs: see README.md.
 '''   example functionname TEMPLATE PARAMNAME   the "Choose Function" dialog on that bi:param
 '''   example maintainitem TEMPLATE ITEMNAME     the parameters of that bi:item in the property grid
 '''   example selector TEMPLATE ITEMNAME PARAMNAME  the member selector for that parameter of the item
-'''   example text TEMPLATE PARAMNAME            the text dialog on that bi:param
+'''   example newtemplate                         the "New Web Template" dialog; prints the template chosen
+'''   example wizard PATTERNTEMPLATE              the pattern wizard on that template; prints it expanded
+'''   example text TEMPLATE ITEMNAME PARAMNAME     the text dialog on that parameter of the item
+'''   example uri TEMPLATE ITEMNAME PARAMNAME      the URI dialog (URL, MIME file or commands) on it
+'''   example script TEMPLATE ITEMNAME PARAMNAME   the script dialog on it
 ''' </summary>
 Module Program
 
     Sub Main(ByVal args As String())
-        If args.Length < 2 Then
-            Console.Error.WriteLine("usage: example JOB TEMPLATE [ARGS...]")
+        If args.Length < 1 Then
+            Console.Error.WriteLine("usage: example JOB [TEMPLATE] [ARGS...]")
             Environment.Exit(2)
         End If
         Application.EnableVisualStyles()
@@ -30,8 +35,11 @@ Module Program
         If Environment.GetEnvironmentVariable("WAD_REPOSITORY") Is Nothing Then Environment.SetEnvironmentVariable("WAD_REPOSITORY", IO.Path.Combine(BExFileServices.GetEntryAssemblyDirectory, "repository"))
         WADOSDialogues.InitRfcConnection(False)
         BExWindowController.MainForm = New Form With {.Text = "Web Template Designer"}
+        WADWizTemplateShared.Init()
         Dim tDoc As XmlDocument = WebTemplateFactory.DefInstance.CreateNewTemplate(False, "", "").XML
-        tDoc.Load(args(1))
+        Dim tFile As String = If(args.Length > 1, Path.GetFullPath(args(1)), Nothing)
+        If File.Exists(tFile) Then tDoc.Load(tFile)
+        Dim tResult As Object = tDoc, tMsg As String = "", tName As String = "", tSecond As String = ""
 
         Select Case args(0).ToLowerInvariant
             Case "functionname"
@@ -41,13 +49,26 @@ Module Program
                 WADdlgMaintainMItem.MaintainItem(FindNamed(tDoc, "item", args(2)), BExWindowController.MainForm)
             Case "selector"
                 SelectMember(FindNamed(tDoc, "item", args(2)), args(3))
-            Case "text" : WADdlgBIText.Run(tDoc, Nothing, FindParam(tDoc, args(2)), BExWindowController.MainForm)
+            Case "loadtemplate" : tResult = If(CObj(WADWizTemplateShared.LoadTemplate(tFile, tMsg)), tMsg)
+            Case "generatetemplate" : tResult = WADWizTemplateShared.GenerateTemplate(WADWizTemplateShared.LoadTemplate(tFile, tMsg), Path.GetFullPath(args(2)), tMsg) & " " & tMsg
+            Case "templatetype" : tResult = If(WADWizTemplateShared.FindTemplateType(tFile)?.CWTypeName, "unknown type")
+            Case "opentemplate" : tResult = If(CObj(WADWizTemplateShared.OpenTemplate(tMsg)), tMsg)
+            Case "uploadtemplate" : WADWizTemplateShared.UploadTemplate(WADWizTemplateShared.LoadTemplate(tFile, tMsg), tMsg, tName, BExWindowController.MainForm) : tResult = tMsg & " " & tName
+            Case "openquery" : tResult = If(WADWizTemplateShared.OpenQuery(tName, tSecond), tName & " " & tSecond, "cancelled")
+            Case "openview" : tResult = If(WADWizTemplateShared.OpenView(tName), tName, "cancelled")
+            Case "commandwizard" : Console.Error.WriteLine(WADdlgBICommandWizard.Run(Nothing, ItemParam(tDoc, args), True, True, BExWindowController.MainForm, Nothing).ToString)
+            Case "commandsequence" : Console.Error.WriteLine(WADdlgCommandSequence.Run(ItemParam(tDoc, args), BExWindowController.MainForm, Nothing).ToString)
+            Case "newtemplate" : tResult = WADdlgNewTemplate.Run(BExWindowController.MainForm)
+            Case "wizard" : tResult = RunWizard(WebTemplateFactory.FindTemplateByOwnerDocument(tDoc))
+            Case "text" : WADdlgBIText.Run(tDoc, Nothing, ItemParam(tDoc, args), BExWindowController.MainForm)
+            Case "uri" : WADdlgBIURN.Run(tDoc, Nothing, ItemParam(tDoc, args), BExWindowController.MainForm)
+            Case "script" : EditScript(tDoc, ItemParam(tDoc, args))
             Case Else
                 Console.Error.WriteLine("unknown job: " & args(0))
                 Environment.Exit(2)
         End Select
 
-        Print(tDoc)
+        Print(tResult)
     End Sub
 
     Private Function FindParam(ByVal iDoc As XmlDocument, ByVal iName As String) As XmlElement
@@ -57,6 +78,18 @@ Module Program
     Private Function FindNamed(ByVal iDoc As XmlDocument, ByVal iKind As String, ByVal iName As String) As XmlElement
         Return CType(iDoc.SelectSingleNode("//bi:" & iKind & "[@name='" & iName & "']", BINamespaceManager.xmlnsmgr), XmlElement)
     End Function
+
+    ''' <summary>The bi:param named args(3) of the bi:item named args(2).</summary>
+    Private Function ItemParam(ByVal iDoc As XmlDocument, ByVal args As String()) As XmlElement
+        Return CType(FindNamed(iDoc, "item", args(2)).SelectSingleNode("bi:param[@name='" & args(3) & "']", BINamespaceManager.xmlnsmgr), XmlElement)
+    End Function
+
+    ''' <summary>The script dialog on the item's parameter, with the default of the item's type beside it.</summary>
+    Private Sub EditScript(ByVal iDoc As XmlDocument, ByVal iParam As XmlElement)
+        Dim tItem As XmlElement = CType(iParam.ParentNode, XmlElement)
+        Dim tDefault As XmlElement = WADcParameterSet.getParameterSet(tItem, WADPreviousNodeServices.getBIPreviousElement(tItem), Nothing).getParameterInstanceOfChildNode(iParam).PreviousNode
+        WADdlgEscaped.Run(iDoc, iParam, tItem, BExWindowController.MainForm, tDefault)
+    End Sub
 
     ''' <summary>What the property grid's F4 does for a parameter that triggers the member selector: the member picked becomes its value.</summary>
     Private Sub SelectMember(ByVal iItem As XmlElement, ByVal iParamName As String)
@@ -72,11 +105,33 @@ Module Program
         tParam.setValue(tValue, tValue)
     End Sub
 
-    Private Sub Print(ByVal iNode As XmlNode)
-        Dim tSettings As New XmlWriterSettings With {.Indent = True, .OmitXmlDeclaration = True}
-        Using tWriter As XmlWriter = XmlWriter.Create(Console.Out, tSettings)
-            iNode.WriteTo(tWriter)
-        End Using
+    ''' <summary>The wizard in the main window on the template; its document expanded on Finish, nothing on Cancel.</summary>
+    Private Function RunWizard(ByVal iTemplate As WebTemplate) As XmlDocument
+        Dim tForm As Form = BExWindowController.MainForm
+        Dim tWizard As New WADctlEditViewTemplateWizard With {.Dock = DockStyle.Fill}
+        tForm.ClientSize = New Drawing.Size(700, 640)
+        tForm.Controls.Add(tWizard)
+        AddHandler tForm.Shown, Sub() tWizard.InitControl(iTemplate)
+        AddHandler tWizard.Wizard_Finished, Sub() tForm.DialogResult = DialogResult.OK
+        AddHandler tWizard.Wizard_Aborted, Sub() tForm.DialogResult = DialogResult.Cancel
+        Dim tOut As IO.TextWriter = Console.Out
+        Console.SetOut(Console.Error) ' what the runtime writes meanwhile does not belong to the printed template
+        Dim tResult As DialogResult = tForm.ShowDialog()
+        Console.SetOut(tOut)
+        Return If(tResult = DialogResult.OK, iTemplate.XML, New XmlDocument)
+    End Function
+
+    ''' <summary>A template or document as indented XML, anything else as its text.</summary>
+    Private Sub Print(ByVal iResult As Object)
+        If TypeOf iResult Is WebTemplate Then iResult = CType(iResult, WebTemplate).XML
+        If TypeOf iResult Is XmlNode Then
+            Dim tSettings As New XmlWriterSettings With {.Indent = True, .OmitXmlDeclaration = True}
+            Using tWriter As XmlWriter = XmlWriter.Create(Console.Out, tSettings)
+                CType(iResult, XmlNode).WriteTo(tWriter)
+            End Using
+        Else
+            Console.Write(iResult)
+        End If
         Console.WriteLine()
     End Sub
 
