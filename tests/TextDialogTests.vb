@@ -113,20 +113,30 @@ Public Class TextDialogTests
     End Sub
 
     <Fact>
-    Public Sub ATextPoolKeyIsPickedInTheServersMaintenance()
+    Public Sub ATextAddedToTheServersPoolIsPicked()
+        Dim tPool As String = IO.Path.Combine(CommunicationFactory.Repository, "TEXTPOOL", "BEXTEXTS.xml")
+        Dim tSaved As String = IO.File.ReadAllText(tPool)
         Dim tParam As XmlElement = Nothing
-        Edit(Bisp & "<bi:param name=""CAPTION"" value=""Old"" /></bi:bisp>",
-             Sub(f)
-                 Find(Of RadioButton)(f, "rbnBExTextpool").Checked = True
-                 WhenShown(Of BExdlgTextpoolMaintenance)(Sub(m)
-                                                             Dim tGrid As DataGridView = Find(Of DataGridView)(m, "grdTexts")
-                                                             tGrid.CurrentCell = tGrid.Rows(0).Cells(0)
-                                                             Click(m, "btnOK")
-                                                         End Sub)
-                 Click(f, "btnMaintainBExTextpool")
-                 Click(f, "btnOK")
-             End Sub, tParam)
-        Assert.Equal("<bi:text bextextkey=""FOOTER"" xmlns:bi=""http://xml.sap.com/2005/01/bi/wad/bisp"">Figures in thousands</bi:text>", tParam.InnerXml)
+        Try
+            Edit(Bisp & "<bi:param name=""CAPTION"" value=""Old"" /></bi:bisp>",
+                 Sub(f)
+                     Find(Of RadioButton)(f, "rbnBExTextpool").Checked = True
+                     WhenShown(Of BExdlgTextpoolMaintenance)(Sub(m)
+                                                                 Dim tGrid As DataGridView = Find(Of DataGridView)(m, "grdTexts")
+                                                                 Click(m, "btnNew")
+                                                                 tGrid.EndEdit()
+                                                                 tGrid.CurrentRow.Cells(0).Value = "HEADER"
+                                                                 tGrid.CurrentRow.Cells(1).Value = "Sales 2024"
+                                                                 Click(m, "btnOK")
+                                                             End Sub)
+                     Click(f, "btnMaintainBExTextpool")
+                     Click(f, "btnOK")
+                 End Sub, tParam)
+            Assert.Contains("<text key=""HEADER"" langu=""EN"">Sales 2024</text>", IO.File.ReadAllText(tPool))
+        Finally
+            IO.File.WriteAllText(tPool, tSaved)
+        End Try
+        Assert.Equal("<bi:text bextextkey=""HEADER"" xmlns:bi=""http://xml.sap.com/2005/01/bi/wad/bisp"">Sales 2024</bi:text>", tParam.InnerXml)
     End Sub
 
     <Fact>

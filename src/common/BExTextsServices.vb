@@ -62,7 +62,7 @@ Namespace Global.com.sap.bi.et.common.BExTextsServices
 
         Private Const cPool As String = "BEXTEXTS"
         Private mTexts As dtsBExTextPoolTexts.DTABEXTEXTPOOLDataTable = DTABEXTexts
-        Private grdTexts As New DataGridView With {.Name = "grdTexts", .Dock = DockStyle.Fill, .SelectionMode = DataGridViewSelectionMode.FullRowSelect, .MultiSelect = False}
+        Private grdTexts As New DataGridView With {.Name = "grdTexts", .Dock = DockStyle.Fill, .SelectionMode = DataGridViewSelectionMode.FullRowSelect, .MultiSelect = False, .AllowUserToAddRows = False, .AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill}
 
         ''' <summary>The pool as the server holds it now, all languages.</summary>
         Public Shared ReadOnly Property DTABEXTexts() As dtsBExTextPoolTexts.DTABEXTEXTPOOLDataTable
@@ -94,17 +94,24 @@ Namespace Global.com.sap.bi.et.common.BExTextsServices
             Text = WADR3Text.WADText("226", "Maintain global texts in current language")
             ClientSize = New Size(520, 320)
             Controls.Add(grdTexts)
-            mTexts.Columns("LANGU").DefaultValue = WADStatics.CurrentISOLang
-            grdTexts.DataSource = New DataView(mTexts, "LANGU='" & WADStatics.CurrentISOLang & "'", "KEY", DataViewRowState.CurrentRows)
-            grdTexts.Columns("LANGU").Visible = False
-            grdTexts.Columns("TEXT").AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
+            mTexts.Columns("LANGU").ColumnMapping = MappingType.Hidden
+            grdTexts.DataSource = New DataView(mTexts, "LANGU='" & WADStatics.CurrentISOLang & "'", "", DataViewRowState.CurrentRows)
             Dim btnOK As New Button With {.Name = "btnOK", .Text = WADR3Text.cOK, .DialogResult = DialogResult.OK, .Location = New Point(344, 8)}
             Dim btnCancel As New Button With {.Name = "btnCancel", .Text = WADR3Text.cCANCEL, .DialogResult = DialogResult.Cancel, .Location = New Point(430, 8)}
+            Dim btnNew As New Button With {.Name = "btnNew", .Text = WADR3Text.WADText("900", "New"), .Location = New Point(8, 8)}
             AddHandler btnOK.Click, AddressOf btnOK_Click
+            AddHandler btnNew.Click, AddressOf btnNew_Click
             Dim tBottom As New Panel With {.Dock = DockStyle.Bottom, .Height = 40}
-            tBottom.Controls.AddRange(New Control() {btnOK, btnCancel})
+            tBottom.Controls.AddRange(New Control() {btnNew, btnOK, btnCancel})
             Controls.Add(tBottom)
             CancelButton = btnCancel
+        End Sub
+
+        ''' <summary>A new text in the logon language, its key and text to be typed.</summary>
+        Private Sub btnNew_Click(ByVal sender As Object, ByVal e As EventArgs)
+            mTexts.Rows.Add("", WADStatics.CurrentISOLang, "")
+            grdTexts.CurrentCell = grdTexts.Rows(grdTexts.Rows.Count - 1).Cells(0)
+            grdTexts.BeginEdit(True)
         End Sub
 
         ''' <summary>Stores the pool, every language, as the server's TEXTPOOL object.</summary>
@@ -112,7 +119,7 @@ Namespace Global.com.sap.bi.et.common.BExTextsServices
             grdTexts.EndEdit()
             Dim tPool As New XmlDocument
             tPool.AppendChild(tPool.CreateElement("texts"))
-            For Each tRow As DataRow In mTexts.Select("KEY IS NOT NULL")
+            For Each tRow As DataRow In mTexts.Select("KEY <> ''")
                 Dim tText As XmlElement = CType(tPool.DocumentElement.AppendChild(tPool.CreateElement("text")), XmlElement)
                 tText.SetAttribute("key", CStr(tRow("KEY")))
                 tText.SetAttribute("langu", CStr(tRow("LANGU")))
