@@ -28,7 +28,8 @@ Public Class WADctlF4ServerHelpUnavailable
     End Sub
 
     Friend Sub SetResult(ByVal iNode As WADcParameterInstance, ByVal iResDTV As WADKeyValueSet)
-
+        ' The server's messages say why it has no values.
+        Me.lMessages.SetMessages(iResDTV)
     End Sub
 
 #End Region

@@ -314,6 +314,7 @@ Public Class WADdlgValueHelpSelect
 
                 Me.ctlResUnavail.Visible = True
                 Me.ctlResUnavail.Dock = DockStyle.Fill
+                Me.ctlResUnavail.SetResult(Me.Node, lKeyTextSet)
 
                 ' value handling
                 ' current value default - select as output default
