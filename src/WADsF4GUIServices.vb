@@ -614,6 +614,24 @@ Public Class WADsF4GUIServices
         End If
     End Function
     ''' <summary>
+    ''' Lists the data providers of the current template; returns the name chosen, iOldValue on cancel.
+    ''' </summary>
+    Public Shared Function F4ServiceDataProvider(ByVal iOldValue As String, ByVal iDlg As System.Windows.Forms.Form) As String
+        Dim lDataProviders As New WADServices.WADKeyValueSet("DATA_PROVIDER")
+        For Each lDP As XmlElement In pageobjects.WebTemplateFactory.CurTemplate.CurrentBIXML.SelectNodes("//bi:data_provider", wadconst.BINamespaceManager.xmlnsmgr)
+            lDataProviders.AddKeyText(lDP.GetAttribute("name"), lDP.GetAttribute("type"))
+        Next
+        Dim dlgValueHelpSelect As New WADdlgValueHelpSelect
+        dlgValueHelpSelect.PredefinedResultSet = lDataProviders
+        dlgValueHelpSelect.UsePredefinedResultSet = True
+        If IsNothing(iDlg) Then iDlg = BExWindowController.MainForm
+        If WADDialogStarter.ShowDialog(dlgValueHelpSelect, iDlg) = Windows.Forms.DialogResult.OK Then
+            Return dlgValueHelpSelect.OutputValue
+        Else
+            Return iOldValue
+        End If
+    End Function
+    ''' <summary>
     ''' iOld(0) is the context document and iOld(1) the reference node. If the dialog returns False,
     ''' no Return is reached and the result is Nothing.
     ''' </summary>
@@ -832,7 +850,7 @@ Public Class WADsF4GUIServices
         If iDlg Is Nothing Then
             iDlg = BExWindowController.MainForm
         End If
-        Dim paraminstance As WADServices.WADcParameterInstance = iOld(2)
+        Dim paraminstance As WADServices.WADcParameterInstance = TryCast(iOld(2), WADServices.WADcParameterInstance)
 
         If strSource = "F4:PARAMINSTANCE" Then
             Dim strSelResult As String
@@ -1142,7 +1160,7 @@ general:
 
 
             Dim f4type As String = md.F4TYPE
-            Dim f4Override As String = WADServices.WADF4HelpProvider.GetF4TypeOverwriteIfProvided(paraminstance)
+            Dim f4Override As String = WADServices.WADF4HelpProvider.GetF4TypeOverwriteIfProvided(paramNode)
             If Not f4Override Is Nothing Then
                 f4type = f4Override
             End If
@@ -1326,6 +1344,7 @@ general2:
         rc = WADBackend.WADOSDialogues.OpenSimpleObject(BExObjectType.PLANFUNC, strTmp, strText, BExWindowController.MainForm)
         If rc Then
             iNode.setValue(strTmp, strText)
+            WADPlanningFunctionValueHelps.Initialize(iNode)
             Return New Object() {iNode, iNode.Node.OuterXml}
         Else
             Return Nothing

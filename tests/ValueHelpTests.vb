@@ -70,7 +70,7 @@ Public Class ValueHelpTests
                                      f.ctlValueHelp.SelectedIndex = 0
                                      f.ctlValueHelp.btnOK.PerformClick()
                                  End Sub, tRows))
-        Assert.Equal(New String() {"0CALMONTH=Calendar Month", "0REGION=Region"}, tRows)
+        Assert.Equal(New String() {"0CALMONTH=Calendar Month", "ZSTORE=Store", "0REGION=Region"}, tRows)
         Assert.True(tPreselected)
         Assert.Equal("0CALMONTH", tParam.Node.GetAttribute("value"))
         Assert.Equal("Calendar Month", tParam.Node.GetAttribute("text"))

@@ -1,4 +1,5 @@
 Imports System.Xml
+Imports com.sap.bi.et.common.F4Service
 Imports com.sap.bi.et.wad.wadconst
 Imports com.sap.bi.et.wad.WADServices
 
@@ -35,6 +36,7 @@ Namespace Global.com.sap.bi.et.wad.prop3
             mGrid.Columns.Add("colName", "Parameter")
             mGrid.Columns.Add("colValue", "Value")
             mGrid.Columns.Add("colDefault", "Default")
+            mGrid.Columns.Add(New DataGridViewButtonColumn With {.Name = "colF4", .HeaderText = "", .Width = 28, .AutoSizeMode = DataGridViewAutoSizeColumnMode.None})
             mGrid.Columns(0).ReadOnly = True
             mGrid.Columns(2).ReadOnly = True
             Controls.Add(mGrid)
@@ -96,6 +98,7 @@ Namespace Global.com.sap.bi.et.wad.prop3
             tRow.Cells.Add(New DataGridViewTextBoxCell With {.Value = New String(" "c, 4 * iIndent) & iParam.ParamName})
             tRow.Cells.Add(New DataGridViewTextBoxCell With {.Value = iParam.Value, .ReadOnly = Choices(iParam) IsNot Nothing})
             tRow.Cells.Add(New DataGridViewTextBoxCell With {.Value = iParam.DefaultValue})
+            tRow.Cells.Add(If(HasF4(iParam), CType(New DataGridViewButtonCell With {.Value = "..."}, DataGridViewCell), New DataGridViewTextBoxCell With {.ReadOnly = True}))
             tRow.Cells(1).ToolTipText = iParam.Text
             If iParam.hasValue Then tRow.Cells(1).Style.Font = New Font(mGrid.Font, FontStyle.Bold)
             Select Case CStr(iParam.PARAMTYPE)
@@ -131,6 +134,18 @@ Namespace Global.com.sap.bi.et.wad.prop3
             End Select
             Return tChoices
         End Function
+
+        ''' <summary>True for a parameter with a value help of its own: an F4 type, an open dialog, a text, URL or command editor.</summary>
+        Private Shared Function HasF4(ByVal iParam As WADcParameterInstance) As Boolean
+            Return iParam.MDParam.F4TYPE <> "" OrElse iParam.MDParam.IsOpenDialog OrElse Array.IndexOf(New String() {"TEXT", "URL", "URN", "COMMAND"}, CStr(iParam.PARAMTYPE)) >= 0
+        End Function
+
+        ' The F4 button runs the parameter's value help (the application's F4 service for parameters); the rows show what it wrote.
+        Private Sub mGrid_CellContentClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles mGrid.CellContentClick
+            If e.RowIndex < 0 OrElse e.ColumnIndex <> 3 OrElse Not TypeOf mGrid.Rows(e.RowIndex).Cells(3) Is DataGridViewButtonCell Then Return
+            Dim tService As F4DialogReturnValuesService = CType(F4DefaultServiceProvider.DefInstance.ObtainF4Service("F4:PARAM"), F4DialogReturnValuesService)
+            If tService.RunF4(New Object() {"F4:PARAMINSTANCE", Nothing, mGrid.Rows(e.RowIndex).Tag}, FindForm()) IsNot Nothing Then BeginInvoke(New MethodInvoker(AddressOf Fill))
+        End Sub
 
         ' A value to pick from a list is picked in a drop-down list laid over the cell.
         Private Sub mGrid_CellClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles mGrid.CellClick
