@@ -83,7 +83,9 @@ Public Class WADctlValueHelpDisplay
             Me.ctlMessages.SetMessages(CType(iList, WADServices.WADKeyValueSet))
         End If
         mList = iList
-        ' Old rows are cleared so each call replaces the list rather than appending to it.
+        ' Old rows are cleared so each call replaces the list rather than appending to it. The grid
+        ' is unbound meanwhile: rows added to its empty list leave its current cell stuck (Mono).
+        dtgValues.DataSource = Nothing
         KeyValue1.DTSKeyValue.Clear()
         Dim idx As Integer
         For Each loItem As BExControls.BExBCTwoColumnDD.IBExCBItemKeyText In iList
@@ -92,6 +94,7 @@ Public Class WADctlValueHelpDisplay
             KeyValue1.DTSKeyValue.AddDTSKeyValueRow(idx, loItem.getKey, loItem.getText)
             idx = idx + 1
         Next
+        dtgValues.DataSource = dtvValues
         dtvValues.RowFilter = ""
         FillAttributes()
     End Sub

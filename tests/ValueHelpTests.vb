@@ -63,15 +63,15 @@ Public Class ValueHelpTests
     <Fact>
     Public Sub TheServersValuesAreListedTheCurrentOnePreselectedAndTheChosenOneWritten()
         Dim tParam As WADcParameterInstance = Instance(NewTemplate(), DropDownCharacteristic)
-        Dim tPreselected As Boolean
+        Dim tPreselected As Integer = -1
         Dim tRows As String() = Nothing
         Assert.True(Pick(tParam, Sub(f)
-                                     tPreselected = f.rdbtnValuehelp.Checked
+                                     If f.rdbtnValuehelp.Checked Then tPreselected = f.ctlValueHelp.SelectedIndex
                                      f.ctlValueHelp.SelectedIndex = 0
                                      f.ctlValueHelp.btnOK.PerformClick()
                                  End Sub, tRows))
         Assert.Equal(New String() {"0CALMONTH=Calendar Month", "ZSTORE=Store", "0REGION=Region"}, tRows)
-        Assert.True(tPreselected)
+        Assert.Equal(2, tPreselected)
         Assert.Equal("0CALMONTH", tParam.Node.GetAttribute("value"))
         Assert.Equal("Calendar Month", tParam.Node.GetAttribute("text"))
     End Sub
