@@ -56,7 +56,7 @@ Module Program
             Case "itemproperty"
                 Console.WriteLine(F4("F4:BITM:PROP:VALUE", EscapingServices.HTMLEncode(FindNamed(tDoc, "item", args(2)).OuterXml)))
             Case "planningfunction"
-                F4Param(CType(tDoc.SelectSingleNode("//bi:command[@type='EXECUTE_PLANNING_FUNCTION']/bi:param[@name='PLANNING_FUNCTION']", BINamespaceManager.xmlnsmgr), XmlElement))
+                F4Param(CType(tDoc.SelectSingleNode("//bi:command[@type='EXECUTE_PLANNING_FUNCTION']/bi:param[@name='PLANNING_FUNCTION']", BINamespaceManager.xmlnsmgr), XmlElement)) : PrintMessages()
             Case "customitem"
                 Console.WriteLine(WADsF4GUIServices.isCustomDialogItem(FindNamed(tDoc, "item", args(2))) AndAlso WADsF4GUIServices.CallCustomItemDialog(FindNamed(tDoc, "item", args(2)), BExWindowController.MainForm))
             Case "rtfvaluehelp"
@@ -81,7 +81,7 @@ Module Program
     Private Function F4(ByVal iKey As String, ByVal iValue As String) As String
         Dim tService As Object = F4DefaultServiceProvider.DefInstance.ObtainF4Service(iKey)
         If tService Is Nothing Then tService = F4DefaultServiceProvider.DefInstance.ObtainF4Service(CType(New XmlDocument().ReadNode(XmlReader.Create(New IO.StringReader("<column F4SERVICE=""" & iKey & """/>"))), XmlElement))
-        If TypeOf tService Is F4DialogReturnValuesService Then Return String.Join(",", tService.RunF4(iValue.Split(","c), BExWindowController.MainForm))
+        If TypeOf tService Is F4DialogReturnValuesService Then Return String.Join(",", CType(tService.RunF4(iValue.Split(","c), BExWindowController.MainForm), Object()))
         Return tService.RunF4(iValue, BExWindowController.MainForm)
     End Function
 
@@ -89,6 +89,13 @@ Module Program
     Private Sub F4Param(ByVal iParam As XmlElement)
         Dim tInstance As WADcParameterInstance = WADcParameterSet.getParameterSet(WADsBIXDoc.GetBIContextElement(iParam, False), Nothing, WebTemplateFactory.CurTemplate).getParameterInstanceOfChildNode(iParam)
         CType(F4DefaultServiceProvider.DefInstance.ObtainF4Service("F4:PARAM"), F4DialogReturnValuesService).RunF4(New Object() {"F4:PARAMINSTANCE", Nothing, tInstance}, BExWindowController.MainForm)
+    End Sub
+
+    ''' <summary>The current messages of the server, one a line.</summary>
+    Private Sub PrintMessages()
+        For Each tMessage As BExSB.BExSBMsg In WADsMessages.CurrentMessagesAsIList
+            Console.WriteLine(tMessage.State.ToString & ": " & tMessage.MsgDisplayText)
+        Next
     End Sub
 
     Private Sub Print(ByVal iNode As XmlNode)

@@ -14,15 +14,18 @@ Public Class PlanningFunctionTests
     End Function
 
     <Fact>
-    Public Sub TheFunctionsParametersAreWrittenUnderTheCommandAndItsMessageIsCurrent()
+    Public Sub ThePickedFunctionsParametersAreWrittenUnderTheCommandAndItsMessageShown()
         Dim tTemplate As WebTemplate = NewTemplate(Template.Replace("<bi:param name=""PLANNING_FUNCTION"" value="""" />",
-            "<bi:param name=""PLANNING_FUNCTION"" value=""PF_COPY_ACTUAL"" /><bi:param name=""PARAMETER_LIST"" type=""LIST""><bi:param name=""PARAMETER"" type=""COMPOSITE""><bi:param name=""NAME"" value=""TARGET_VERSION"" /><bi:param name=""VALUE"" value=""FORECAST"" /></bi:param></bi:param>"))
-        WADPlanningFunctionValueHelps.Initialize(Instance(tTemplate, FunctionParam))
+            "<bi:param name=""PLANNING_FUNCTION"" value="""" /><bi:param name=""PARAMETER_LIST"" type=""LIST""><bi:param name=""PARAMETER"" type=""COMPOSITE""><bi:param name=""NAME"" value=""TARGET_VERSION"" /><bi:param name=""VALUE"" value=""FORECAST"" /></bi:param></bi:param>"))
+        WADctlMessageDisplay.CurrentMessageDisplay = New WADctlMessageDisplay
+        AnswerOpen("PF_COPY_ACTUAL")
+        F4Param(Instance(tTemplate, FunctionParam))
         Dim tCommand As XmlElement = tTemplate.XML.SelectSingleNode("//bi:command[@type='EXECUTE_PLANNING_FUNCTION']", BINamespaceManager.xmlnsmgr)
-        Assert.Equal("<bi:param name=""PLANNING_FUNCTION"" value=""PF_COPY_ACTUAL"" /><bi:param name=""PARAMETER_LIST"" type=""LIST"">" &
+        Assert.Equal("<bi:param name=""PLANNING_FUNCTION"" value=""PF_COPY_ACTUAL"" text=""Copy Actual to Plan"" /><bi:param name=""PARAMETER_LIST"" type=""LIST"">" &
                      "<bi:param name=""PARAMETER"" type=""COMPOSITE""><bi:param name=""NAME"" value=""SOURCE_VERSION"" /><bi:param name=""VALUE"" value=""ACTUAL"" /></bi:param>" &
                      "<bi:param name=""PARAMETER"" type=""COMPOSITE""><bi:param name=""NAME"" value=""TARGET_VERSION"" /><bi:param name=""VALUE"" value=""FORECAST"" /></bi:param></bi:param>",
                      tCommand.InnerXml.Replace(" xmlns:bi=""http://xml.sap.com/2005/01/bi/wad/bisp""", ""))
+        Assert.Equal("Planning function PF_COPY_ACTUAL (Copy Actual to Plan): 2 parameters", WADctlMessageDisplay.CurrentMessageDisplay.lsvMsg.Items(0).SubItems(1).Text)
         Assert.Equal(New String() {"Success Planning function PF_COPY_ACTUAL (Copy Actual to Plan): 2 parameters"}, Messages())
     End Sub
 

@@ -30,6 +30,7 @@ Namespace Global.com.sap.bi.et.wad.pageobjects
                 If tData IsNot Nothing Then
                     tParam.SetAttribute("value", tData.Data)
                     tParam.RemoveChild(tData)
+                    tParam.IsEmpty = Not tParam.HasChildNodes
                 End If
             Next
         End Sub
