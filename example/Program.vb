@@ -1,7 +1,10 @@
+Imports System.IO
 Imports System.Windows.Forms
 Imports System.Xml
 Imports com.sap.bi.et.common
+Imports com.sap.bi.et.common.bicommon
 Imports com.sap.bi.et.common.F4Service
+Imports com.sap.bi.et.selector.api
 Imports com.sap.bi.et.wad.pageobjects
 Imports com.sap.bi.et.wad.RTFIntellisense
 Imports com.sap.bi.et.wad.WADBackend
@@ -10,10 +13,14 @@ Imports com.sap.bi.et.wad.WADServices
 Imports com.sap.bi.et.wad.wiz
 
 ''' <summary>
-''' The host's part: a main window, the template named on the command line, one job run on it,
-''' and the resulting template printed to standard output.
+''' The host's part: a main window, the backend stand-in pointed at a repository (WAD_REPOSITORY, by
+''' default the one beside the example), the template named on the command line, one job run on it,
+''' and the resulting template (or value) printed to standard output. The jobs: see README.md.
 '''   example functionname TEMPLATE PARAMNAME   the "Choose Function" dialog on that bi:param
 '''   example maintainitem TEMPLATE ITEMNAME     the parameters of that bi:item in the property grid
+'''   example selector TEMPLATE ITEMNAME PARAMNAME  the member selector for that parameter of the item
+'''   example newtemplate                         the "New Web Template" dialog; prints the template chosen
+'''   example wizard PATTERNTEMPLATE              the pattern wizard on that template; prints it expanded
 '''   example f4 TEMPLATE KEY [VALUE]            the F4 service of that key run on the value; prints its result
 '''   example pick TEMPLATE TYPE [VALUE]         the open dialog of F4:TYPE (BTMP BITM PLSE PLSQ OD:QV ...); prints the choice
 '''   example f4param TEMPLATE CONTEXT PARAMNAME the property grid's F4 on that parameter of the item, data provider or command
@@ -26,18 +33,22 @@ Imports com.sap.bi.et.wad.wiz
 Module Program
 
     Sub Main(ByVal args As String())
-        If args.Length < 2 Then
-            Console.Error.WriteLine("usage: example JOB TEMPLATE [ARGS...]")
+        If args.Length < 1 Then
+            Console.Error.WriteLine("usage: example JOB [TEMPLATE] [ARGS...]")
             Environment.Exit(2)
         End If
         Application.EnableVisualStyles()
-        BExWindowController.MainForm = New Form With {.Text = "Web Template Designer"}
+        Handlers.RegisterUnhandledExceptionsHandlers()
         If Environment.GetEnvironmentVariable("WAD_REPOSITORY") Is Nothing Then Environment.SetEnvironmentVariable("WAD_REPOSITORY", IO.Path.Combine(BExFileServices.GetEntryAssemblyDirectory, "repository"))
         WADOSDialogues.InitRfcConnection(False)
+        BExWindowController.MainForm = New Form With {.Text = "Web Template Designer"}
+        WADWizTemplateShared.Init()
         WADsF4ServiceProviderFactory.Init()
         WADsRTFF4Services.starter = True
         Dim tDoc As XmlDocument = WebTemplateFactory.DefInstance.CreateNewTemplate(False, "", "").XML
-        tDoc.Load(args(1))
+        Dim tFile As String = If(args.Length > 1, Path.GetFullPath(args(1)), Nothing)
+        If File.Exists(tFile) Then tDoc.Load(tFile)
+        Dim tResult As Object = tDoc, tMsg As String = "", tName As String = "", tSecond As String = ""
 
         Select Case args(0).ToLowerInvariant
             Case "functionname"
@@ -45,28 +56,33 @@ Module Program
                 WADdlgFunctionName.Run(tDoc, tParam, CType(tParam.ParentNode, XmlElement), BExWindowController.MainForm)
             Case "maintainitem"
                 WADdlgMaintainMItem.MaintainItem(FindNamed(tDoc, "item", args(2)), BExWindowController.MainForm)
-            Case "f4"
-                Console.WriteLine(F4(args(2), If(args.Length > 3, args(3), "")))
-            Case "pick"
-                Console.WriteLine(F4("F4:" & args(2), If(args.Length > 3, args(3), "")))
-            Case "f4param"
-                F4Param(CType(tDoc.SelectSingleNode("//bi:*[not(self::bi:param)][@name='" & args(2) & "' or @type='" & args(2) & "']//bi:param[@name='" & args(3) & "']", BINamespaceManager.xmlnsmgr), XmlElement))
-            Case "characteristic"
-                Console.WriteLine(F4("F4:DP:CHAR", args(2)))
-            Case "itemproperty"
-                Console.WriteLine(F4("F4:BITM:PROP:VALUE", EscapingServices.HTMLEncode(FindNamed(tDoc, "item", args(2)).OuterXml)))
-            Case "planningfunction"
-                F4Param(CType(tDoc.SelectSingleNode("//bi:command[@type='EXECUTE_PLANNING_FUNCTION']/bi:param[@name='PLANNING_FUNCTION']", BINamespaceManager.xmlnsmgr), XmlElement)) : PrintMessages()
-            Case "customitem"
-                Console.WriteLine(WADsF4GUIServices.isCustomDialogItem(FindNamed(tDoc, "item", args(2))) AndAlso WADsF4GUIServices.CallCustomItemDialog(FindNamed(tDoc, "item", args(2)), BExWindowController.MainForm))
-            Case "rtfvaluehelp"
-                With WADRTFISEditor.RequestExtendedValueHelp(Nothing, args(2)) : Console.WriteLine(.Result.ToString & " " & String.Join(",", If(.ResultValues, New String() {}))) : End With
+            Case "selector"
+                SelectMember(FindNamed(tDoc, "item", args(2)), args(3))
+            Case "loadtemplate" : tResult = If(CObj(WADWizTemplateShared.LoadTemplate(tFile, tMsg)), tMsg)
+            Case "generatetemplate" : tResult = WADWizTemplateShared.GenerateTemplate(WADWizTemplateShared.LoadTemplate(tFile, tMsg), Path.GetFullPath(args(2)), tMsg) & " " & tMsg
+            Case "templatetype" : tResult = If(WADWizTemplateShared.FindTemplateType(tFile)?.CWTypeName, "unknown type")
+            Case "opentemplate" : tResult = If(CObj(WADWizTemplateShared.OpenTemplate(tMsg)), tMsg)
+            Case "uploadtemplate" : WADWizTemplateShared.UploadTemplate(WADWizTemplateShared.LoadTemplate(tFile, tMsg), tMsg, tName, BExWindowController.MainForm) : tResult = tMsg & " " & tName
+            Case "openquery" : tResult = If(WADWizTemplateShared.OpenQuery(tName, tSecond), tName & " " & tSecond, "cancelled")
+            Case "openview" : tResult = If(WADWizTemplateShared.OpenView(tName), tName, "cancelled")
+            Case "commandwizard" : Console.Error.WriteLine(WADdlgBICommandWizard.Run(Nothing, ItemParam(tDoc, args), True, True, BExWindowController.MainForm, Nothing).ToString)
+            Case "commandsequence" : Console.Error.WriteLine(WADdlgCommandSequence.Run(ItemParam(tDoc, args), BExWindowController.MainForm, Nothing).ToString)
+            Case "newtemplate" : tResult = WADdlgNewTemplate.Run(BExWindowController.MainForm)
+            Case "wizard" : tResult = RunWizard(WebTemplateFactory.FindTemplateByOwnerDocument(tDoc))
+            Case "f4" : tResult = F4(args(2), If(args.Length > 3, args(3), ""))
+            Case "pick" : tResult = F4("F4:" & args(2), If(args.Length > 3, args(3), ""))
+            Case "f4param" : F4Param(CType(tDoc.SelectSingleNode("//bi:*[not(self::bi:param)][@name='" & args(2) & "' or @type='" & args(2) & "']//bi:param[@name='" & args(3) & "']", BINamespaceManager.xmlnsmgr), XmlElement))
+            Case "characteristic" : tResult = F4("F4:DP:CHAR", args(2))
+            Case "itemproperty" : tResult = F4("F4:BITM:PROP:VALUE", EscapingServices.HTMLEncode(FindNamed(tDoc, "item", args(2)).OuterXml))
+            Case "planningfunction" : F4Param(CType(tDoc.SelectSingleNode("//bi:command[@type='EXECUTE_PLANNING_FUNCTION']/bi:param[@name='PLANNING_FUNCTION']", BINamespaceManager.xmlnsmgr), XmlElement)) : PrintMessages()
+            Case "customitem" : If WADsF4GUIServices.isCustomDialogItem(FindNamed(tDoc, "item", args(2))) Then WADsF4GUIServices.CallCustomItemDialog(FindNamed(tDoc, "item", args(2)), BExWindowController.MainForm)
+            Case "rtfvaluehelp" : With WADRTFISEditor.RequestExtendedValueHelp(Nothing, args(2)) : tResult = .Result.ToString & " " & String.Join(",", If(.ResultValues, New String() {})) : End With
             Case Else
                 Console.Error.WriteLine("unknown job: " & args(0))
                 Environment.Exit(2)
         End Select
 
-        Print(tDoc)
+        Print(tResult)
     End Sub
 
     Private Function FindParam(ByVal iDoc As XmlDocument, ByVal iName As String) As XmlElement
@@ -98,11 +114,52 @@ Module Program
         Next
     End Sub
 
-    Private Sub Print(ByVal iNode As XmlNode)
-        Dim tSettings As New XmlWriterSettings With {.Indent = True, .OmitXmlDeclaration = True}
-        Using tWriter As XmlWriter = XmlWriter.Create(Console.Out, tSettings)
-            iNode.WriteTo(tWriter)
-        End Using
+    ''' <summary>The bi:param named args(3) of the bi:item named args(2).</summary>
+    Private Function ItemParam(ByVal iDoc As XmlDocument, ByVal args As String()) As XmlElement
+        Return CType(FindNamed(iDoc, "item", args(2)).SelectSingleNode("bi:param[@name='" & args(3) & "']", BINamespaceManager.xmlnsmgr), XmlElement)
+    End Function
+
+    ''' <summary>What the property grid's F4 does for a parameter that triggers the member selector: the member picked becomes its value.</summary>
+    Private Sub SelectMember(ByVal iItem As XmlElement, ByVal iParamName As String)
+        Dim tParam As WADcParameterInstance = WADcParameterSet.getParameterSet(iItem, Nothing, WebTemplateFactory.CurTemplate).getParameterInstanceOfChildNode(iItem.SelectSingleNode(".//bi:param[@name='" & iParamName & "']", BINamespaceManager.xmlnsmgr))
+        If Not WADSelectorIntegration.IsSelectorTriggerParameter(iItem.GetAttribute("type"), tParam, False) OrElse Not WADSelectorIntegration.IsSelectorContextProvided(tParam) Then Return
+        Dim tQuery As String = Nothing, tStructure As Boolean = False
+        Dim tContext As SelContext = WADSelectorHost.MapParameterTreeToSelectorContext(tParam, tQuery)
+        If tContext Is Nothing Then Return
+        Dim tResult As ISelFullSelectedValues = WADSelectorHost.CallSelectorForContext(tContext, tStructure, tQuery)
+        If tStructure Then Console.Error.WriteLine("a structure: no member selector, it asks for the dynamic call")
+        If tResult Is Nothing Then Return
+        Dim tValue As String = WADSelectorHost.MapSelectorResultToParameterValue(tResult, tParam)
+        tParam.setValue(tValue, tValue)
+    End Sub
+
+    ''' <summary>The wizard in the main window on the template; its document expanded on Finish, nothing on Cancel.</summary>
+    Private Function RunWizard(ByVal iTemplate As WebTemplate) As XmlDocument
+        Dim tForm As Form = BExWindowController.MainForm
+        Dim tWizard As New WADctlEditViewTemplateWizard With {.Dock = DockStyle.Fill}
+        tForm.ClientSize = New Drawing.Size(700, 640)
+        tForm.Controls.Add(tWizard)
+        AddHandler tForm.Shown, Sub() tWizard.InitControl(iTemplate)
+        AddHandler tWizard.Wizard_Finished, Sub() tForm.DialogResult = DialogResult.OK
+        AddHandler tWizard.Wizard_Aborted, Sub() tForm.DialogResult = DialogResult.Cancel
+        Dim tOut As IO.TextWriter = Console.Out
+        Console.SetOut(Console.Error) ' what the runtime writes meanwhile does not belong to the printed template
+        Dim tResult As DialogResult = tForm.ShowDialog()
+        Console.SetOut(tOut)
+        Return If(tResult = DialogResult.OK, iTemplate.XML, New XmlDocument)
+    End Function
+
+    ''' <summary>A template or document as indented XML, anything else as its text.</summary>
+    Private Sub Print(ByVal iResult As Object)
+        If TypeOf iResult Is WebTemplate Then iResult = CType(iResult, WebTemplate).XML
+        If TypeOf iResult Is XmlNode Then
+            Dim tSettings As New XmlWriterSettings With {.Indent = True, .OmitXmlDeclaration = True}
+            Using tWriter As XmlWriter = XmlWriter.Create(Console.Out, tSettings)
+                CType(iResult, XmlNode).WriteTo(tWriter)
+            End Using
+        Else
+            Console.Write(iResult)
+        End If
         Console.WriteLine()
     End Sub
 
