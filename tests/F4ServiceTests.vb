@@ -32,19 +32,19 @@ Friend Module F4Fixture
             End Sub)
     End Sub
 
-    Public Function Registry() As F4Service.IF_F4StandardInterfaces.IF_F4ServiceProviderFactory
+    Public Function F4Registry() As F4Service.IF_F4StandardInterfaces.IF_F4ServiceProviderFactory
         WADsF4ServiceProviderFactory.Init()
         Return F4DefaultServiceProvider.DefInstance
     End Function
 
     ''' <summary>The registry's service of a column whose F4SERVICE is the key.</summary>
     Public Function ColumnService(ByVal iKey As String) As Object
-        Return Registry.ObtainF4Service(LoadDoc("<column F4SERVICE=""" & iKey & """ />").DocumentElement)
+        Return F4Registry.ObtainF4Service(LoadDoc("<column F4SERVICE=""" & iKey & """ />").DocumentElement)
     End Function
 
     ''' <summary>The property grid's F4 on the parameter instance.</summary>
     Public Function F4Param(ByVal iParam As WADcParameterInstance) As Object()
-        Return CType(Registry.ObtainF4Service("F4:PARAM"), F4DialogReturnValuesService).RunF4(New Object() {"F4:PARAMINSTANCE", Nothing, iParam}, Nothing)
+        Return CType(F4Registry.ObtainF4Service("F4:PARAM"), F4DialogReturnValuesService).RunF4(New Object() {"F4:PARAMINSTANCE", Nothing, iParam}, Nothing)
     End Function
 
 End Module
@@ -70,7 +70,7 @@ Public Class F4RegistryTests
         NewTemplate()
         Environment.SetEnvironmentVariable("WAD_REPOSITORY", Nothing)
         WADOSDialogues.InitRfcConnection(True)
-        Dim tService As Object = If(iKey.StartsWith("column:"), ColumnService(iKey.Substring(7)), Registry.ObtainF4Service(iKey))
+        Dim tService As Object = If(iKey.StartsWith("column:"), ColumnService(iKey.Substring(7)), F4Registry.ObtainF4Service(iKey))
         Assert.Equal(iExpected, CType(tService, F4DialogReturnValueService).RunF4(iOld, Nothing))
     End Sub
 
@@ -78,11 +78,11 @@ Public Class F4RegistryTests
     Public Sub ParameterRequestsGetTheParameterServiceAndOthersNothingOrTheQueryView()
         Dim tParam As XmlElement = LoadDoc(Template).SelectSingleNode("//bi:param", BINamespaceManager.xmlnsmgr)
         For Each tArgs As Object In New Object() {"F4:PARAM", tParam, New Object() {tParam}, ColumnArgs("F4:PARAM")}
-            Assert.Null(CType(Registry.ObtainF4Service(tArgs), F4DialogReturnValuesService).RunF4(New Object() {"OTHER", Nothing, Nothing}, Nothing))
+            Assert.Null(CType(F4Registry.ObtainF4Service(tArgs), F4DialogReturnValuesService).RunF4(New Object() {"OTHER", Nothing, Nothing}, Nothing))
         Next
-        Assert.Null(Registry.ObtainF4Service("F4:UNKNOWN"))
-        Assert.Null(Registry.ObtainF4Service(LoadDoc("<row F4SERVICE=""F4:DP"" />").DocumentElement))
-        Assert.IsType(Of F4DialogReturnValueService)(Registry.ObtainF4Service(Nothing))
+        Assert.Null(F4Registry.ObtainF4Service("F4:UNKNOWN"))
+        Assert.Null(F4Registry.ObtainF4Service(LoadDoc("<row F4SERVICE=""F4:DP"" />").DocumentElement))
+        Assert.IsType(Of F4DialogReturnValueService)(F4Registry.ObtainF4Service(Nothing))
     End Sub
 
     Private Shared Function ColumnArgs(ByVal iKey As String) As XmlElement
@@ -108,7 +108,7 @@ Public Class F4RegistryTests
     Public Sub TheQueryPickerReturnsQueryAndCube()
         NewTemplate()
         AnswerOpen("OPEN_ORDERS")
-        Assert.Equal(New Object() {"OPEN_ORDERS", "ORDERS_CUBE"}, CType(Registry.ObtainF4Service("F4:OD:QU"), F4DialogReturnValuesService).RunF4(New Object() {"Q", "C"}, Nothing))
+        Assert.Equal(New Object() {"OPEN_ORDERS", "ORDERS_CUBE"}, CType(F4Registry.ObtainF4Service("F4:OD:QU"), F4DialogReturnValuesService).RunF4(New Object() {"Q", "C"}, Nothing))
     End Sub
 
 End Class
@@ -119,7 +119,7 @@ Public Class ParameterF4Tests
     <Fact>
     Public Sub TheGridsF4ButtonListsTheValuesAndTheChoiceLandsInTheParameter()
         Dim tTemplate As WebTemplate = NewTemplate()
-        Registry()
+        F4Registry()
         Dim tItem As XmlElement = tTemplate.XML.SelectSingleNode("//bi:item[@name='DD']", BINamespaceManager.xmlnsmgr)
         Dim tShown As String = Nothing
         WhenShown(Of WADdlgMaintainMItem)(
@@ -173,7 +173,7 @@ Public Class ParameterF4Tests
         Dim tDoc As XmlDocument = NewTemplate(Template.Replace("</bi:bisp>", Items)).XML
         Dim tParam As XmlElement = tDoc.SelectSingleNode("//bi:param[@name='QUERY_VIEW']", BINamespaceManager.xmlnsmgr)
         AnswerOpen("SALES_BY_QUARTER")
-        Dim tResult As Object() = CType(Registry.ObtainF4Service(tParam), F4DialogReturnValuesService).RunF4(New Object() {"F4:PARAM", Nothing, tParam}, Nothing)
+        Dim tResult As Object() = CType(F4Registry.ObtainF4Service(tParam), F4DialogReturnValuesService).RunF4(New Object() {"F4:PARAM", Nothing, tParam}, Nothing)
         Assert.Same(tParam, tResult(0))
         Assert.Equal("SALES_BY_QUARTER", tParam.GetAttribute("value"))
     End Sub
@@ -215,9 +215,9 @@ Public Class ItemEditorTests
     Public Sub TheXMLAttributeIsEditedOrEmptyOnCancel()
         NewTemplate()
         AnswerXML(Function(t) t.Replace("a", "b"))
-        Assert.Equal("<b/>", CType(Registry.ObtainF4Service("F4XMLEDITATTRIBUTE"), F4DialogReturnValueService).RunF4("<a/>", Nothing))
+        Assert.Equal("<b/>", CType(F4Registry.ObtainF4Service("F4XMLEDITATTRIBUTE"), F4DialogReturnValueService).RunF4("<a/>", Nothing))
         AnswerXML(Nothing)
-        Assert.Equal("", CType(Registry.ObtainF4Service("F4XMLEDITATTRIBUTE"), F4DialogReturnValueService).RunF4("<a/>", Nothing))
+        Assert.Equal("", CType(F4Registry.ObtainF4Service("F4XMLEDITATTRIBUTE"), F4DialogReturnValueService).RunF4("<a/>", Nothing))
     End Sub
 
     <Fact>
