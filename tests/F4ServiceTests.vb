@@ -169,6 +169,26 @@ Public Class ParameterF4Tests
     End Sub
 
     <Fact>
+    Public Sub AFunctionNameIsChosenFromTheScriptsAndACommandParameterEditedInTheCommandSequence()
+        Dim tTemplate As WebTemplate = NewTemplate(Template.Replace("</bi:bisp>", "<bi:item type=""SCRIPT_ITEM"" name=""S""><bi:param name=""SCRIPT"" value=""function go() {}&#10;function stop() {}"" /></bi:item><bi:item type=""BUTTON_GROUP_ITEM"" name=""B2""><bi:param name=""ONCLICK_FUNCTION"" value="""" /></bi:item></bi:bisp>"))
+        WhenShown(Of WADdlgFunctionName)(Sub(f)
+                                             Find(Of ComboBox)(f, "ddSelectFunction").SelectedIndex = 1
+                                             Find(Of Button)(f, "btnOK").PerformClick()
+                                         End Sub)
+        Dim tFunction As WADcParameterInstance = Instance(tTemplate, "//bi:param[@name='ONCLICK_FUNCTION']")
+        Assert.Same(tFunction, F4Param(tFunction)(0))
+        Assert.Equal("stop", tFunction.Node.GetAttribute("value"))
+        WhenShown(Of WADdlgCommandSequence)(Sub(f)
+                                                Find(Of ListView)(f, "lsvCommands").Items(0).Selected = True
+                                                Find(Of Button)(f, "btnDelete").PerformClick()
+                                                Find(Of Button)(f, "btnOK").PerformClick()
+                                            End Sub)
+        Dim tAction As WADcParameterInstance = Instance(tTemplate, "//bi:item[@name='B']/bi:param[@name='ACTION']")
+        Assert.Equal(True, F4Param(tAction)(0))
+        Assert.Equal("EXECUTE_PLANNING_FUNCTION", CType(tAction.Node.FirstChild, XmlElement).GetAttribute("type"))
+    End Sub
+
+    <Fact>
     Public Sub TheBareParameterFormReadsAndWritesItsElement()
         Dim tDoc As XmlDocument = NewTemplate(Template.Replace("</bi:bisp>", Items)).XML
         Dim tParam As XmlElement = tDoc.SelectSingleNode("//bi:param[@name='QUERY_VIEW']", BINamespaceManager.xmlnsmgr)
