@@ -103,7 +103,8 @@ Module Program
 
     ''' <summary>What the property grid's F4 button does on the parameter: the registry's parameter service on its instance.</summary>
     Private Sub F4Param(ByVal iParam As XmlElement)
-        Dim tInstance As WADcParameterInstance = WADcParameterSet.getParameterSet(WADsBIXDoc.GetBIContextElement(iParam, False), Nothing, WebTemplateFactory.CurTemplate).getParameterInstanceOfChildNode(iParam)
+        Dim tContext As XmlElement = WADsBIXDoc.GetBIContextElement(iParam, False)
+        Dim tInstance As WADcParameterInstance = WADcParameterSet.getParameterSet(tContext, WADPreviousNodeServices.getBIPreviousElement(tContext), WebTemplateFactory.CurTemplate).getParameterInstanceOfChildNode(iParam)
         CType(F4DefaultServiceProvider.DefInstance.ObtainF4Service("F4:PARAM"), F4DialogReturnValuesService).RunF4(New Object() {"F4:PARAMINSTANCE", Nothing, tInstance}, BExWindowController.MainForm)
     End Sub
 

@@ -189,6 +189,26 @@ Public Class ParameterF4Tests
     End Sub
 
     <Fact>
+    Public Sub AScriptIsEditedInTheScriptDialogAndATextInTheTextDialog()
+        Dim tTemplate As WebTemplate = NewTemplate(Template.Replace("</bi:bisp>", "<bi:item type=""SCRIPT_ITEM"" name=""S""><bi:param name=""SCRIPT"" value=""function a() {}"" /></bi:item><bi:item type=""BUTTON_GROUP_ITEM"" name=""B2""><bi:param name=""CAPTION"" value="""" /></bi:item></bi:bisp>"))
+        WhenShown(Of WADdlgEscaped)(Sub(f)
+                                        Find(Of TextBox)(f, "txtContent").Text = "function b() {}"
+                                        Find(Of Button)(f, "btnOK").PerformClick()
+                                    End Sub)
+        Dim tScript As WADcParameterInstance = Instance(tTemplate, "//bi:param[@name='SCRIPT']")
+        Assert.Same(tScript, F4Param(tScript)(0))
+        Assert.Equal("function b() {}", tScript.Node.GetAttribute("value"))
+        WhenShown(Of WADdlgBIText)(Sub(f)
+                                       Find(Of RadioButton)(f, "rbnDirectText").Checked = True
+                                       Find(Of TextBox)(f, "txtDirect").Text = "Sales"
+                                       Find(Of Button)(f, "btnOK").PerformClick()
+                                   End Sub)
+        Dim tCaption As WADcParameterInstance = Instance(tTemplate, "//bi:param[@name='CAPTION']")
+        Assert.Equal(True, F4Param(tCaption)(0))
+        Assert.Contains("Sales", tCaption.Node.OuterXml)
+    End Sub
+
+    <Fact>
     Public Sub TheBareParameterFormReadsAndWritesItsElement()
         Dim tDoc As XmlDocument = NewTemplate(Template.Replace("</bi:bisp>", Items)).XML
         Dim tParam As XmlElement = tDoc.SelectSingleNode("//bi:param[@name='QUERY_VIEW']", BINamespaceManager.xmlnsmgr)

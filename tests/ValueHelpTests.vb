@@ -34,7 +34,8 @@ Friend Module ValueHelpFixture
     ''' <summary>The parameter instance of the bi:param the XPath finds.</summary>
     Public Function Instance(ByVal iTemplate As WebTemplate, ByVal iXPath As String) As WADcParameterInstance
         Dim tParam As XmlElement = iTemplate.XML.SelectSingleNode(iXPath, BINamespaceManager.xmlnsmgr)
-        Return WADcParameterSet.getParameterSet(WADsBIXDoc.GetBIContextElement(tParam, False), Nothing, iTemplate).getParameterInstanceOfChildNode(tParam)
+        Dim tContext As XmlElement = WADsBIXDoc.GetBIContextElement(tParam, False)
+        Return WADcParameterSet.getParameterSet(tContext, WADPreviousNodeServices.getBIPreviousElement(tContext), iTemplate).getParameterInstanceOfChildNode(tParam)
     End Function
 
 End Module
