@@ -135,9 +135,10 @@ Namespace Global.com.sap.bi.et.wad.prop3
             Return tChoices
         End Function
 
-        ''' <summary>True for a parameter with a value help of its own: an F4 type, an open dialog, a text, URL or command editor.</summary>
+        ''' <summary>True for a parameter with a value help of its own: an F4 type, an open dialog, a text, URL or command editor, the member selector.</summary>
         Private Shared Function HasF4(ByVal iParam As WADcParameterInstance) As Boolean
-            Return iParam.MDParam.F4TYPE <> "" OrElse iParam.MDParam.IsOpenDialog OrElse Array.IndexOf(New String() {"TEXT", "URL", "URN", "COMMAND"}, CStr(iParam.PARAMTYPE)) >= 0
+            Return iParam.MDParam.F4TYPE <> "" OrElse iParam.MDParam.IsOpenDialog OrElse Array.IndexOf(New String() {"TEXT", "URL", "URN", "COMMAND"}, CStr(iParam.PARAMTYPE)) >= 0 OrElse
+                WADSelectorIntegration.IsSelectorTriggerParameter(iParam.ContextNode.GetAttribute("type"), iParam, False)
         End Function
 
         ' The F4 button runs the parameter's value help (the application's F4 service for parameters); the rows show what it wrote.
