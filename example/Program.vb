@@ -3,8 +3,10 @@ Imports System.Windows.Forms
 Imports System.Xml
 Imports com.sap.bi.et.common
 Imports com.sap.bi.et.common.bicommon
+Imports com.sap.bi.et.common.F4Service
 Imports com.sap.bi.et.selector.api
 Imports com.sap.bi.et.wad.pageobjects
+Imports com.sap.bi.et.wad.RTFIntellisense
 Imports com.sap.bi.et.wad.WADBackend
 Imports com.sap.bi.et.wad.wadconst
 Imports com.sap.bi.et.wad.WADServices
@@ -22,6 +24,14 @@ Imports com.sap.bi.et.wad.wiz
 '''   example text TEMPLATE ITEMNAME PARAMNAME     the text dialog on that parameter of the item
 '''   example uri TEMPLATE ITEMNAME PARAMNAME      the URI dialog (URL, MIME file or commands) on it
 '''   example script TEMPLATE ITEMNAME PARAMNAME   the script dialog on it
+'''   example f4 TEMPLATE KEY [VALUE]            the F4 service of that key run on the value; prints its result
+'''   example pick TEMPLATE TYPE [VALUE]         the open dialog of F4:TYPE (BTMP BITM PLSE PLSQ OD:QV ...); prints the choice
+'''   example f4param TEMPLATE CONTEXT PARAMNAME the property grid's F4 on that parameter of the item, data provider or command
+'''   example characteristic TEMPLATE STATE:OBJECT:CHAR  the characteristics of the object; prints the one chosen
+'''   example itemproperty TEMPLATE ITEMNAME     the item, escaped, through F4DialogReturnItemProperty; prints it escaped
+'''   example planningfunction TEMPLATE          picks the function of the execute-planning-function command
+'''   example customitem TEMPLATE ITEMNAME       the hosted editor of a chart or report item
+'''   example rtfvaluehelp TEMPLATE URN           the rich-text editor's extended value help of a biwad:// URN
 ''' </summary>
 Module Program
 
@@ -36,6 +46,8 @@ Module Program
         WADOSDialogues.InitRfcConnection(False)
         BExWindowController.MainForm = New Form With {.Text = "Web Template Designer"}
         WADWizTemplateShared.Init()
+        WADsF4ServiceProviderFactory.Init()
+        WADsRTFF4Services.starter = True
         Dim tDoc As XmlDocument = WebTemplateFactory.DefInstance.CreateNewTemplate(False, "", "").XML
         Dim tFile As String = If(args.Length > 1, Path.GetFullPath(args(1)), Nothing)
         If File.Exists(tFile) Then tDoc.Load(tFile)
@@ -63,6 +75,14 @@ Module Program
             Case "text" : WADdlgBIText.Run(tDoc, Nothing, ItemParam(tDoc, args), BExWindowController.MainForm)
             Case "uri" : WADdlgBIURN.Run(tDoc, Nothing, ItemParam(tDoc, args), BExWindowController.MainForm)
             Case "script" : EditScript(tDoc, ItemParam(tDoc, args))
+            Case "f4" : tResult = F4(args(2), If(args.Length > 3, args(3), ""))
+            Case "pick" : tResult = F4("F4:" & args(2), If(args.Length > 3, args(3), ""))
+            Case "f4param" : F4Param(CType(tDoc.SelectSingleNode("//bi:*[not(self::bi:param)][@name='" & args(2) & "' or @type='" & args(2) & "']//bi:param[@name='" & args(3) & "']", BINamespaceManager.xmlnsmgr), XmlElement))
+            Case "characteristic" : tResult = F4("F4:DP:CHAR", args(2))
+            Case "itemproperty" : tResult = F4("F4:BITM:PROP:VALUE", EscapingServices.HTMLEncode(FindNamed(tDoc, "item", args(2)).OuterXml))
+            Case "planningfunction" : F4Param(CType(tDoc.SelectSingleNode("//bi:command[@type='EXECUTE_PLANNING_FUNCTION']/bi:param[@name='PLANNING_FUNCTION']", BINamespaceManager.xmlnsmgr), XmlElement)) : PrintMessages()
+            Case "customitem" : If WADsF4GUIServices.isCustomDialogItem(FindNamed(tDoc, "item", args(2))) Then WADsF4GUIServices.CallCustomItemDialog(FindNamed(tDoc, "item", args(2)), BExWindowController.MainForm)
+            Case "rtfvaluehelp" : With WADRTFISEditor.RequestExtendedValueHelp(Nothing, args(2)) : tResult = .Result.ToString & " " & String.Join(",", If(.ResultValues, New String() {})) : End With
             Case Else
                 Console.Error.WriteLine("unknown job: " & args(0))
                 Environment.Exit(2)
@@ -78,6 +98,28 @@ Module Program
     Private Function FindNamed(ByVal iDoc As XmlDocument, ByVal iKind As String, ByVal iName As String) As XmlElement
         Return CType(iDoc.SelectSingleNode("//bi:" & iKind & "[@name='" & iName & "']", BINamespaceManager.xmlnsmgr), XmlElement)
     End Function
+
+    ''' <summary>The registry's F4 service of the key (one of its own, else a column's F4SERVICE) run on the value (several values: comma-separated).</summary>
+    Private Function F4(ByVal iKey As String, ByVal iValue As String) As String
+        Dim tService As Object = F4DefaultServiceProvider.DefInstance.ObtainF4Service(iKey)
+        If tService Is Nothing Then tService = F4DefaultServiceProvider.DefInstance.ObtainF4Service(CType(New XmlDocument().ReadNode(XmlReader.Create(New IO.StringReader("<column F4SERVICE=""" & iKey & """/>"))), XmlElement))
+        If TypeOf tService Is F4DialogReturnValuesService Then Return String.Join(",", CType(tService.RunF4(iValue.Split(","c), BExWindowController.MainForm), Object()))
+        Return tService.RunF4(iValue, BExWindowController.MainForm)
+    End Function
+
+    ''' <summary>What the property grid's F4 button does on the parameter: the registry's parameter service on its instance.</summary>
+    Private Sub F4Param(ByVal iParam As XmlElement)
+        Dim tContext As XmlElement = WADsBIXDoc.GetBIContextElement(iParam, False)
+        Dim tInstance As WADcParameterInstance = WADcParameterSet.getParameterSet(tContext, WADPreviousNodeServices.getBIPreviousElement(tContext), WebTemplateFactory.CurTemplate).getParameterInstanceOfChildNode(iParam)
+        CType(F4DefaultServiceProvider.DefInstance.ObtainF4Service("F4:PARAM"), F4DialogReturnValuesService).RunF4(New Object() {"F4:PARAMINSTANCE", Nothing, tInstance}, BExWindowController.MainForm)
+    End Sub
+
+    ''' <summary>The current messages of the server, one a line.</summary>
+    Private Sub PrintMessages()
+        For Each tMessage As BExSB.BExSBMsg In WADsMessages.CurrentMessagesAsIList
+            Console.WriteLine(tMessage.State.ToString & ": " & tMessage.MsgDisplayText)
+        Next
+    End Sub
 
     ''' <summary>The bi:param named args(3) of the bi:item named args(2).</summary>
     Private Function ItemParam(ByVal iDoc As XmlDocument, ByVal args As String()) As XmlElement
