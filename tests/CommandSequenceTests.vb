@@ -20,11 +20,11 @@ Public Class CommandSequenceTests
         WhenShown(Of WADdlgCommandSequence)(
             Sub(f)
                 Select_(f, 2)
-                Find(Of Button)(f, "btnMvDown").PerformClick()
+                Click(f, "btnMvDown")
                 tDetails = Find(Of TextBox)(f, "txtCmdDetails").Text
                 Select_(f, 0)
-                Find(Of Button)(f, "btnDelete").PerformClick()
-                Find(Of Button)(f, "btnOK").PerformClick()
+                Click(f, "btnDelete")
+                Click(f, "btnOK")
             End Sub)
         Assert.Equal(Result.Finished, WADdlgCommandSequence.Run(tParam, Nothing, Nothing))
         Assert.Equal("<bi:FILTER_DATA_PROVIDER xmlns:bi=""http://xml.sap.com/2005/01/bi/wad/bisp"" />", tDetails)
@@ -34,7 +34,7 @@ Public Class CommandSequenceTests
     <Fact>
     Public Sub AParameterLeftWithoutCommandsGetsItsNoValueMarker()
         Dim tParam As XmlElement = Param("<bi:command type=""OPEN_URL"" />")
-        WhenShown(Of WADdlgBICommandWizard)(Sub(f) Find(Of Button)(f, "btnDelete").PerformClick())
+        WhenShown(Of WADdlgBICommandWizard)(Sub(f) Click(f, "btnDelete"))
         Assert.Equal(Result.Deleted, WADdlgCommandSequence.Run(tParam, Nothing, Nothing))
         Assert.False(tParam.HasChildNodes)
         Assert.Equal("%NV%", tParam.GetAttribute("value"))

@@ -25,6 +25,16 @@ Public Class CommandWizardTests
         iWizard.btnNext.PerformClick()
     End Sub
 
+    ''' <summary>Answers the command wizard that opens next: an OPEN_URL command to the URL, finished.</summary>
+    Friend Shared Sub AnswerWithOpenURL(ByVal iURL As String)
+        WhenShown(Of WADdlgBICommandWizard)(
+            Sub(w)
+                PickCommand(w, "OPEN_URL")
+                SetValue(w, "ctlCommandParameter", 0, iURL)
+                w.btnNext.PerformClick()
+            End Sub)
+    End Sub
+
     <Fact>
     Public Sub ACommandChosenTargetedAndParameterisedGoesIntoTheParameter()
         Dim tParam As XmlElement = Param("")
@@ -74,7 +84,7 @@ Public Class CommandWizardTests
         Assert.Same(tCommand, tParam.FirstChild)
         Assert.Equal("<bi:param name=""URL"" value=""u"" xmlns:bi=""http://xml.sap.com/2005/01/bi/wad/bisp"" /><bi:param name=""NEW_WINDOW"" value=""true"" xmlns:bi=""http://xml.sap.com/2005/01/bi/wad/bisp"" />",
                      String.Concat(tCommand.ChildNodes.Cast(Of XmlNode).Select(Function(c) c.OuterXml)))
-        WhenShown(Of WADdlgBICommandWizard)(Sub(f) Find(Of Button)(f, "btnDelete").PerformClick())
+        WhenShown(Of WADdlgBICommandWizard)(Sub(f) Click(f, "btnDelete"))
         Assert.Equal(Result.Deleted, WADdlgBICommandWizard.Run(tNode, tParam, True, True, Nothing, Nothing))
         Assert.False(tParam.HasChildNodes)
     End Sub

@@ -11,24 +11,12 @@ Imports com.sap.bi.et.wad.wiz
 ''' <summary>Answers to the dialogs that the F4 services open.</summary>
 Friend Module F4Fixture
 
-    ''' <summary>Answers the repository's open dialog with the object named (Nothing: Cancel); oListed gets the objects it listed.</summary>
-    Public Sub AnswerOpen(ByVal iName As String, Optional ByVal oListed As List(Of String) = Nothing)
-        WhenShown(Of RepositoryDialog)(
-            Sub(f)
-                For Each tItem As ListViewItem In Find(Of ListView)(f, "lsvObjects").Items
-                    If oListed IsNot Nothing Then oListed.Add(tItem.Text)
-                    tItem.Selected = tItem.Text = iName
-                Next
-                Find(Of Button)(f, If(iName Is Nothing, "btnCancel", "btnOK")).PerformClick()
-            End Sub)
-    End Sub
-
     ''' <summary>Answers the XML editor: the text edited by iEdit, then OK (iEdit Nothing: Cancel).</summary>
     Public Sub AnswerXML(ByVal iEdit As Func(Of String, String))
         WhenShown(Of WADdlgEditXML)(
             Sub(f)
                 If iEdit IsNot Nothing Then f.TheText = iEdit(f.TheText)
-                Find(Of Button)(f, If(iEdit Is Nothing, "btnCancel", "btnOK")).PerformClick()
+                Click(f, If(iEdit Is Nothing, "btnCancel", "btnOK"))
             End Sub)
     End Sub
 
@@ -132,7 +120,7 @@ Public Class ParameterF4Tests
                 GetType(DataGridView).GetMethod("OnCellContentClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(tGrid, New Object() {New DataGridViewCellEventArgs(3, 3)})
                 Application.DoEvents()
                 tShown = CStr(tGrid.Rows(3).Cells(1).Value)
-                Find(Of Button)(f, "btnOK").PerformClick()
+                Click(f, "btnOK")
             End Sub)
         Assert.True(WADdlgMaintainMItem.MaintainItem(tItem, Nothing))
         Assert.Equal("0CALMONTH", tShown)
@@ -173,15 +161,15 @@ Public Class ParameterF4Tests
         Dim tTemplate As WebTemplate = NewTemplate(Template.Replace("</bi:bisp>", "<bi:item type=""SCRIPT_ITEM"" name=""S""><bi:param name=""SCRIPT"" value=""function go() {}&#10;function stop() {}"" /></bi:item><bi:item type=""BUTTON_GROUP_ITEM"" name=""B2""><bi:param name=""ONCLICK_FUNCTION"" value="""" /></bi:item></bi:bisp>"))
         WhenShown(Of WADdlgFunctionName)(Sub(f)
                                              Find(Of ComboBox)(f, "ddSelectFunction").SelectedIndex = 1
-                                             Find(Of Button)(f, "btnOK").PerformClick()
+                                             Click(f, "btnOK")
                                          End Sub)
         Dim tFunction As WADcParameterInstance = Instance(tTemplate, "//bi:param[@name='ONCLICK_FUNCTION']")
         Assert.Same(tFunction, F4Param(tFunction)(0))
         Assert.Equal("stop", tFunction.Node.GetAttribute("value"))
         WhenShown(Of WADdlgCommandSequence)(Sub(f)
                                                 Find(Of ListView)(f, "lsvCommands").Items(0).Selected = True
-                                                Find(Of Button)(f, "btnDelete").PerformClick()
-                                                Find(Of Button)(f, "btnOK").PerformClick()
+                                                Click(f, "btnDelete")
+                                                Click(f, "btnOK")
                                             End Sub)
         Dim tAction As WADcParameterInstance = Instance(tTemplate, "//bi:item[@name='B']/bi:param[@name='ACTION']")
         Assert.Equal(True, F4Param(tAction)(0))
@@ -193,7 +181,7 @@ Public Class ParameterF4Tests
         Dim tTemplate As WebTemplate = NewTemplate(Template.Replace("</bi:bisp>", "<bi:item type=""SCRIPT_ITEM"" name=""S""><bi:param name=""SCRIPT"" value=""function a() {}"" /></bi:item><bi:item type=""BUTTON_GROUP_ITEM"" name=""B2""><bi:param name=""CAPTION"" value="""" /></bi:item></bi:bisp>"))
         WhenShown(Of WADdlgEscaped)(Sub(f)
                                         Find(Of TextBox)(f, "txtContent").Text = "function b() {}"
-                                        Find(Of Button)(f, "btnOK").PerformClick()
+                                        Click(f, "btnOK")
                                     End Sub)
         Dim tScript As WADcParameterInstance = Instance(tTemplate, "//bi:param[@name='SCRIPT']")
         Assert.Same(tScript, F4Param(tScript)(0))
@@ -201,7 +189,7 @@ Public Class ParameterF4Tests
         WhenShown(Of WADdlgBIText)(Sub(f)
                                        Find(Of RadioButton)(f, "rbnDirectText").Checked = True
                                        Find(Of TextBox)(f, "txtDirect").Text = "Sales"
-                                       Find(Of Button)(f, "btnOK").PerformClick()
+                                       Click(f, "btnOK")
                                    End Sub)
         Dim tCaption As WADcParameterInstance = Instance(tTemplate, "//bi:param[@name='CAPTION']")
         Assert.Equal(True, F4Param(tCaption)(0))
@@ -229,7 +217,7 @@ Public Class ItemEditorTests
         WhenShown(Of WADdlgMaintainMItem)(
             Sub(f)
                 Find(Of DataGridView)(f, "grdParameters").Rows(2).Cells(1).Value = "75"
-                Find(Of Button)(f, "btnOK").PerformClick()
+                Click(f, "btnOK")
             End Sub)
         Dim tOld As String = EscapingServices.HTMLEncode("<bi:item type=""ANALYSIS_ITEM"" name=""T""><bi:param name=""ROWS"" value=""50"" /></bi:item>")
         Assert.Equal(EscapingServices.HTMLEncode("<bi:item type=""ANALYSIS_ITEM"" name=""T""><bi:param name=""ROWS"" value=""75"" /></bi:item>"),
@@ -244,7 +232,7 @@ Public Class ItemEditorTests
         WhenShown(Of WADdlgMaintainMItem)(
             Sub(f)
                 tShown = CStr(Find(Of DataGridView)(f, "grdParameters").Rows(0).Cells(1).Value)
-                Find(Of Button)(f, "btnOK").PerformClick()
+                Click(f, "btnOK")
             End Sub)
         Dim tOld As String = EscapingServices.HTMLEncode("<bi:item type=""SCRIPT_ITEM"" name=""S""><bi:param name=""SCRIPT"" value=""" & tScript & """ /></bi:item>")
         Assert.Equal(tOld, CType(ColumnService("F4:BITM:PROP:VALUE"), F4DialogReturnValueService).RunF4(tOld, Nothing))

@@ -29,7 +29,7 @@ Public Class FunctionNameTests
         Dim tParam As XmlElement = Nothing, tChoices As String() = Nothing
         Dim tOk As Boolean = RunDialog(Sub(f)
                                            Find(Of ComboBox)(f, "ddSelectFunction").SelectedIndex = 1
-                                           Find(Of Button)(f, "btnOK").PerformClick()
+                                           Click(f, "btnOK")
                                        End Sub, tParam, tChoices)
         Assert.True(tOk)
         Assert.Equal(New String() {"first", "Second"}, tChoices)
@@ -41,7 +41,7 @@ Public Class FunctionNameTests
         Dim tParam As XmlElement = Nothing, tChoices As String() = Nothing
         Dim tOk As Boolean = RunDialog(Sub(f)
                                            Find(Of ComboBox)(f, "ddSelectFunction").SelectedIndex = 0
-                                           Find(Of Button)(f, "btnCancel").PerformClick()
+                                           Click(f, "btnCancel")
                                        End Sub, tParam, tChoices)
         Assert.False(tOk)
         Assert.Equal("old", tParam.GetAttribute("value"))

@@ -17,7 +17,7 @@ Public Class MaintainItemTests
                     tRows.Add(CStr(tRow.Cells(0).Value) & "=" & CStr(tRow.Cells(1).Value) & "/" & CStr(tRow.Cells(2).Value))
                 Next
                 tGrid.Rows(1).Cells(1).Value = "false"
-                Find(Of Button)(f, "btnOK").PerformClick()
+                Click(f, "btnOK")
             End Sub)
         Assert.True(WADdlgMaintainMItem.MaintainItem(tNode, Nothing))
         Assert.Equal(New String() {"DATA_PROVIDER_REF=/", "VISIBLE=true/true", "ROWS=50/20"}, tRows.ToArray)

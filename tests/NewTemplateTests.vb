@@ -53,7 +53,7 @@ Public Class NewTemplateTests
     ''' <summary>The skip setting gives the stored pattern's template without the dialog; without it the dialog shows and Blank Template gives an empty template.</summary>
     <Fact>
     Public Sub TheSkipSettingBypassesTheDialog()
-        WhenShown(Of WADdlgNewTemplate)(Sub(f) Find(Of Button)(f, "btnBlankTemplate").PerformClick())
+        WhenShown(Of WADdlgNewTemplate)(Sub(f) Click(f, "btnBlankTemplate"))
         PubSettings.AppSettings.NewTemplateSkipNewDialog = True
         PubSettings.AppSettings.NewTemplateTypeName = "PT_SIMPLE_PAGE"
         Try
@@ -71,7 +71,7 @@ Public Class NewTemplateTests
             Sub(f)
                 Find(Of TabControl)(f, "tabObjectsSelection").SelectedIndex = 1
                 Find(Of TreeView)(f, "trvLayouts").SelectedNode = Find(Of TreeView)(f, "trvLayouts").Nodes(2).Nodes(0)
-                Find(Of Button)(f, "btnOK").PerformClick()
+                Click(f, "btnOK")
             End Sub)
         Dim tTemplate As WebTemplate = WADdlgNewTemplate.Run(Nothing)
         Assert.True(tTemplate.IsNew)

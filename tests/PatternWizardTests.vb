@@ -23,10 +23,6 @@ Public Class PatternWizardTests
         End Using
     End Function
 
-    Private Shared Sub Click(ByVal iWizard As Control, ByVal iButton As String)
-        Find(Of Button)(iWizard, iButton).PerformClick()
-    End Sub
-
     Private Shared Function Value(ByVal iTemplate As WebTemplate, ByVal iXPath As String) As String
         Return iTemplate.XML.SelectSingleNode(iXPath, BINamespaceManager.xmlnsmgr).Value
     End Function

@@ -10,7 +10,7 @@ Public Class ScriptDialogTests
         Dim tParam As XmlElement = CType(tDoc.DocumentElement.FirstChild, XmlElement)
         WhenShown(Of WADdlgEscaped)(Sub(f)
                                         iAct(f)
-                                        Find(Of Button)(f, "btnOK").PerformClick()
+                                        Click(f, "btnOK")
                                     End Sub)
         Assert.True(WADdlgEscaped.Run(tDoc, tParam, tDoc.DocumentElement, Nothing, CType(tDoc.DocumentElement.LastChild, XmlElement)))
         Return tParam
@@ -33,15 +33,8 @@ Public Class ScriptDialogTests
         Dim tParam As XmlElement = Edit("function a() {  }", "", Sub(f)
                                                                    Dim tText As TextBox = Find(Of TextBox)(f, "txtContent")
                                                                    tText.SelectionStart = 15
-                                                                   WhenShown(Of WADdlgBICommandWizard)(
-                                                                       Sub(w)
-                                                                           Find(Of WADctlSelectCommand)(w, "ctlSelectCommand").SelectedTypeName = "OPEN_URL"
-                                                                           w.btnNext.Enabled = True
-                                                                           w.btnNext.PerformClick()
-                                                                           Find(Of DataGridView)(Find(Of Control)(w, "ctlCommandParameter"), "grdParameters").Rows(0).Cells(1).Value = "http://example.org/""help"""
-                                                                           w.btnNext.PerformClick()
-                                                                       End Sub)
-                                                                   Find(Of Button)(f, "btnCreateWithWizard").PerformClick()
+                                                                   CommandWizardTests.AnswerWithOpenURL("http://example.org/""help""")
+                                                                   Click(f, "btnCreateWithWizard")
                                                                End Sub)
         Assert.Equal("function a() { executeCommandSequence([" & vbLf & "  {""command"": ""OPEN_URL"", ""URL"": ""http://example.org/\""help\""""}" & vbLf & "]);" & vbLf & " }", tParam.GetAttribute("value"))
         Assert.False(tParam.HasChildNodes)

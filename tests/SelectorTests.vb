@@ -1,4 +1,3 @@
-Imports com.sap.bi.et.Communication
 Imports com.sap.bi.et.selector.api
 Imports com.sap.bi.et.selector.BExSelectorDialog
 Imports com.sap.bi.et.wad.pageobjects
@@ -10,8 +9,7 @@ Imports com.sap.bi.et.wad.wiz
 Public Class SelectorTests
 
     Public Sub New()
-        Environment.SetEnvironmentVariable("WAD_REPOSITORY", IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "repository"))
-        CommunicationFactory.Logon()
+        Connect()
     End Sub
 
     ' A dropdown named iName on iDP's iChar; "" leaves that parameter out.
@@ -54,7 +52,7 @@ Public Class SelectorTests
         Dim tList As ListView = Find(Of ListView)(iDialog, "lsvMembers")
         tList.SelectedItems.Clear()
         If iIndex >= 0 Then tList.Items(iIndex).Selected = True
-        Find(Of Button)(iDialog, iButton).PerformClick()
+        Click(iDialog, iButton)
     End Sub
 
     <Fact>

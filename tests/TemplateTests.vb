@@ -1,46 +1,36 @@
 Imports System.IO
 Imports com.sap.bi.et.common
 Imports com.sap.bi.et.wad.pageobjects
-Imports com.sap.bi.et.wad.WADBackend
 Imports com.sap.bi.et.wad.wadconst
 Imports com.sap.bi.et.wad.wiz
 
 Public Class TemplateTests
+    Implements IDisposable
 
     Private Const Pattern As String = "<bi:bisp xmlns:bi=""http://xml.sap.com/2005/01/bi/wad/bisp""><bi:initialpattern><bi:pattern type=""&1""><bi:param name=""TITLE"" value=""Mine"" /></bi:pattern></bi:initialpattern></bi:bisp>"
 
-    ''' <summary>Points the backend stand-in at the folder (the shipped repository by default), Nothing: not connected.</summary>
-    Private Shared Sub Connect(Optional ByVal iFolder As String = "repository")
-        Environment.SetEnvironmentVariable("WAD_REPOSITORY", If(iFolder Is Nothing, Nothing, BExFileServices.ResolveFilename(iFolder)))
-        WADOSDialogues.InitRfcConnection(True)
+    Private ReadOnly mTempFiles As New List(Of String)
+
+    ''' <summary>After each test: the backend stand-in on the shipped repository again, the test's temporary files and folders gone.</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Connect()
+        For Each tFile As String In mTempFiles
+            If Directory.Exists(tFile) Then Directory.Delete(tFile, True) Else File.Delete(tFile)
+        Next
     End Sub
 
-    Private Shared Function PatternFile(ByVal iType As String) As String
+    ''' <summary>A temporary file holding the pattern template of the type (Nothing: an empty file).</summary>
+    Private Function TempFile(Optional ByVal iType As String = Nothing) As String
         Dim tFile As String = Path.GetTempFileName()
-        File.WriteAllText(tFile, WADR3Text.WADText("", Pattern, iType))
+        mTempFiles.Add(tFile)
+        If iType IsNot Nothing Then File.WriteAllText(tFile, WADR3Text.WADText("", Pattern, iType))
         Return tFile
     End Function
 
-    ''' <summary>Answers the repository dialog: the entry named (or, typed, a new name) and OK; Nothing cancels.</summary>
-    Private Shared Sub Answer(ByVal iName As String, Optional ByVal iTyped As Boolean = False)
-        WhenShown(Of RepositoryDialog)(
-            Sub(f)
-                If iName Is Nothing Then
-                    Find(Of Button)(f, "btnCancel").PerformClick()
-                    Return
-                End If
-                If iTyped Then Find(Of TextBox)(f, "txtTechName").Text = iName
-                For Each tItem As ListViewItem In Find(Of ListView)(f, "lsvObjects").Items
-                    tItem.Selected = tItem.Text = iName
-                Next
-                Find(Of Button)(f, "btnOK").PerformClick()
-            End Sub)
-    End Sub
-
     <Fact>
     Public Sub TemplateFilesAreWrittenReadAndTyped()
-        Dim tMsg As String = "", tOut As String = Path.GetTempFileName()
-        Dim tTemplate As WebTemplate = WADWizTemplateShared.LoadTemplate(PatternFile("simple_page"), tMsg)
+        Dim tMsg As String = "", tOut As String = TempFile()
+        Dim tTemplate As WebTemplate = WADWizTemplateShared.LoadTemplate(TempFile("simple_page"), tMsg)
         Assert.True(WADWizTemplateShared.GenerateTemplate(tTemplate, tOut, tMsg))
         Assert.Equal(tTemplate.ValidDocumentText, File.ReadAllText(tOut))
         WADWizTemplateShared.Init()
@@ -56,41 +46,41 @@ Public Class TemplateTests
         Assert.False(WADWizTemplateShared.GenerateTemplate(WebTemplateFactory.DefInstance.CreateNewTemplate(False, "", ""), "/no/such/out.xml", tMsg))
         Assert.NotEqual("", tMsg)
         WADWizTemplateShared.Init()
-        Assert.Null(WADWizTemplateShared.FindTemplateType(PatternFile("UNKNOWN_PAGE")))
+        Assert.Null(WADWizTemplateShared.FindTemplateType(TempFile("UNKNOWN_PAGE")))
     End Sub
 
     <Fact>
     Public Sub OpenTemplateLoadsTheChosenRepositoryTemplate()
         Connect()
         Dim tMsg As String = ""
-        Answer("SALES_OVERVIEW")
+        AnswerOpen("SALES_OVERVIEW")
         Dim tTemplate As WebTemplate = WADWizTemplateShared.OpenTemplate(tMsg)
         Assert.Equal("Sales Overview", tTemplate.TxtLG)
         Assert.NotNull(tTemplate.XML.SelectSingleNode("//bi:data_provider/bi:param[@value='SALES_BY_REGION']", BINamespaceManager.xmlnsmgr))
     End Sub
 
     <Fact>
-    Public Sub OpenQueryGivesTheQueryAndItsInfoProvider()
+    Public Sub OpenQueryAndOpenViewGiveTheChosenObject()
         Connect()
-        Dim tQuery As String = "", tCube As String = ""
-        Answer("OPEN_ORDERS")
+        Dim tQuery As String = "", tCube As String = "", tView As String = ""
+        AnswerOpen("OPEN_ORDERS")
         Assert.True(WADWizTemplateShared.OpenQuery(tQuery, tCube))
         Assert.Equal("OPEN_ORDERS ORDERS_CUBE", tQuery & " " & tCube)
+        AnswerOpen("SALES_BY_QUARTER")
+        Assert.True(WADWizTemplateShared.OpenView(tView))
+        Assert.Equal("SALES_BY_QUARTER", tView)
     End Sub
 
     <Fact>
     Public Sub UploadTemplateStoresUnderTheSavedName()
-        Dim tRepository As String = Path.Combine(Path.GetTempPath(), "h3a-repository-" & Guid.NewGuid.ToString("N"))
-        BExFileServices.SynchronizeDirectoriesFN(BExFileServices.ResolveFilename("repository"), tRepository, True, True, Nothing)
-        Connect(tRepository)
+        Dim tRepository As String = ConnectToCopy()
+        mTempFiles.Add(tRepository)
         Dim tMsg As String = "", tName As String = ""
-        Dim tTemplate As WebTemplate = WADWizTemplateShared.LoadTemplate(PatternFile("PT_SIMPLE_PAGE"), tMsg)
-        Answer("NEW_PAGE", True)
+        Dim tTemplate As WebTemplate = WADWizTemplateShared.LoadTemplate(TempFile("PT_SIMPLE_PAGE"), tMsg)
+        AnswerOpen("NEW_PAGE", iTyped:=True)
         Assert.True(WADWizTemplateShared.UploadTemplate(tTemplate, tMsg, tName, Nothing))
         Assert.Equal("Template Saved NEW_PAGE NEW_PAGE", tMsg & " " & tName & " " & tTemplate.TechName)
         Assert.Equal(tTemplate.ValidDocumentText, File.ReadAllText(Path.Combine(tRepository, "TEMPLATE", "NEW_PAGE.xml")))
-        Connect()
-        Directory.Delete(tRepository, True)
     End Sub
 
     <Fact>
@@ -98,13 +88,12 @@ Public Class TemplateTests
         Dim tMsg As String = "", tName As String = ""
         Dim tTemplate As WebTemplate = WebTemplateFactory.DefInstance.CreateNewTemplate(False, "", "")
         Connect()
-        Answer(Nothing)
+        AnswerOpen(Nothing)
         Assert.False(WADWizTemplateShared.UploadTemplate(tTemplate, tMsg, tName, Nothing))
         Assert.Equal("Save operation cancelled/aborted", tMsg)
         Connect(Nothing)
         Assert.False(WADWizTemplateShared.UploadTemplate(tTemplate, tMsg, tName, Nothing))
         Assert.Equal("Connection to BW failed ", tMsg)
-        Connect()
     End Sub
 
     <Fact>

@@ -1,6 +1,5 @@
 Imports com.sap.bi.et.common
 Imports com.sap.bi.et.common.BExTextsServices
-Imports com.sap.bi.et.Communication
 Imports com.sap.bi.et.wad.pageobjects
 Imports com.sap.bi.et.wad.wadconst
 Imports com.sap.bi.et.wad.wiz
@@ -10,8 +9,8 @@ Public Class TextDialogTests
 
     Private Const Bisp As String = "<bi:bisp xmlns:bi=""http://xml.sap.com/2005/01/bi/wad/bisp"">"
 
-    Shared Sub New()
-        CommunicationFactory.Repository = BExFileServices.ResolveFilename("repository")
+    Public Sub New()
+        Connect()
     End Sub
 
     ''' <summary>The dialog on the CAPTION of the current template (that XML), answered by the action; its result and the parameter.</summary>
@@ -22,10 +21,6 @@ Public Class TextDialogTests
         WhenShown(iAct)
         Return WADdlgBIText.Run(tTemplate.XML, Nothing, oParam, Nothing)
     End Function
-
-    Private Shared Sub Click(ByVal iForm As Form, ByVal iButton As String)
-        Find(Of Button)(iForm, iButton).PerformClick()
-    End Sub
 
     <Fact>
     Public Sub ADirectTextOfTwoLinesIsStoredWithBr()
@@ -114,8 +109,7 @@ Public Class TextDialogTests
 
     <Fact>
     Public Sub ATextAddedToTheServersPoolIsPicked()
-        Dim tPool As String = IO.Path.Combine(CommunicationFactory.Repository, "TEXTPOOL", "BEXTEXTS.xml")
-        Dim tSaved As String = IO.File.ReadAllText(tPool)
+        Dim tRepository As String = ConnectToCopy()
         Dim tParam As XmlElement = Nothing
         Try
             Edit(Bisp & "<bi:param name=""CAPTION"" value=""Old"" /></bi:bisp>",
@@ -132,9 +126,10 @@ Public Class TextDialogTests
                      Click(f, "btnMaintainBExTextpool")
                      Click(f, "btnOK")
                  End Sub, tParam)
-            Assert.Contains("<text key=""HEADER"" langu=""EN"">Sales 2024</text>", IO.File.ReadAllText(tPool))
+            Assert.Contains("<text key=""HEADER"" langu=""EN"">Sales 2024</text>", IO.File.ReadAllText(IO.Path.Combine(tRepository, "TEXTPOOL", "BEXTEXTS.xml")))
         Finally
-            IO.File.WriteAllText(tPool, tSaved)
+            Connect()
+            IO.Directory.Delete(tRepository, True)
         End Try
         Assert.Equal("<bi:text bextextkey=""HEADER"" xmlns:bi=""http://xml.sap.com/2005/01/bi/wad/bisp"">Sales 2024</bi:text>", tParam.InnerXml)
     End Sub

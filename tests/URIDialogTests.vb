@@ -1,14 +1,13 @@
 Imports com.sap.bi.et.common
 Imports com.sap.bi.et.common.BexMime
-Imports com.sap.bi.et.Communication
 Imports com.sap.bi.et.wad.wadconst
 Imports com.sap.bi.et.wad.wiz
 
 ''' <summary>Job 2: a URI parameter set to a URL, a MIME file of the server or commands.</summary>
 Public Class URIDialogTests
 
-    Shared Sub New()
-        CommunicationFactory.Repository = BExFileServices.ResolveFilename("repository")
+    Public Sub New()
+        Connect()
     End Sub
 
     ''' <summary>The dialog on the parameter (that XML), answered by the action and OK; the parameter afterwards.</summary>
@@ -17,7 +16,7 @@ Public Class URIDialogTests
         Dim tParam As XmlElement = CType(tDoc.DocumentElement.FirstChild, XmlElement)
         WhenShown(Of WADdlgBIURN)(Sub(f)
                                       iAct(f)
-                                      Find(Of Button)(f, "btnOK").PerformClick()
+                                      Click(f, "btnOK")
                                   End Sub)
         Assert.True(WADdlgBIURN.Run(tDoc, Nothing, tParam, Nothing))
         Return tParam
@@ -51,9 +50,9 @@ Public Class URIDialogTests
                                                                       Dim tTree As TreeView = Find(Of TreeView)(b, "trvMime")
                                                                       Assert.Equal("corporate.css", tTree.SelectedNode.Text)
                                                                       tTree.SelectedNode = tTree.SelectedNode.Parent.PrevNode.Nodes(0)
-                                                                      Find(Of Button)(b, "btnOK").PerformClick()
+                                                                      Click(b, "btnOK")
                                                                   End Sub)
-                                            Find(Of Button)(f, "btnMimeSelect").PerformClick()
+                                            Click(f, "btnMimeSelect")
                                         End Sub)
         Assert.Equal("bwmimerep:///sap/bw/Customer/Images/logo.gif", tParam.GetAttribute("value"))
         Assert.True(IO.File.Exists(tDump))
@@ -71,15 +70,8 @@ Public Class URIDialogTests
         Dim tParam As XmlElement = Edit("<bi:param name=""LINK_TARGET"" value=""http://example.org/sales"" />",
                                         Sub(f)
                                             Find(Of RadioButton)(f, "rbnCommand").Checked = True
-                                            WhenShown(Of WADdlgBICommandWizard)(
-                                                Sub(w)
-                                                    Find(Of WADctlSelectCommand)(w, "ctlSelectCommand").SelectedTypeName = "OPEN_URL"
-                                                    w.btnNext.Enabled = True
-                                                    w.btnNext.PerformClick()
-                                                    Find(Of DataGridView)(Find(Of Control)(w, "ctlCommandParameter"), "grdParameters").Rows(0).Cells(1).Value = "http://example.org/help"
-                                                    w.btnNext.PerformClick()
-                                                End Sub)
-                                            Find(Of Button)(f, "btnEditCommand").PerformClick()
+                                            CommandWizardTests.AnswerWithOpenURL("http://example.org/help")
+                                            Click(f, "btnEditCommand")
                                         End Sub)
         Assert.Equal("<bi:param name=""LINK_TARGET"" value=""%NV%"" xmlns:bi=""http://xml.sap.com/2005/01/bi/wad/bisp""><bi:command type=""OPEN_URL""><bi:param name=""URL"" value=""http://example.org/help"" /></bi:command></bi:param>", tParam.OuterXml)
     End Sub
@@ -89,7 +81,7 @@ Public Class URIDialogTests
         Dim tURI As String = "http://example.org/sales"
         WhenShown(Of WADdlgBIURN)(Sub(f)
                                       Find(Of TextBox)(f, "txtURLDirect").Text = "http://example.org/orders"
-                                      Find(Of Button)(f, "btnOK").PerformClick()
+                                      Click(f, "btnOK")
                                   End Sub)
         Assert.True(WADdlgBIURN.Run(Nothing, tURI, Nothing))
         Assert.Equal("http://example.org/orders", tURI)

@@ -17,12 +17,6 @@ Friend Module ValueHelpFixture
         "<bi:command type=""EXECUTE_PLANNING_FUNCTION""><bi:param name=""PLANNING_FUNCTION"" value="""" /></bi:command>" &
         "</bi:param></bi:item></bi:bisp>"
 
-    ''' <summary>Points the backend stand-in at the shipped repository.</summary>
-    Public Sub Connect()
-        Environment.SetEnvironmentVariable("WAD_REPOSITORY", BExFileServices.ResolveFilename("repository"))
-        WADOSDialogues.InitRfcConnection(True)
-    End Sub
-
     ''' <summary>A template of the factory (the current one) with the document.</summary>
     Public Function NewTemplate(Optional ByVal iXml As String = Template) As WebTemplate
         Connect()
