@@ -1,4 +1,3 @@
-Imports Microsoft.Win32
 Imports com.sap.bi.et.common
 Imports com.sap.bi.et.wad.pageobjects
 Imports com.sap.bi.et.wad.wadconst
@@ -11,13 +10,20 @@ Public Class NewTemplateTests
     Private Const cFavourites As String = "WAD\WAD_TMPL\\LISTSETTINGS"
     Private Const cBlank As String = "<bi:bisp xmlns:bi=""http://xml.sap.com/2005/01/bi/wad/bisp"" />"
 
+    Private ReadOnly mSettings As New UserSettings
+    Private ReadOnly mSkip As Boolean = PubSettings.AppSettings.NewTemplateSkipNewDialog
+    Private ReadOnly mSkipTo As String = PubSettings.AppSettings.NewTemplateTypeName
+
+    ''' <summary>Each test starts on the shipped repository without the user's settings (favourites, skip setting); they come back after it.</summary>
     Public Sub New()
-        Dispose()
-        Environment.SetEnvironmentVariable("WAD_REPOSITORY", BExFileServices.ResolveFilename("repository"))
+        Connect()
+        PubSettings.AppSettings.NewTemplateSkipNewDialog = False
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        Registry.CurrentUser.DeleteSubKeyTree("Software\WebTemplateDesigner\WAD\WAD_TMPL", False)
+        PubSettings.AppSettings.NewTemplateSkipNewDialog = mSkip
+        PubSettings.AppSettings.NewTemplateTypeName = mSkipTo
+        mSettings.Dispose()
     End Sub
 
     Private Shared Sub DoubleClick(ByVal iControl As Control)
@@ -56,11 +62,8 @@ Public Class NewTemplateTests
         WhenShown(Of WADdlgNewTemplate)(Sub(f) Click(f, "btnBlankTemplate"))
         PubSettings.AppSettings.NewTemplateSkipNewDialog = True
         PubSettings.AppSettings.NewTemplateTypeName = "PT_SIMPLE_PAGE"
-        Try
-            Assert.True(WADdlgNewTemplate.Run(Nothing).isInitialPattern)
-        Finally
-            PubSettings.AppSettings.NewTemplateSkipNewDialog = False
-        End Try
+        Assert.True(WADdlgNewTemplate.Run(Nothing).isInitialPattern)
+        PubSettings.AppSettings.NewTemplateSkipNewDialog = False
         Assert.Equal(cBlank, WADdlgNewTemplate.Run(Nothing).XML.OuterXml)
     End Sub
 

@@ -62,12 +62,14 @@ Public Class TextDialogTests
     <Fact>
     Public Sub AReportTextIsRetrievedFromTheServerAndStoredWithProgramAndKey()
         Dim tParam As XmlElement = Nothing
-        Edit(Bisp & "<bi:param name=""CAPTION""><bi:text program=""ZSALES_TEXTS"" key=""001"">Sales by region</bi:text></bi:param></bi:bisp>",
-             Sub(f)
-                 Find(Of ComboBox)(f, "txtReportKey").Text = "002"
-                 Click(f, "btnRetrieve")
-                 Click(f, "btnOK")
-             End Sub, tParam)
+        Using New UserSettings ' OK keeps the key in the user's settings
+            Edit(Bisp & "<bi:param name=""CAPTION""><bi:text program=""ZSALES_TEXTS"" key=""001"">Sales by region</bi:text></bi:param></bi:bisp>",
+                 Sub(f)
+                     Find(Of ComboBox)(f, "txtReportKey").Text = "002"
+                     Click(f, "btnRetrieve")
+                     Click(f, "btnOK")
+                 End Sub, tParam)
+        End Using
         Assert.Equal("<bi:text program=""ZSALES_TEXTS"" key=""002"" xmlns:bi=""http://xml.sap.com/2005/01/bi/wad/bisp"">Open orders</bi:text>", tParam.InnerXml)
     End Sub
 
