@@ -3,7 +3,7 @@ Imports com.sap.bi.et.wad.pageobjects
 Imports com.sap.bi.et.wad.wadconst
 Imports com.sap.bi.et.wad.wiz
 
-''' <summary>Job 2: the pattern wizard on a new PT_SIMPLE_PAGE template, in a form that is the main window (it holds the status bar).</summary>
+''' <summary>Job 2: the pattern wizard on a new PT_SIMPLE_PAGE template, in a form that is the main window while it runs (it holds the status bar).</summary>
 Public Class PatternWizardTests
 
     Private Function RunWizard(ByVal iAct As Action(Of WADctlEditViewTemplateWizard), ByRef oTemplate As WebTemplate) As DialogResult
@@ -13,13 +13,18 @@ Public Class PatternWizardTests
             tForm.Controls.Add(tWizard)
             AddHandler tWizard.Wizard_Finished, Sub() tForm.DialogResult = DialogResult.OK
             AddHandler tWizard.Wizard_Aborted, Sub() tForm.DialogResult = DialogResult.Abort
+            Dim tMain As Form = BExWindowController.MainForm
             BExWindowController.MainForm = tForm
             WhenShown(Of Form)(Sub(f)
                                    tWizard.InitControl(tTemplate)
                                    iAct(tWizard)
                                End Sub)
             oTemplate = tTemplate
-            Return tForm.ShowDialog()
+            Try
+                Return tForm.ShowDialog()
+            Finally
+                BExWindowController.MainForm = tMain
+            End Try
         End Using
     End Function
 

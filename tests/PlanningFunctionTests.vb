@@ -1,3 +1,4 @@
+Imports com.sap.bi.et.common
 Imports com.sap.bi.et.common.BExSB
 Imports com.sap.bi.et.wad.pageobjects
 Imports com.sap.bi.et.wad.wadconst
@@ -34,7 +35,15 @@ Public Class PlanningFunctionTests
         Dim tTemplate As WebTemplate = NewTemplate(Template.Replace("name=""PLANNING_FUNCTION"" value=""""", "name=""PLANNING_FUNCTION"" value=""PF_NONE"""))
         Dim tCommand As XmlElement = tTemplate.XML.SelectSingleNode("//bi:command[@type='EXECUTE_PLANNING_FUNCTION']", BINamespaceManager.xmlnsmgr)
         Dim tBefore As String = tCommand.OuterXml
-        WADPlanningFunctionValueHelps.Initialize(Instance(tTemplate, FunctionParam))
+        Dim tMain As Form = BExWindowController.MainForm
+        BExWindowController.MainForm = New Form
+        Try
+            WADPlanningFunctionValueHelps.Initialize(Instance(tTemplate, FunctionParam))
+            Assert.Equal("Planning function PF_NONE does not exist", CType(BExWindowController.MainForm.Controls("BExSB"), StatusStrip).Items(0).Text)
+        Finally
+            BExWindowController.MainForm.Dispose()
+            BExWindowController.MainForm = tMain
+        End Try
         Assert.Equal(tBefore, tCommand.OuterXml)
         Assert.Empty(Messages())
     End Sub
