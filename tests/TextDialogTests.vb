@@ -22,29 +22,17 @@ Public Class TextDialogTests
         Return WADdlgBIText.Run(tTemplate.XML, Nothing, oParam, Nothing)
     End Function
 
+    ''' <summary>The text replaces every child of the parameter, not only the first.</summary>
     <Fact>
     Public Sub ADirectTextOfTwoLinesIsStoredWithBr()
         Dim tParam As XmlElement = Nothing
-        Assert.True(Edit(Bisp & "<bi:param name=""CAPTION""><bi:text program=""ZSALES_TEXTS"" key=""001"">Sales by region</bi:text></bi:param></bi:bisp>",
+        Assert.True(Edit(Bisp & "<bi:param name=""CAPTION""><bi:text program=""ZSALES_TEXTS"" key=""001"">Sales by region</bi:text><bi:text localkey=""1"" /><bi:text localkey=""2"" /></bi:param></bi:bisp>",
                          Sub(f)
                              Find(Of RadioButton)(f, "rbnDirectText").Checked = True
                              Find(Of TextBox)(f, "txtDirect").Text = " Sales" & vbCrLf & "by region "
                              Click(f, "btnOK")
                          End Sub, tParam))
         Assert.Equal("Sales<br>by region", tParam.GetAttribute("value"))
-        Assert.False(tParam.HasChildNodes)
-    End Sub
-
-    <Fact>
-    Public Sub EveryOtherChildOfTheParameterGoes()
-        Dim tParam As XmlElement = Nothing
-        Edit(Bisp & "<bi:param name=""CAPTION""><bi:text localkey=""1"" /><bi:text localkey=""2"" /><bi:text localkey=""3"" /></bi:param></bi:bisp>",
-             Sub(f)
-                 Find(Of RadioButton)(f, "rbnDirectText").Checked = True
-                 Find(Of TextBox)(f, "txtDirect").Text = "Sales"
-                 Click(f, "btnOK")
-             End Sub, tParam)
-        Assert.Equal("Sales", tParam.GetAttribute("value"))
         Assert.False(tParam.HasChildNodes)
     End Sub
 
