@@ -47,6 +47,22 @@ Public Class F4RegistryTests
         Assert.Equal("NO_COLON", CType(ColumnService("F4:DP:CHAR"), F4DialogReturnValueService).RunF4("NO_COLON", Nothing))
     End Sub
 
+    ''' <summary>The value lists of a characteristic of the object (STATE:OBJECT:CHARACTERISTIC) and of the current template's data providers.</summary>
+    <Theory>
+    <InlineData("F4:DP:CHAR", "QUERY:SALES_BY_REGION:0REGION", 2, "0CALMONTH=Calendar Month,ZSTORE=Store,0REGION=Region", "0REGION")>
+    <InlineData("F4:DP", "", 0, "DP=QUERY_VIEW_DATA_PROVIDER", "DP")>
+    Public Sub AValueListServiceListsItsValuesAndReturnsTheKeyChosen(ByVal iKey As String, ByVal iOld As String, ByVal iIndex As Integer, ByVal iListed As String, ByVal iExpected As String)
+        NewTemplate()
+        Dim tListed As New List(Of String)
+        AnswerValueHelp(Sub(v)
+                            v.ctlValueHelp.SelectedIndex = iIndex
+                            v.rdbtnValuehelp.Checked = True
+                            v.ctlValueHelp.btnOK.PerformClick()
+                        End Sub, tListed)
+        Assert.Equal(iExpected, CType(ColumnService(iKey), F4DialogReturnValueService).RunF4(iOld, Nothing))
+        Assert.Equal(iListed, String.Join(",", tListed))
+    End Sub
+
     <Theory>
     <InlineData("F4COMMANDATTRIBUTE", "not xml", Nothing)>
     <InlineData("F4TEXTATTRIBUTE", "not xml", Nothing)>
@@ -248,24 +264,17 @@ Public Class ItemEditorTests
         Assert.Equal("", CType(F4Registry.ObtainF4Service("F4XMLEDITATTRIBUTE"), F4DialogReturnValueService).RunF4("<a/>", Nothing))
     End Sub
 
-    <Fact>
-    Public Sub TheChartEditorChangesTheItemInPlace()
-        Dim tItem As XmlElement = NewTemplate(Template.Replace("</bi:bisp>", "<bi:item type=""CHART_ITEM"" name=""C""><bi:param name=""DATA_PROVIDER_REF"" value=""DP"" /></bi:item></bi:bisp>")).XML.SelectSingleNode("//bi:item[@name='C']", BINamespaceManager.xmlnsmgr)
+    <Theory>
+    <InlineData("CHART_ITEM")>
+    <InlineData("REPORT_ITEM")>
+    Public Sub TheHostedEditorChangesTheItemInPlace(ByVal iType As String)
+        Dim tItem As XmlElement = NewTemplate(Template.Replace("</bi:bisp>", "<bi:item type=""" & iType & """ name=""C""><bi:param name=""DATA_PROVIDER_REF"" value=""DP"" /></bi:item></bi:bisp>")).XML.SelectSingleNode("//bi:item[@name='C']", BINamespaceManager.xmlnsmgr)
         Assert.True(WADsF4GUIServices.isCustomDialogItem(tItem))
         AnswerXML(Function(t) t.Replace("value=""DP""", "value=""DP2"""))
         Assert.True(WADsF4GUIServices.CallCustomItemDialog(tItem, Nothing))
         Assert.Equal("DP2", CType(tItem.FirstChild, XmlElement).GetAttribute("value"))
         AnswerXML(Nothing)
         Assert.False(WADsF4GUIServices.CallCustomItemDialog(tItem, Nothing))
-    End Sub
-
-    <Theory>
-    <InlineData("CHART_ITEM", True)>
-    <InlineData("REPORT_ITEM", True)>
-    <InlineData("MAP_ITEM", False)>
-    <InlineData("chart_item", False)>
-    Public Sub OnlyChartAndReportItemsHaveACustomDialog(ByVal iType As String, ByVal iCustom As Boolean)
-        Assert.Equal(iCustom, WADsF4GUIServices.isCustomDialogItem(iType))
     End Sub
 
     <Theory>

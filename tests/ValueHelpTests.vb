@@ -32,6 +32,17 @@ Friend Module ValueHelpFixture
         Return WADcParameterSet.getParameterSet(tContext, WADPreviousNodeServices.getBIPreviousElement(tContext), iTemplate).getParameterInstanceOfChildNode(tParam)
     End Function
 
+    ''' <summary>Answers the value-help list: oRows gets the rows it lists (KEY=VALUE), then iAct answers it.</summary>
+    Public Sub AnswerValueHelp(ByVal iAct As Action(Of WADdlgValueHelpSelect), ByVal oRows As List(Of String))
+        WhenShown(Of WADdlgValueHelpSelect)(
+            Sub(f)
+                For Each tRow As DataRowView In CType(Find(Of DataGrid)(f, "dtgValues").DataSource, DataView)
+                    oRows.Add(tRow("KEY") & "=" & tRow("VALUE"))
+                Next
+                iAct(f)
+            End Sub)
+    End Sub
+
 End Module
 
 ''' <summary>Job 4: the value-help list of a parameter, from the server's values for it in its template.</summary>
@@ -43,13 +54,7 @@ Public Class ValueHelpTests
     ''' <summary>Runs PickValueHelp on the parameter; iAct answers the dialog after oRows has read the rows listed.</summary>
     Private Function Pick(ByVal iParam As WADcParameterInstance, ByVal iAct As Action(Of WADdlgValueHelpSelect), ByRef oRows As String()) As Boolean
         Dim tRows As New List(Of String)
-        WhenShown(Of WADdlgValueHelpSelect)(
-            Sub(f)
-                For Each tRow As DataRowView In CType(Find(Of DataGrid)(f, "dtgValues").DataSource, DataView)
-                    tRows.Add(tRow("KEY") & "=" & tRow("VALUE"))
-                Next
-                iAct(f)
-            End Sub)
+        AnswerValueHelp(iAct, tRows)
         Dim tResult As Boolean = WADdlgValueHelpSelect.PickValueHelp(iParam)
         oRows = tRows.ToArray
         Return tResult
