@@ -15,7 +15,7 @@ Public Class CommandWizardTests
     End Function
 
     ' Sets a value in the grid of the wizard page named, as an edit of its cell does.
-    Private Shared Sub SetValue(ByVal iWizard As Form, ByVal iPage As String, ByVal iRow As Integer, ByVal iValue As String)
+    Friend Shared Sub SetValue(ByVal iWizard As Form, ByVal iPage As String, ByVal iRow As Integer, ByVal iValue As String)
         Find(Of DataGridView)(Find(Of Control)(iWizard, iPage), "grdParameters").Rows(iRow).Cells(1).Value = iValue
     End Sub
 

@@ -9,10 +9,13 @@ Imports com.sap.bi.et.wad.WADBackend
 ''' <summary>
 ''' Answers the modal dialogs that a job opens: a timer on the UI thread waits for the dialog of
 ''' the given type and hands it to the test's action. A wait belongs to the test that registered it.
+''' An action that fails closes its dialog, and its failure fails the test even where the job
+''' catches what its dialog throws.
 ''' </summary>
 Friend Module DialogDriver
 
     Friend sTest As Integer
+    Friend sFailure As Exception
 
     Public Sub WhenShown(Of T As Form)(ByVal iAct As Action(Of T))
         Dim tTimer As New Timer With {.Interval = 200}
@@ -26,7 +29,12 @@ Friend Module DialogDriver
                 For Each tForm As Form In Application.OpenForms
                     If TypeOf tForm Is T AndAlso tForm.Visible Then
                         tTimer.Stop()
-                        iAct(CType(tForm, T))
+                        Try
+                            iAct(CType(tForm, T))
+                        Catch ex As Exception
+                            If sFailure Is Nothing Then sFailure = ex
+                            tForm.Close()
+                        End Try
                         Return
                     End If
                 Next
@@ -79,7 +87,7 @@ End Module
 
 ''' <summary>
 ''' Around each test: a dialog still open after a minute is closed, so that a test fails instead of
-''' hanging; the waits it registered end with it.
+''' hanging; the waits it registered end with it, the failure of one of their actions fails it.
 ''' </summary>
 Friend Class DialogGuardAttribute
     Inherits Xunit.Sdk.BeforeAfterTestAttribute
@@ -98,6 +106,9 @@ Friend Class DialogGuardAttribute
     Public Overrides Sub After(ByVal iTest As MethodInfo)
         sWatch.Dispose()
         sTest += 1
+        Dim tFailure As Exception = sFailure
+        sFailure = Nothing
+        If tFailure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(tFailure).Throw()
     End Sub
 
 End Class

@@ -255,6 +255,26 @@ Public Class ItemEditorTests
         Assert.Equal("", tShown)
     End Sub
 
+    ''' <summary>F4:COMMAND edits the command itself in the command wizard (RunWithDoc), F4:DESC the PROGRAM:KEY of a report text in the text dialog.</summary>
+    <Fact>
+    Public Sub ACommandIsEditedInTheWizardAndADescriptionInTheTextDialog()
+        NewTemplate()
+        Dim tCommand As XmlElement = LoadDoc("<bi:param xmlns:bi=""http://xml.sap.com/2005/01/bi/wad/bisp"" name=""ACTION""><bi:command type=""OPEN_URL""><bi:param name=""URL"" value=""u"" /></bi:command></bi:param>").DocumentElement.FirstChild
+        WhenShown(Of WADdlgBICommandWizard)(Sub(w)
+                                                CommandWizardTests.SetValue(w, "ctlCommandParameter", 1, "true")
+                                                w.btnNext.PerformClick()
+                                            End Sub)
+        Assert.Equal(New Object() {True, tCommand}, CType(F4Registry.ObtainF4Service("F4:COMMAND"), F4DialogReturnValuesService).RunF4(New Object() {tCommand.OwnerDocument, tCommand}, Nothing))
+        Assert.Equal("<bi:param name=""URL"" value=""u"" /><bi:param name=""NEW_WINDOW"" value=""true"" />", tCommand.InnerXml.Replace(" xmlns:bi=""http://xml.sap.com/2005/01/bi/wad/bisp""", ""))
+        WhenShown(Of WADdlgBIText)(Sub(f)
+                                       Find(Of ComboBox)(f, "txtReportKey").Text = "002"
+                                       Click(f, "btnOK")
+                                   End Sub)
+        Using New UserSettings ' OK keeps the report key in the user's settings
+            Assert.Equal("ZSALES_TEXTS:002", CType(ColumnService("F4:DESC"), F4DialogReturnValueService).RunF4("ZSALES_TEXTS:001", Nothing))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub TheXMLAttributeIsEditedOrEmptyOnCancel()
         NewTemplate()
