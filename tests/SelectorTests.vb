@@ -36,15 +36,11 @@ Public Class SelectorTests
         Return WADcParameterSet.getParameterSet(tItem, Nothing, tTemplate).getParameterInstanceOfChildNode(tItem.SelectSingleNode(".//bi:param[@name='INITIAL_VALUE']", BINamespaceManager.xmlnsmgr))
     End Function
 
-    ''' <summary>The selector on the item's INITIAL_VALUE, answered by iAct; its value afterwards.</summary>
+    ''' <summary>The grid's F4 on the item's INITIAL_VALUE (a selector trigger), the selector answered by iAct; its value afterwards.</summary>
     Private Shared Function RunSelector(ByVal iItem As String, ByVal iAct As Action(Of SelUIDialog)) As String
         Dim tParam As WADcParameterInstance = Param(iItem)
-        Assert.True(WADSelectorIntegration.IsSelectorTriggerParameter("DROPDOWN_ITEM", tParam, False) AndAlso WADSelectorIntegration.IsSelectorContextProvided(tParam))
-        Dim tQuery As String = Nothing, tStructure As Boolean = False
-        Dim tContext As SelContext = WADSelectorHost.MapParameterTreeToSelectorContext(tParam, tQuery)
         WhenShown(iAct)
-        Dim tResult As ISelFullSelectedValues = WADSelectorHost.CallSelectorForContext(tContext, tStructure, tQuery)
-        If tResult IsNot Nothing Then tParam.setValue(WADSelectorHost.MapSelectorResultToParameterValue(tResult, tParam), "")
+        F4Param(tParam)
         Return tParam.Value
     End Function
 
