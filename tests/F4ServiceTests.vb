@@ -242,6 +242,7 @@ Public Class ItemEditorTests
 
     <Fact>
     Public Sub ALargeScriptIsKeptOutOfTheGridAndComesBackUnchanged()
+        ' The item comes in with its namespace declaration, which only the edited result drops: the old value given back on a failure does not pass.
         NewTemplate()
         Dim tScript As String = New String("x"c, WADsLargeData.cLargeSize + 1)
         Dim tShown As String = Nothing
@@ -250,8 +251,8 @@ Public Class ItemEditorTests
                 tShown = CStr(Find(Of DataGridView)(f, "grdParameters").Rows(0).Cells(1).Value)
                 Click(f, "btnOK")
             End Sub)
-        Dim tOld As String = EscapingServices.HTMLEncode("<bi:item type=""SCRIPT_ITEM"" name=""S""><bi:param name=""SCRIPT"" value=""" & tScript & """ /></bi:item>")
-        Assert.Equal(tOld, CType(ColumnService("F4:BITM:PROP:VALUE"), F4DialogReturnValueService).RunF4(tOld, Nothing))
+        Dim tItem As String = "<bi:item type=""SCRIPT_ITEM"" name=""S""><bi:param name=""SCRIPT"" value=""" & tScript & """ /></bi:item>"
+        Assert.Equal(EscapingServices.HTMLEncode(tItem), CType(ColumnService("F4:BITM:PROP:VALUE"), F4DialogReturnValueService).RunF4(EscapingServices.HTMLEncode(tItem.Replace("<bi:item", "<bi:item xmlns:bi=""http://xml.sap.com/2005/01/bi/wad/bisp""")), Nothing))
         Assert.Equal("", tShown)
     End Sub
 
