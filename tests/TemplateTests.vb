@@ -122,7 +122,11 @@ Public Class TemplateTests
     Public Sub ExpandTemplateWithAndWithoutATransform()
         Dim tTemplate As WebTemplate = WebTemplateFactory.DefInstance.CreateNewPatternTMPLTemplate("PT_SIMPLE_PAGE", "1", "", "")
         CType(tTemplate.XML.SelectSingleNode("//bi:param[@name='TITLE']", BINamespaceManager.xmlnsmgr), XmlElement).SetAttribute("value", "Quarterly Sales")
+        Dim tFiles As String() = Directory.GetFiles(Path.GetTempPath(), "*.tmp.txt")
         WADWizTemplateShared.PreviewExpandTemplate(tTemplate)
+        Dim tPreview As String = Directory.GetFiles(Path.GetTempPath(), "*.tmp.txt").Except(tFiles).Single
+        mTempFiles.AddRange({tPreview, Path.ChangeExtension(tPreview, Nothing)})
+        Assert.Contains("<title>Quarterly Sales</title>", File.ReadAllText(tPreview))
         Assert.True(tTemplate.isInitialPattern())
         Assert.True(WADWizTemplateShared.ExpandTemplate(tTemplate))
         Assert.Equal("6 Quarterly Sales False", tTemplate.TemplateType & " " & tTemplate.TxtLG & " " & tTemplate.isInitialPattern())
