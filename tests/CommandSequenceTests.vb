@@ -1,4 +1,3 @@
-Imports com.sap.bi.et.wad.wadconst
 Imports com.sap.bi.et.wad.wiz
 Imports Result = com.sap.bi.et.wad.wiz.WADdlgCommandSequence.EnumCommandEditResult
 
@@ -9,7 +8,7 @@ Public Class CommandSequenceTests
         Return CType(LoadDoc("<bi:bisp xmlns:bi=""http://xml.sap.com/2005/01/bi/wad/bisp""><bi:param name=""ACTION"">" & iCommands & "</bi:param></bi:bisp>").DocumentElement.FirstChild, XmlElement)
     End Function
 
-    Private Shared Sub Select_(ByVal iDialog As Form, ByVal iIndex As Integer)
+    Private Shared Sub SelectCommand(ByVal iDialog As Form, ByVal iIndex As Integer)
         Find(Of ListView)(iDialog, "lsvCommands").Items(iIndex).Selected = True
     End Sub
 
@@ -19,10 +18,10 @@ Public Class CommandSequenceTests
         Dim tDetails As String = Nothing
         WhenShown(Of WADdlgCommandSequence)(
             Sub(f)
-                Select_(f, 2)
+                SelectCommand(f, 2)
                 Click(f, "btnMvDown")
                 tDetails = Find(Of TextBox)(f, "txtCmdDetails").Text
-                Select_(f, 0)
+                SelectCommand(f, 0)
                 Click(f, "btnDelete")
                 Click(f, "btnOK")
             End Sub)

@@ -3,7 +3,6 @@ Imports com.sap.bi.et.common.F4Service
 Imports com.sap.bi.et.wad.controllib
 Imports com.sap.bi.et.wad.pageobjects
 Imports com.sap.bi.et.wad.RTFIntellisense
-Imports com.sap.bi.et.wad.WADBackend
 Imports com.sap.bi.et.wad.wadconst
 Imports com.sap.bi.et.wad.WADServices
 Imports com.sap.bi.et.wad.wiz
@@ -25,9 +24,14 @@ Friend Module F4Fixture
         Return F4DefaultServiceProvider.DefInstance
     End Function
 
-    ''' <summary>The registry's service of a column whose F4SERVICE is the key.</summary>
+    ''' <summary>A column whose F4SERVICE is the key.</summary>
+    Public Function Column(ByVal iKey As String) As XmlElement
+        Return LoadDoc("<column F4SERVICE=""" & iKey & """ />").DocumentElement
+    End Function
+
+    ''' <summary>The registry's service of the column of the key.</summary>
     Public Function ColumnService(ByVal iKey As String) As Object
-        Return F4Registry.ObtainF4Service(LoadDoc("<column F4SERVICE=""" & iKey & """ />").DocumentElement)
+        Return F4Registry.ObtainF4Service(Column(iKey))
     End Function
 
     ''' <summary>The property grid's F4 on the parameter instance.</summary>
@@ -72,8 +76,7 @@ Public Class F4RegistryTests
     <InlineData("column:F4:BITM", "A:B", "NOT:CONNECTED")>
     Public Sub EachKeyGivesTheServiceOfItsFunction(ByVal iKey As String, ByVal iOld As String, ByVal iExpected As String)
         NewTemplate()
-        Environment.SetEnvironmentVariable("WAD_REPOSITORY", Nothing)
-        WADOSDialogues.InitRfcConnection(True)
+        Connect(Nothing)
         Dim tService As Object = If(iKey.StartsWith("column:"), ColumnService(iKey.Substring(7)), F4Registry.ObtainF4Service(iKey))
         Assert.Equal(iExpected, CType(tService, F4DialogReturnValueService).RunF4(iOld, Nothing))
     End Sub
@@ -81,17 +84,13 @@ Public Class F4RegistryTests
     <Fact>
     Public Sub ParameterRequestsGetTheParameterServiceAndOthersNothingOrTheQueryView()
         Dim tParam As XmlElement = LoadDoc(Template).SelectSingleNode("//bi:param", BINamespaceManager.xmlnsmgr)
-        For Each tArgs As Object In New Object() {"F4:PARAM", tParam, New Object() {tParam}, ColumnArgs("F4:PARAM")}
+        For Each tArgs As Object In New Object() {"F4:PARAM", tParam, New Object() {tParam}, Column("F4:PARAM")}
             Assert.Null(CType(F4Registry.ObtainF4Service(tArgs), F4DialogReturnValuesService).RunF4(New Object() {"OTHER", Nothing, Nothing}, Nothing))
         Next
         Assert.Null(F4Registry.ObtainF4Service("F4:UNKNOWN"))
         Assert.Null(F4Registry.ObtainF4Service(LoadDoc("<row F4SERVICE=""F4:DP"" />").DocumentElement))
         Assert.IsType(Of F4DialogReturnValueService)(F4Registry.ObtainF4Service(Nothing))
     End Sub
-
-    Private Shared Function ColumnArgs(ByVal iKey As String) As XmlElement
-        Return LoadDoc("<column F4SERVICE=""" & iKey & """ />").DocumentElement
-    End Function
 
     <Theory>
     <InlineData("F4:BTMP", "SALES_OVERVIEW", "SALES_OVERVIEW", "OPEN_ORDERS_LIST,SALES_OVERVIEW")>

@@ -1,4 +1,3 @@
-Imports com.sap.bi.et.wad.wadconst
 Imports com.sap.bi.et.wad.wiz
 
 ''' <summary>Job 3: a script parameter edited in the script dialog, commands turned into script by the wizard.</summary>

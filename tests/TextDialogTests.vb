@@ -1,4 +1,3 @@
-Imports com.sap.bi.et.common
 Imports com.sap.bi.et.common.BExTextsServices
 Imports com.sap.bi.et.wad.pageobjects
 Imports com.sap.bi.et.wad.wadconst

@@ -1,6 +1,5 @@
 Imports com.sap.bi.et.common
 Imports com.sap.bi.et.common.BexMime
-Imports com.sap.bi.et.wad.wadconst
 Imports com.sap.bi.et.wad.wiz
 
 ''' <summary>Job 2: a URI parameter set to a URL, a MIME file of the server or commands.</summary>

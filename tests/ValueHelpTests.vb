@@ -1,6 +1,4 @@
-Imports com.sap.bi.et.common
 Imports com.sap.bi.et.wad.pageobjects
-Imports com.sap.bi.et.wad.WADBackend
 Imports com.sap.bi.et.wad.wadconst
 Imports com.sap.bi.et.wad.WADServices
 Imports com.sap.bi.et.wad.wiz
