@@ -92,15 +92,19 @@ End Module
 Friend Class DialogGuardAttribute
     Inherits Xunit.Sdk.BeforeAfterTestAttribute
 
-    Private Shared sWatch As Threading.Timer
+    Private Shared sWatch As Timer
 
     Public Overrides Sub Before(ByVal iTest As MethodInfo)
-        sWatch = New Threading.Timer(
+        Dim tWatch As New Timer With {.Interval = 60000}
+        AddHandler tWatch.Tick,
             Sub()
+                tWatch.Stop()
                 For Each tForm As Form In New ArrayList(Application.OpenForms)
-                    tForm.BeginInvoke(New MethodInvoker(AddressOf tForm.Close))
+                    tForm.Close()
                 Next
-            End Sub, Nothing, 60000, Threading.Timeout.Infinite)
+            End Sub
+        tWatch.Start()
+        sWatch = tWatch
     End Sub
 
     Public Overrides Sub After(ByVal iTest As MethodInfo)
