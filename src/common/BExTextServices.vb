@@ -5,7 +5,7 @@ Namespace Global.com.sap.bi.et.common
     ''' <summary>The texts that programs keep on the server, each under its program and key.</summary>
     Public Class BExTextPool
 
-        ''' <summary>The text of the program's key in the logon language, else the default; &amp;1..&amp;n filled with the arguments.</summary>
+        ''' <summary>The server's text of the program's key, else the default; &amp;1..&amp;n filled with the arguments.</summary>
         Public Shared Function BWTextReport(ByVal iProgram As String, ByVal iKey As String, ByVal iDefault As String, ByVal ParamArray iArgs As String()) As String
             Return WADR3Text.WADText(iKey, If(Communication.CommunicationFactory.ReportText(iProgram, iKey), iDefault), iArgs)
         End Function

@@ -14,7 +14,7 @@ Namespace Global.com.sap.bi.et.common.BexMime
         Private WithEvents trvMime As New TreeView With {.Name = "trvMime", .Dock = DockStyle.Fill, .HideSelection = False, .PathSeparator = "/"}
         Private btnOK As New Button With {.Name = "btnOK", .Text = WADR3Text.cOK, .DialogResult = DialogResult.OK, .Location = New Point(224, 8), .Enabled = False}
 
-        ''' <summary>The MIME path ("/sap/bw/...") of the folder or file to select when the browser opens.</summary>
+        ''' <summary>The MIME path ("/folder/...") of the folder or file to select when the browser opens.</summary>
         Public Property Path() As String = "/"
 
         Public ReadOnly Property SelectedImage() As Services.BExMimeFile
@@ -72,14 +72,14 @@ Namespace Global.com.sap.bi.et.common.BexMime.Services
     ''' <summary>A file of the server's MIME repository.</summary>
     Public Class BExMimeFile
 
-        ''' <summary>Its MIME path, such as "/sap/bw/Customer/Images/logo.gif".</summary>
+        ''' <summary>Its MIME path, such as "/Customer/Images/logo.gif".</summary>
         Public ReadOnly Property FullMimePath() As String
 
         Friend Sub New(ByVal iMimePath As String)
             FullMimePath = iMimePath
         End Sub
 
-        ''' <summary>Writes the file's content below the folder at its MIME path (folder\sap\bw\...).</summary>
+        ''' <summary>Writes the file's content below the folder at its MIME path (folder\Customer\...).</summary>
         Public Sub DumpImageToFile(ByVal iDirectory As String)
             Dim tFile As String = System.IO.Path.Combine(iDirectory, FullMimePath.TrimStart("/"c).Replace("/"c, System.IO.Path.DirectorySeparatorChar))
             Directory.CreateDirectory(System.IO.Path.GetDirectoryName(tFile))

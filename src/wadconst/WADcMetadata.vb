@@ -1,5 +1,4 @@
 Imports System.Xml
-Imports com.sap.bi.et.common
 
 Namespace Global.com.sap.bi.et.wad.wadconst
 
@@ -61,13 +60,6 @@ Namespace Global.com.sap.bi.et.wad.wadconst
                     Return Node.GetAttribute("sets")
                 End Get
             End Property
-
-            ''' <summary>The param elements of the type: its parameters, nested as in the template.</summary>
-            Friend ReadOnly Property ParamNodes() As XmlNodeList
-                Get
-                    Return Node.SelectNodes("param")
-                End Get
-            End Property
         End Class
 
         Public Class MItemDataEntry
@@ -92,8 +84,7 @@ Namespace Global.com.sap.bi.et.wad.wadconst
         Private Shared mItemData As XmlNodeList
 
         Shared Sub New()
-            Dim tDoc As New XmlDocument
-            tDoc.Load(BExFileServices.ResolveFilename(cMetadataFile))
+            Dim tDoc As XmlDocument = Resources.LoadConfig(cMetadataFile)
             For Each tNode As XmlElement In tDoc.DocumentElement.SelectNodes("mitem")
                 hshMItems(tNode.GetAttribute("name")) = New MItemEntry(tNode)
             Next

@@ -6,7 +6,7 @@ Namespace Global.com.sap.bi.et.wad.ui.Controls
     ''' <summary>
     ''' The designer's text box. With RegMode None and a RegKeyValueKey it keeps its text in the
     ''' registry (section RegKeyAppKey): it starts with the stored text (InitReg when there is none),
-    ''' and RegSetValue stores the current one. Input is upper case unless UseNativeCasing.
+    ''' and RegSetValue stores the current one. UseNativeCasing False makes input upper case.
     ''' </summary>
     Public Class BExBCTextBox
         Inherits TextBox

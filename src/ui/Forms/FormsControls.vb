@@ -35,7 +35,7 @@ Namespace Global.com.sap.bi.et.wad.ui.Forms
         Inherits System.Windows.Forms.Label
     End Class
 
-    ''' <summary>A label that screen readers reach: it takes part in the tab order.</summary>
+    ''' <summary>The label type of the designer's accessible dialogs (a plain label here).</summary>
     Public Class AccessibleLabel
         Inherits System.Windows.Forms.Label
     End Class

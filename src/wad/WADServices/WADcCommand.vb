@@ -7,7 +7,7 @@ Namespace Global.com.sap.bi.et.wad.WADServices
     ''' Commands that set the parameters of their target item or data provider: the metadata of
     ''' their type says sets="ITE" or sets="DP", and the command holds the parameters in a
     ''' cmd_item_parameters or cmd_data_provider_parameters child whose @type is the target's type.
-    ''' Every function accepts Nothing for the command.
+    ''' The functions (not the Align subs) accept Nothing for the command.
     ''' </summary>
     Public Class WADcCommand
 

@@ -79,12 +79,6 @@ Namespace Global.com.sap.bi.et.wad.WADServices
             Return Nothing
         End Function
 
-        Friend ReadOnly Property Parent() As WADcParameterInstance
-            Get
-                Return mParent
-            End Get
-        End Property
-
         Friend ReadOnly Property Children() As ArrayList
             Get
                 Dim tChildren As New ArrayList
@@ -161,9 +155,7 @@ Namespace Global.com.sap.bi.et.wad.WADServices
         Public ReadOnly Property Value() As String
             Get
                 If mNode IsNot Nothing AndAlso mNode.HasAttribute("value") Then Return mNode.GetAttribute("value")
-                If mPrevious IsNot Nothing AndAlso mPrevious.HasAttribute("value") Then Return mPrevious.GetAttribute("value")
-                If mMD IsNot Nothing Then Return mMD.DefaultValue
-                Return ""
+                Return DefaultValue
             End Get
         End Property
 

@@ -174,7 +174,7 @@ Namespace Global.com.sap.bi.et.wad.WADServices
             Return tDoc
         End Function
 
-        ''' <summary>The document with each namespace declared once, where it is first needed.</summary>
+        ''' <summary>A copy of the document without the namespace declarations that repeat one in scope.</summary>
         Public Shared Function Canonize(ByVal iDoc As XmlDocument) As XmlDocument
             Dim tOut As New StringWriter
             Using tWriter As XmlWriter = XmlWriter.Create(tOut, New XmlWriterSettings With {.NamespaceHandling = NamespaceHandling.OmitDuplicates, .OmitXmlDeclaration = True})

@@ -7,8 +7,8 @@ Imports com.sap.bi.et.wad.WADSnapShots
 Namespace Global.com.sap.bi.et.wad.pageobjects
 
     ''' <summary>
-    ''' Creates the designer's templates. The template created last is the current one, the one
-    ''' the designer edits.
+    ''' Creates the designer's templates. The current template, the one the designer edits, is
+    ''' the one created last that was not kept from becoming current (iSetCurrent).
     ''' </summary>
     Public Class WebTemplateFactory
 
@@ -47,7 +47,7 @@ Namespace Global.com.sap.bi.et.wad.pageobjects
         ''' <summary>A blank template: an empty bi:bisp document.</summary>
         Public Function CreateNewTemplate(ByVal iFlag As Boolean, ByVal iArg2 As String, ByVal iArg3 As String) As WebTemplate
             Dim tTemplate As New WebTemplate
-            tTemplate.SetXMLFromStringDirect("<bi:bisp xmlns:bi=""http://xml.sap.com/2005/01/bi/wad/bisp"" />")
+            tTemplate.SetXMLFromStringDirect("<bi:bisp " & BINamespaceManager.standardnmsdeclaration & " />")
             Return Register(tTemplate)
         End Function
 
