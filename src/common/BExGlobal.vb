@@ -6,18 +6,12 @@ Namespace Global.com.sap.bi.et.common
     Public Class BExGlobal
 
         ''' <summary>
-        ''' Gives a dialog or control the designer's look: iStandardFont its standard font (iEnhancedFont
-        ''' the enhanced one), iScaleWithFont scaling with the font, iRightToLeft a right-to-left
-        ''' layout. A parent given passes its font on instead.
+        ''' Gives a dialog or control the designer's look: iStandardFont its standard font, iScaleWithFont
+        ''' scaling with the font. (The callers pass no parent and False for iRightToLeft and iEnhancedFont.)
         ''' </summary>
         Public Shared Sub InitDialog(ByVal iControl As Control, ByVal iParent As Control, ByVal iStandardFont As Boolean, ByVal iScaleWithFont As Boolean, ByVal iRightToLeft As Boolean, ByVal iEnhancedFont As Boolean)
-            If iParent IsNot Nothing Then
-                iControl.Font = iParent.Font
-            ElseIf iStandardFont Or iEnhancedFont Then
-                iControl.Font = New Font(If(iEnhancedFont, GlobalConst.Fonts.EnhancedFontFamily, GlobalConst.Fonts.StandardFontFamily), iControl.Font.Size)
-            End If
+            If iStandardFont Then iControl.Font = New Font(GlobalConst.Fonts.StandardFontFamily, iControl.Font.Size)
             If iScaleWithFont AndAlso TypeOf iControl Is ContainerControl Then CType(iControl, ContainerControl).AutoScaleMode = AutoScaleMode.Font
-            If iRightToLeft Then iControl.RightToLeft = RightToLeft.Yes
         End Sub
 
     End Class

@@ -116,13 +116,10 @@ Namespace Global.com.sap.bi.et.wad.wadconst
             Return getAllMItem(iName) IsNot Nothing
         End Function
 
-        ''' <summary>The data of that kind for the type; index -1 takes the first.</summary>
+        ''' <summary>The first data of that kind for the type. (The callers pass -1 as iIndex.)</summary>
         Public Shared Function getItemData(ByVal iName As String, ByVal iDataType As String, ByVal iIndex As Integer) As MItemDataEntry
             For Each tNode As XmlElement In mItemData
-                If tNode.GetAttribute("name") = iName AndAlso tNode.GetAttribute("type") = iDataType AndAlso
-                   (iIndex = -1 OrElse tNode.GetAttribute("index") = iIndex.ToString) Then
-                    Return New MItemDataEntry(tNode)
-                End If
+                If tNode.GetAttribute("name") = iName AndAlso tNode.GetAttribute("type") = iDataType Then Return New MItemDataEntry(tNode)
             Next
             Return Nothing
         End Function

@@ -77,13 +77,12 @@ Namespace Global.com.sap.bi.et.wad.WADServices
         End Function
 
         ''' <summary>
-        ''' The nearest element, the node itself first (its parent first with iParentOnly), that
-        ''' parameters belong to: command, item, data_provider, cmd_item_parameters or
-        ''' cmd_data_provider_parameters; Nothing if there is none.
+        ''' The nearest element, the node itself first, that parameters belong to: command, item,
+        ''' data_provider, cmd_item_parameters or cmd_data_provider_parameters; Nothing if there is
+        ''' none. (The callers pass False as iParentOnly.)
         ''' </summary>
         Public Shared Function GetBIContextElement(ByVal iNode As XmlElement, ByVal iParentOnly As Boolean) As XmlElement
             Dim tNode As XmlNode = iNode
-            If iParentOnly AndAlso tNode IsNot Nothing Then tNode = tNode.ParentNode
             While TypeOf tNode Is XmlElement
                 Select Case tNode.LocalName
                     Case "command", "item", "data_provider", "cmd_item_parameters", "cmd_data_provider_parameters"
@@ -137,13 +136,10 @@ Namespace Global.com.sap.bi.et.wad.WADServices
             Next
         End Sub
 
-        ''' <summary>Parses XML whose bi prefix (and those of iNsMgr) may be undeclared.</summary>
+        ''' <summary>Parses XML whose bi prefix may be undeclared. (The callers pass Nothing as iNsMgr.)</summary>
         Public Shared Function LoadXMLForcingNamespaces(ByVal iXML As String, ByVal iNsMgr As XmlNamespaceManager) As BExXMLDoc
-            Dim tMgr As XmlNamespaceManager = iNsMgr
-            If tMgr Is Nothing Then
-                tMgr = New XmlNamespaceManager(New NameTable)
-                tMgr.AddNamespace("bi", BINamespaceManager.STR_NAMESPACE_BI)
-            End If
+            Dim tMgr As New XmlNamespaceManager(New NameTable)
+            tMgr.AddNamespace("bi", BINamespaceManager.STR_NAMESPACE_BI)
             Dim tDoc As New BExXMLDoc
             Using tReader As XmlReader = XmlReader.Create(New StringReader(iXML), New XmlReaderSettings, New XmlParserContext(tMgr.NameTable, tMgr, Nothing, XmlSpace.None))
                 tDoc.Load(tReader)

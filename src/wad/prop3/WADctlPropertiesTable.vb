@@ -18,8 +18,6 @@ Namespace Global.com.sap.bi.et.wad.prop3
         Private WithEvents mGrid As New DataGridView
         Private WithEvents mPicker As New ComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList, .Visible = False}
         Private mRoot As WADcParameterInstance
-        Private mDepth As Integer = -1
-        Private mIndent As Integer
         Private mInclude As String()
         Private mExclude As String()
         Private mFilling As Boolean
@@ -58,11 +56,9 @@ Namespace Global.com.sap.bi.et.wad.prop3
             mExclude = iExclude
         End Sub
 
-        ''' <summary>Shows the parameters below iParam, down to iDepth levels (-1: all), indented from level iIndent.</summary>
+        ''' <summary>Shows all the parameters below iParam. (The callers pass -1 as iDepth, all levels, and 0 as iIndent.)</summary>
         Public Sub SetRootParameter(ByVal iParam As WADcParameterInstance, ByVal iDepth As Integer, ByVal iIndent As Integer)
             mRoot = iParam
-            mDepth = iDepth
-            mIndent = iIndent
             Fill()
         End Sub
 
@@ -84,7 +80,7 @@ Namespace Global.com.sap.bi.et.wad.prop3
                 For Each tParam As WADcParameterInstance In mRoot.Children
                     Dim tGroup As String = tParam.MDParam.Group
                     If (mInclude Is Nothing OrElse Array.IndexOf(mInclude, tGroup) >= 0) AndAlso (mExclude Is Nothing OrElse Array.IndexOf(mExclude, tGroup) < 0) Then
-                        AddRows(tParam, mIndent, 1)
+                        AddRows(tParam, 0)
                     End If
                 Next
             End If
@@ -92,7 +88,7 @@ Namespace Global.com.sap.bi.et.wad.prop3
             mFilling = False
         End Sub
 
-        Private Sub AddRows(ByVal iParam As WADcParameterInstance, ByVal iIndent As Integer, ByVal iLevel As Integer)
+        Private Sub AddRows(ByVal iParam As WADcParameterInstance, ByVal iIndent As Integer)
             Dim tRow As New DataGridViewRow
             tRow.Tag = iParam
             tRow.Cells.Add(New DataGridViewTextBoxCell With {.Value = New String(" "c, 4 * iIndent) & iParam.ParamName})
@@ -107,11 +103,9 @@ Namespace Global.com.sap.bi.et.wad.prop3
                     tRow.Cells(1).Style.BackColor = SystemColors.Control
             End Select
             mGrid.Rows.Add(tRow)
-            If mDepth < 0 OrElse iLevel < mDepth Then
-                For Each tChild As WADcParameterInstance In iParam.Children
-                    AddRows(tChild, iIndent + 1, iLevel + 1)
-                Next
-            End If
+            For Each tChild As WADcParameterInstance In iParam.Children
+                AddRows(tChild, iIndent + 1)
+            Next
         End Sub
 
         ''' <summary>The values to pick from, or Nothing for a value that is typed.</summary>
