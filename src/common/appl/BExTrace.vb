@@ -1,5 +1,3 @@
-Imports System.Diagnostics
-
 Namespace Global.com.sap.bi.et.common.appl
 
     ''' <summary>The application trace: a prefix naming the application and its trace switch.</summary>
