@@ -4,7 +4,6 @@ Imports System.Xml
 Imports com.sap.bi.et.common
 Imports com.sap.bi.et.common.bicommon
 Imports com.sap.bi.et.common.F4Service
-Imports com.sap.bi.et.selector.api
 Imports com.sap.bi.et.wad.pageobjects
 Imports com.sap.bi.et.wad.RTFIntellisense
 Imports com.sap.bi.et.wad.WADBackend
@@ -16,22 +15,6 @@ Imports com.sap.bi.et.wad.wiz
 ''' The host's part: a main window, the backend stand-in pointed at a repository (WAD_REPOSITORY, by
 ''' default the one beside the example), the template named on the command line, one job run on it,
 ''' and the resulting template (or value) printed to standard output. The jobs: see README.md.
-'''   example functionname TEMPLATE PARAMNAME   the "Choose Function" dialog on that bi:param
-'''   example maintainitem TEMPLATE ITEMNAME     the parameters of that bi:item in the property grid
-'''   example selector TEMPLATE ITEMNAME PARAMNAME  the member selector for that parameter of the item
-'''   example newtemplate                         the "New Web Template" dialog; prints the template chosen
-'''   example wizard PATTERNTEMPLATE              the pattern wizard on that template; prints it expanded
-'''   example text TEMPLATE ITEMNAME PARAMNAME     the text dialog on that parameter of the item
-'''   example uri TEMPLATE ITEMNAME PARAMNAME      the URI dialog (URL, MIME file or commands) on it
-'''   example script TEMPLATE ITEMNAME PARAMNAME   the script dialog on it
-'''   example f4 TEMPLATE KEY [VALUE]            the F4 service of that key run on the value; prints its result
-'''   example pick TEMPLATE TYPE [VALUE]         the open dialog of F4:TYPE (BTMP BITM PLSE PLSQ OD:QV ...); prints the choice
-'''   example f4param TEMPLATE CONTEXT PARAMNAME the property grid's F4 on that parameter of the item, data provider or command
-'''   example characteristic TEMPLATE STATE:OBJECT:CHAR  the characteristics of the object; prints the one chosen
-'''   example itemproperty TEMPLATE ITEMNAME     the item, escaped, through F4DialogReturnItemProperty; prints it escaped
-'''   example planningfunction TEMPLATE          picks the function of the execute-planning-function command
-'''   example customitem TEMPLATE ITEMNAME       the hosted editor of a chart or report item
-'''   example rtfvaluehelp TEMPLATE URN           the rich-text editor's extended value help of a biwad:// URN
 ''' </summary>
 Module Program
 
@@ -54,13 +37,8 @@ Module Program
         Dim tResult As Object = tDoc, tMsg As String = "", tName As String = "", tSecond As String = ""
 
         Select Case args(0).ToLowerInvariant
-            Case "functionname"
-                Dim tParam As XmlElement = FindParam(tDoc, args(2))
-                WADdlgFunctionName.Run(tDoc, tParam, CType(tParam.ParentNode, XmlElement), BExWindowController.MainForm)
-            Case "maintainitem"
-                WADdlgMaintainMItem.MaintainItem(FindNamed(tDoc, "item", args(2)), BExWindowController.MainForm)
-            Case "selector"
-                SelectMember(FindNamed(tDoc, "item", args(2)), args(3))
+            Case "functionname" : WADdlgFunctionName.Run(tDoc, FindNamed(tDoc, "param", args(2)), CType(FindNamed(tDoc, "param", args(2)).ParentNode, XmlElement), BExWindowController.MainForm)
+            Case "maintainitem" : WADdlgMaintainMItem.MaintainItem(FindNamed(tDoc, "item", args(2)), BExWindowController.MainForm)
             Case "loadtemplate" : tResult = If(CObj(WADWizTemplateShared.LoadTemplate(tFile, tMsg)), tMsg)
             Case "generatetemplate" : tResult = WADWizTemplateShared.GenerateTemplate(WADWizTemplateShared.LoadTemplate(tFile, tMsg), Path.GetFullPath(args(2)), tMsg) & " " & tMsg
             Case "templatetype" : tResult = If(WADWizTemplateShared.FindTemplateType(tFile)?.CWTypeName, "unknown type")
@@ -77,7 +55,7 @@ Module Program
             Case "script" : EditScript(tDoc, ItemParam(tDoc, args))
             Case "f4" : tResult = F4(args(2), If(args.Length > 3, args(3), ""))
             Case "pick" : tResult = F4("F4:" & args(2), If(args.Length > 3, args(3), ""))
-            Case "f4param" : F4Param(CType(tDoc.SelectSingleNode("//bi:*[not(self::bi:param)][@name='" & args(2) & "' or @type='" & args(2) & "']//bi:param[@name='" & args(3) & "']", BINamespaceManager.xmlnsmgr), XmlElement))
+            Case "f4param", "selector" : F4Param(CType(tDoc.SelectSingleNode("//bi:*[not(self::bi:param)][@name='" & args(2) & "' or @type='" & args(2) & "']//bi:param[@name='" & args(3) & "']", BINamespaceManager.xmlnsmgr), XmlElement))
             Case "characteristic" : tResult = F4("F4:DP:CHAR", args(2))
             Case "itemproperty" : tResult = F4("F4:BITM:PROP:VALUE", EscapingServices.HTMLEncode(FindNamed(tDoc, "item", args(2)).OuterXml))
             Case "planningfunction" : F4Param(CType(tDoc.SelectSingleNode("//bi:command[@type='EXECUTE_PLANNING_FUNCTION']/bi:param[@name='PLANNING_FUNCTION']", BINamespaceManager.xmlnsmgr), XmlElement)) : PrintMessages()
@@ -90,10 +68,6 @@ Module Program
 
         Print(tResult)
     End Sub
-
-    Private Function FindParam(ByVal iDoc As XmlDocument, ByVal iName As String) As XmlElement
-        Return CType(iDoc.SelectSingleNode("//bi:param[@name='" & iName & "']", BINamespaceManager.xmlnsmgr), XmlElement)
-    End Function
 
     Private Function FindNamed(ByVal iDoc As XmlDocument, ByVal iKind As String, ByVal iName As String) As XmlElement
         Return CType(iDoc.SelectSingleNode("//bi:" & iKind & "[@name='" & iName & "']", BINamespaceManager.xmlnsmgr), XmlElement)
@@ -131,20 +105,6 @@ Module Program
         Dim tItem As XmlElement = CType(iParam.ParentNode, XmlElement)
         Dim tDefault As XmlElement = WADcParameterSet.getParameterSet(tItem, WADPreviousNodeServices.getBIPreviousElement(tItem), Nothing).getParameterInstanceOfChildNode(iParam).PreviousNode
         WADdlgEscaped.Run(iDoc, iParam, tItem, BExWindowController.MainForm, tDefault)
-    End Sub
-
-    ''' <summary>What the property grid's F4 does for a parameter that triggers the member selector: the member picked becomes its value.</summary>
-    Private Sub SelectMember(ByVal iItem As XmlElement, ByVal iParamName As String)
-        Dim tParam As WADcParameterInstance = WADcParameterSet.getParameterSet(iItem, Nothing, WebTemplateFactory.CurTemplate).getParameterInstanceOfChildNode(iItem.SelectSingleNode(".//bi:param[@name='" & iParamName & "']", BINamespaceManager.xmlnsmgr))
-        If Not WADSelectorIntegration.IsSelectorTriggerParameter(iItem.GetAttribute("type"), tParam, False) OrElse Not WADSelectorIntegration.IsSelectorContextProvided(tParam) Then Return
-        Dim tQuery As String = Nothing, tStructure As Boolean = False
-        Dim tContext As SelContext = WADSelectorHost.MapParameterTreeToSelectorContext(tParam, tQuery)
-        If tContext Is Nothing Then Return
-        Dim tResult As ISelFullSelectedValues = WADSelectorHost.CallSelectorForContext(tContext, tStructure, tQuery)
-        If tStructure Then Console.Error.WriteLine("a structure: no member selector, it asks for the dynamic call")
-        If tResult Is Nothing Then Return
-        Dim tValue As String = WADSelectorHost.MapSelectorResultToParameterValue(tResult, tParam)
-        tParam.setValue(tValue, tValue)
     End Sub
 
     ''' <summary>The wizard in the main window on the template; its document expanded on Finish, nothing on Cancel.</summary>

@@ -36,7 +36,7 @@ Namespace Global.com.sap.bi.et.wad.WADBackend
         ''' <summary>The save dialog of a template: the technical name to store it under, Nothing on cancel.</summary>
         Public Shared Function CallSaveDialogForTemplate(ByRef aTechName As String, ByRef aText As String, ByVal iOwner As Form, ByVal iReserved As Boolean) As WADObjectSaveContext
             If Not RepositoryDialog.Choose("TEMPLATE", "Save Template", aTechName, aText, iOwner, True) Then Return Nothing
-            Return New WADObjectSaveContext(aTechName, aText)
+            Return New WADObjectSaveContext(aTechName)
         End Function
 
     End Class
@@ -44,11 +44,9 @@ Namespace Global.com.sap.bi.et.wad.WADBackend
     ''' <summary>Where the save dialog said to store an object.</summary>
     Public Class WADObjectSaveContext
         Public ReadOnly Property TechName() As String
-        Public ReadOnly Property Text() As String
 
-        Friend Sub New(ByVal iTechName As String, ByVal iText As String)
+        Friend Sub New(ByVal iTechName As String)
             TechName = iTechName
-            Text = iText
         End Sub
     End Class
 
