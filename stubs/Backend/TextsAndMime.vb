@@ -1,7 +1,7 @@
 ' Stand-in for the backend server's logon language, text pool and MIME repository
 ' (com.sap.bi.et.Communication): the logon language is the language of the repository's settings.xml,
 ' the text pool is TEXTPOOL\BEXTEXTS.xml (<text key="..." langu="EN">text</text>), and the MIME
-' repository is the MIME folder, a MIME path "/sap/bw/x/y.gif" being the file MIME\sap\bw\x\y.gif.
+' repository is the MIME folder, a MIME path "/a/b/y.gif" being the file MIME\a\b\y.gif.
 Imports System.IO
 Imports System.Xml
 
