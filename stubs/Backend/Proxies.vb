@@ -82,8 +82,7 @@ Namespace Global.com.sap.bi.et.Communication.RRXWS
             Dim tParent As XmlNode = tNode.SelectSingleNode(tParentPath, BINamespaceManager.xmlnsmgr)
             Dim tDP As String = Param(tParent, "(ancestor-or-self::*/bi:param[contains(@name,'DATA_PROVIDER_REF')])[last()]")
             Dim tQuery As XmlDocument = CommunicationFactory.LoadObject("QUERY", Param(tContext, "//bi:data_provider[@name='" & tDP & "']//bi:param[@name='QUERY']"))
-            Dim tView As XmlDocument = CommunicationFactory.LoadObject("VIEW", Param(tContext, "//bi:data_provider[@name='" & tDP & "']//bi:param[@name='QUERY_VIEW']"))
-            If tQuery Is Nothing AndAlso tView IsNot Nothing Then tQuery = CommunicationFactory.LoadObject("QUERY", tView.DocumentElement.GetAttribute("query"))
+            If tQuery Is Nothing Then tQuery = CommunicationFactory.LoadObject("QUERY", wad.WADBackend.WADBackendServices.GetQueryFromView(Param(tContext, "//bi:data_provider[@name='" & tDP & "']//bi:param[@name='QUERY_VIEW']")))
             Dim tAttr As String = iParameters.Find(Function(p) p.PARAMETER = "ATR_NAME").VALUE
             Dim tStructure As Boolean = iParameters.Exists(Function(p) p.PARAMETER = "STRUCTURE" AndAlso p.VALUE = "X")
             If tQuery Is Nothing Then

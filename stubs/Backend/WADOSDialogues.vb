@@ -1,5 +1,6 @@
 ' Stand-in for the backend server's logon, open and save dialogs (com.sap.bi.et.wad.WADBackend):
 ' they list the local repository's objects (RepositoryDialog) and give back the chosen names.
+Imports com.sap.bi.et.common.BExObjects
 Imports com.sap.bi.et.Communication
 Imports com.sap.bi.et.wad.wadconst
 
@@ -23,14 +24,14 @@ Namespace Global.com.sap.bi.et.wad.WADBackend
 
         ''' <summary>Picks a query; aCubeName is its InfoProvider.</summary>
         Public Shared Function OpenQuery(ByRef aQueryName As String, ByRef aCubeName As String, ByVal iOwner As Form) As Boolean
-            If Not RepositoryDialog.Choose("QUERY", "Open Query", aQueryName, "", iOwner) Then Return False
+            If Not OpenSimpleObject(BExObjectType.BExObjTypeQuery, aQueryName, iOwner) Then Return False
             aCubeName = CommunicationFactory.LoadObject("QUERY", aQueryName).DocumentElement.GetAttribute("infoprovider")
             Return True
         End Function
 
         ''' <summary>Picks a view; aText is its description.</summary>
         Public Shared Function OpenView(ByRef aViewName As String, ByRef aText As String, ByVal iOwner As Form) As Boolean
-            Return RepositoryDialog.Choose("VIEW", "Open View", aViewName, aText, iOwner)
+            Return OpenSimpleObject(BExObjectType.VIEW, aViewName, aText, iOwner)
         End Function
 
         ''' <summary>The save dialog of a template: the technical name to store it under, Nothing on cancel.</summary>
