@@ -83,10 +83,14 @@ Module Program
 
     ''' <summary>What the property grid's F4 button does on the parameter: the registry's parameter service on its instance.</summary>
     Private Sub F4Param(ByVal iParam As XmlElement)
-        Dim tContext As XmlElement = WADsBIXDoc.GetBIContextElement(iParam, False)
-        Dim tInstance As WADcParameterInstance = WADcParameterSet.getParameterSet(tContext, WADPreviousNodeServices.getBIPreviousElement(tContext), WebTemplateFactory.CurTemplate).getParameterInstanceOfChildNode(iParam)
-        CType(F4DefaultServiceProvider.DefInstance.ObtainF4Service("F4:PARAM"), F4DialogReturnValuesService).RunF4(New Object() {"F4:PARAMINSTANCE", Nothing, tInstance}, BExWindowController.MainForm)
+        CType(F4DefaultServiceProvider.DefInstance.ObtainF4Service("F4:PARAM"), F4DialogReturnValuesService).RunF4(New Object() {"F4:PARAMINSTANCE", Nothing, Instance(iParam)}, BExWindowController.MainForm)
     End Sub
+
+    ''' <summary>The parameter instance of the bi:param, with the defaults of its context beside it, as the property grid has it.</summary>
+    Private Function Instance(ByVal iParam As XmlElement) As WADcParameterInstance
+        Dim tContext As XmlElement = WADsBIXDoc.GetBIContextElement(iParam, False)
+        Return WADcParameterSet.getParameterSet(tContext, WADPreviousNodeServices.getBIPreviousElement(tContext), WebTemplateFactory.CurTemplate).getParameterInstanceOfChildNode(iParam)
+    End Function
 
     ''' <summary>The current messages of the server, one a line.</summary>
     Private Sub PrintMessages()
@@ -103,8 +107,7 @@ Module Program
     ''' <summary>The script dialog on the item's parameter, with the default of the item's type beside it.</summary>
     Private Sub EditScript(ByVal iDoc As XmlDocument, ByVal iParam As XmlElement)
         Dim tItem As XmlElement = CType(iParam.ParentNode, XmlElement)
-        Dim tDefault As XmlElement = WADcParameterSet.getParameterSet(tItem, WADPreviousNodeServices.getBIPreviousElement(tItem), Nothing).getParameterInstanceOfChildNode(iParam).PreviousNode
-        WADdlgEscaped.Run(iDoc, iParam, tItem, BExWindowController.MainForm, tDefault)
+        WADdlgEscaped.Run(iDoc, iParam, tItem, BExWindowController.MainForm, Instance(iParam).PreviousNode)
     End Sub
 
     ''' <summary>The wizard in the main window on the template; its document expanded on Finish, nothing on Cancel.</summary>
@@ -126,14 +129,8 @@ Module Program
     ''' <summary>A template or document as indented XML, anything else as its text.</summary>
     Private Sub Print(ByVal iResult As Object)
         If TypeOf iResult Is WebTemplate Then iResult = CType(iResult, WebTemplate).XML
-        If TypeOf iResult Is XmlNode Then
-            Dim tSettings As New XmlWriterSettings With {.Indent = True, .OmitXmlDeclaration = True}
-            Using tWriter As XmlWriter = XmlWriter.Create(Console.Out, tSettings)
-                CType(iResult, XmlNode).WriteTo(tWriter)
-            End Using
-        Else
-            Console.Write(iResult)
-        End If
+        If TypeOf iResult Is XmlNode Then iResult = BExXMLServices.BExXMLShared.IndentString(CType(iResult, XmlNode))
+        Console.Write(iResult)
         Console.WriteLine()
     End Sub
 
