@@ -33,14 +33,19 @@ Module Program
         WADsRTFF4Services.starter = True
         Dim tDoc As XmlDocument = WebTemplateFactory.DefInstance.CreateNewTemplate(False, "", "").XML
         Dim tFile As String = If(args.Length > 1, Path.GetFullPath(args(1)), Nothing)
-        If File.Exists(tFile) Then tDoc.Load(tFile)
-        Dim tResult As Object = tDoc, tMsg As String = "", tName As String = "", tSecond As String = ""
+        Try
+            If File.Exists(tFile) Then tDoc.Load(tFile)
+        Catch ex As XmlException
+            ' The jobs that read the file by its name hand it to the library, which reports on it.
+            If Array.IndexOf({"loadtemplate", "generatetemplate", "templatetype"}, args(0).ToLowerInvariant) < 0 Then Fail(ex.Message)
+        End Try
+        Dim tResult As Object = tDoc, tMsg As String = "", tName As String = "", tSecond As String = "", tTemplate As WebTemplate
 
         Select Case args(0).ToLowerInvariant
             Case "functionname" : WADdlgFunctionName.Run(tDoc, FindNamed(tDoc, "param", args(2)), CType(FindNamed(tDoc, "param", args(2)).ParentNode, XmlElement), BExWindowController.MainForm)
             Case "maintainitem" : WADdlgMaintainMItem.MaintainItem(FindNamed(tDoc, "item", args(2)), BExWindowController.MainForm)
             Case "loadtemplate" : tResult = If(CObj(WADWizTemplateShared.LoadTemplate(tFile, tMsg)), tMsg)
-            Case "generatetemplate" : tResult = WADWizTemplateShared.GenerateTemplate(WADWizTemplateShared.LoadTemplate(tFile, tMsg), Path.GetFullPath(args(2)), tMsg) & " " & tMsg
+            Case "generatetemplate" : tTemplate = WADWizTemplateShared.LoadTemplate(tFile, tMsg) : tResult = (tTemplate IsNot Nothing AndAlso WADWizTemplateShared.GenerateTemplate(tTemplate, Path.GetFullPath(args(2)), tMsg)) & " " & tMsg
             Case "templatetype" : tResult = If(WADWizTemplateShared.FindTemplateType(tFile)?.CWTypeName, "unknown type")
             Case "opentemplate" : tResult = If(CObj(WADWizTemplateShared.OpenTemplate(tMsg)), tMsg)
             Case "uploadtemplate" : WADWizTemplateShared.UploadTemplate(WADWizTemplateShared.LoadTemplate(tFile, tMsg), tMsg, tName, BExWindowController.MainForm) : tResult = tMsg & " " & tName
@@ -53,37 +58,53 @@ Module Program
             Case "text" : WADdlgBIText.Run(tDoc, Nothing, ItemParam(tDoc, args), BExWindowController.MainForm)
             Case "uri" : WADdlgBIURN.Run(tDoc, Nothing, ItemParam(tDoc, args), BExWindowController.MainForm)
             Case "script" : EditScript(tDoc, ItemParam(tDoc, args))
-            Case "f4" : tResult = F4(args(2), If(args.Length > 3, args(3), ""))
+            Case "f4" : If args(2) = "F4:COMMAND" Then F4Values("F4:COMMAND", tDoc, Found(tDoc.SelectSingleNode("//bi:command[@type='" & args(3) & "']", BINamespaceManager.xmlnsmgr), "command " & args(3))) Else tResult = F4(args(2), If(args.Length > 3, args(3), ""))
             Case "pick" : tResult = F4("F4:" & args(2), If(args.Length > 3, args(3), ""))
-            Case "f4param", "selector" : F4Param(CType(tDoc.SelectSingleNode("//bi:*[not(self::bi:param)][@name='" & args(2) & "' or @type='" & args(2) & "']//bi:param[@name='" & args(3) & "']", BINamespaceManager.xmlnsmgr), XmlElement))
+            Case "f4param", "selector" : F4Param(Found(tDoc.SelectSingleNode("//bi:*[not(self::bi:param)][@name='" & args(2) & "' or @type='" & args(2) & "']//bi:param[@name='" & args(3) & "']", BINamespaceManager.xmlnsmgr), "param " & args(3) & " in " & args(2)))
             Case "characteristic" : tResult = F4("F4:DP:CHAR", args(2))
             Case "itemproperty" : tResult = F4("F4:BITM:PROP:VALUE", EscapingServices.HTMLEncode(FindNamed(tDoc, "item", args(2)).OuterXml))
-            Case "planningfunction" : F4Param(CType(tDoc.SelectSingleNode("//bi:command[@type='EXECUTE_PLANNING_FUNCTION']/bi:param[@name='PLANNING_FUNCTION']", BINamespaceManager.xmlnsmgr), XmlElement)) : PrintMessages()
+            Case "planningfunction" : F4Param(Found(tDoc.SelectSingleNode("//bi:command[@type='EXECUTE_PLANNING_FUNCTION']/bi:param[@name='PLANNING_FUNCTION']", BINamespaceManager.xmlnsmgr), "command EXECUTE_PLANNING_FUNCTION")) : PrintMessages()
             Case "customitem" : If WADsF4GUIServices.isCustomDialogItem(FindNamed(tDoc, "item", args(2))) Then WADsF4GUIServices.CallCustomItemDialog(FindNamed(tDoc, "item", args(2)), BExWindowController.MainForm)
             Case "rtfvaluehelp" : With WADRTFISEditor.RequestExtendedValueHelp(Nothing, args(2)) : tResult = .Result.ToString & " " & String.Join(",", If(.ResultValues, New String() {})) : End With
-            Case Else
-                Console.Error.WriteLine("unknown job: " & args(0))
-                Environment.Exit(2)
+            Case Else : Fail("unknown job: " & args(0))
         End Select
 
         Print(tResult)
     End Sub
 
     Private Function FindNamed(ByVal iDoc As XmlDocument, ByVal iKind As String, ByVal iName As String) As XmlElement
-        Return CType(iDoc.SelectSingleNode("//bi:" & iKind & "[@name='" & iName & "']", BINamespaceManager.xmlnsmgr), XmlElement)
+        Return Found(iDoc.SelectSingleNode("//bi:" & iKind & "[@name='" & iName & "']", BINamespaceManager.xmlnsmgr), iKind & " " & iName)
     End Function
+
+    ''' <summary>The node looked up, as an element; without one the template lacks what iWhat names: that is said, and the example ends.</summary>
+    Private Function Found(ByVal iNode As XmlNode, ByVal iWhat As String) As XmlElement
+        If iNode Is Nothing Then Fail("the template has no " & iWhat)
+        Return CType(iNode, XmlElement)
+    End Function
+
+    ''' <summary>The message on standard error, and the end of the example with exit code 2.</summary>
+    Private Sub Fail(ByVal iMessage As String)
+        Console.Error.WriteLine(iMessage)
+        Environment.Exit(2)
+    End Sub
 
     ''' <summary>The registry's F4 service of the key (one of its own, else a column's F4SERVICE) run on the value (several values: comma-separated).</summary>
     Private Function F4(ByVal iKey As String, ByVal iValue As String) As String
         Dim tService As Object = F4DefaultServiceProvider.DefInstance.ObtainF4Service(iKey)
         If tService Is Nothing Then tService = F4DefaultServiceProvider.DefInstance.ObtainF4Service(CType(New XmlDocument().ReadNode(XmlReader.Create(New IO.StringReader("<column F4SERVICE=""" & iKey & """/>"))), XmlElement))
+        If tService Is Nothing Then Fail("no F4 service for the key " & iKey)
         If TypeOf tService Is F4DialogReturnValuesService Then Return String.Join(",", CType(tService.RunF4(iValue.Split(","c), BExWindowController.MainForm), Object()))
         Return tService.RunF4(iValue, BExWindowController.MainForm)
     End Function
 
     ''' <summary>What the property grid's F4 button does on the parameter: the registry's parameter service on its instance.</summary>
     Private Sub F4Param(ByVal iParam As XmlElement)
-        CType(F4DefaultServiceProvider.DefInstance.ObtainF4Service("F4:PARAM"), F4DialogReturnValuesService).RunF4(New Object() {"F4:PARAMINSTANCE", Nothing, Instance(iParam)}, BExWindowController.MainForm)
+        F4Values("F4:PARAM", "F4:PARAMINSTANCE", Nothing, Instance(iParam))
+    End Sub
+
+    ''' <summary>The registry's service of the key for several values run on the values.</summary>
+    Private Sub F4Values(ByVal iKey As String, ByVal ParamArray iValues As Object())
+        CType(F4DefaultServiceProvider.DefInstance.ObtainF4Service(iKey), F4DialogReturnValuesService).RunF4(iValues, BExWindowController.MainForm)
     End Sub
 
     ''' <summary>The parameter instance of the bi:param, with the defaults of its context beside it, as the property grid has it.</summary>
@@ -101,7 +122,7 @@ Module Program
 
     ''' <summary>The bi:param named args(3) of the bi:item named args(2).</summary>
     Private Function ItemParam(ByVal iDoc As XmlDocument, ByVal args As String()) As XmlElement
-        Return CType(FindNamed(iDoc, "item", args(2)).SelectSingleNode("bi:param[@name='" & args(3) & "']", BINamespaceManager.xmlnsmgr), XmlElement)
+        Return Found(FindNamed(iDoc, "item", args(2)).SelectSingleNode("bi:param[@name='" & args(3) & "']", BINamespaceManager.xmlnsmgr), "param " & args(3) & " in item " & args(2))
     End Function
 
     ''' <summary>The script dialog on the item's parameter, with the default of the item's type beside it.</summary>

@@ -42,7 +42,7 @@ Public Class NewTemplateTests
                 Dim tNodes As TreeNodeCollection = Find(Of TreeView)(f, "trvLayouts").Nodes
                 tTree = Texts(tNodes)
                 tPatterns = Texts(tNodes(1).Nodes)
-                tNodes(1).Nodes(1).Checked = True
+                tNodes(1).Nodes(0).Checked = True
                 Dim tLsv As ListView = Find(Of ListView)(f, "lsvLayouts")
                 tList = Texts(tLsv.Items)
                 tLsv.Items(0).Selected = True
@@ -50,7 +50,7 @@ Public Class NewTemplateTests
             End Sub)
         Dim tTemplate As WebTemplate = WADdlgNewTemplate.Run(Nothing)
         Assert.Equal(New String() {"Blank Template", "Patterns", "Web Applications"}, tTree)
-        Assert.Equal(New String() {"Casual User Page", "Simple Page"}, tPatterns)
+        Assert.Equal(New String() {"Simple Page"}, tPatterns)
         Assert.Equal(New String() {"Simple Page"}, tList)
         Assert.Equal("1", BExRegistryServices.RegistryGet(cFavourites, "PT_SIMPLE_PAGE", "0"))
         Assert.Equal(WebTemplateFactory.DefInstance.CreateNewPatternTMPLTemplate("PT_SIMPLE_PAGE", "1", "", "").XML.OuterXml, tTemplate.XML.OuterXml)

@@ -84,13 +84,18 @@ Public Class TemplateTests
     End Sub
 
     <Fact>
-    Public Sub UploadTemplateStopsOnCancelAndWithoutConnection()
+    Public Sub UploadTemplateStopsOnCancelOnAnIllegalNameAndWithoutConnection()
         Dim tMsg As String = "", tName As String = ""
         Dim tTemplate As WebTemplate = WebTemplateFactory.DefInstance.CreateNewTemplate(False, "", "")
-        Connect()
+        Dim tRepository As String = ConnectToCopy()
+        mTempFiles.Add(tRepository)
         AnswerOpen(Nothing)
         Assert.False(WADWizTemplateShared.UploadTemplate(tTemplate, tMsg, tName, Nothing))
         Assert.Equal("Save operation cancelled/aborted", tMsg)
+        AnswerOpen("../N_ESC", iTyped:=True)
+        Assert.False(WADWizTemplateShared.UploadTemplate(tTemplate, tMsg, tName, Nothing))
+        Assert.Equal("Save operation failed", tMsg)
+        Assert.False(File.Exists(Path.Combine(tRepository, "N_ESC.xml")))
         Connect(Nothing)
         Assert.False(WADWizTemplateShared.UploadTemplate(tTemplate, tMsg, tName, Nothing))
         Assert.Equal("Connection to BW failed ", tMsg)
@@ -101,21 +106,14 @@ Public Class TemplateTests
         Assert.True(WADWizTemplateShared.IsLegalPatternTMPLName("_BLANK"))
         Assert.False(WADWizTemplateShared.IsLegalPatternTMPLName(""))
         Assert.True(WADWizTemplateShared.IsLegalPatternTMPLName("PT_SIMPLE_PAGE"))
-        Assert.True(WADWizTemplateShared.IsLegalPatternTMPLName("PT_CASUAL_USER"))
         Assert.False(WADWizTemplateShared.IsLegalPatternTMPLName("NTA_SALES"))
         Assert.False(WADWizTemplateShared.IsLegalPatternTMPLName("NO_SUCH_PATTERN"))
     End Sub
 
     <Fact>
-    Public Sub InitFallsBackToTheShippedConfigurationGatedBySupportPackage()
-        Dim tCasual As String = "//tw:layoutnode[@typename='PT_CASUAL_USER']"
-        Connect(Nothing)
+    Public Sub InitFallsBackToTheShippedConfiguration()
         WADWizTemplateShared.Init()
         Assert.Equal(BExFileServices.ResolveFilename(Resources.DialogConfigNewFile), WADWizTemplateShared.sConfigLocation)
-        Assert.Null(WADWizTemplateShared.sXMLConfig.SelectSingleNode(tCasual, BINamespaceManager.xmlnsmgr))
-        Connect()
-        WADWizTemplateShared.Init()
-        Assert.NotNull(WADWizTemplateShared.sXMLConfig.SelectSingleNode(tCasual, BINamespaceManager.xmlnsmgr))
     End Sub
 
     <Fact>

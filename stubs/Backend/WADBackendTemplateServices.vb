@@ -25,9 +25,9 @@ Namespace Global.com.sap.bi.et.wad.WADBackend
             Return tTemplate
         End Function
 
-        ''' <summary>Stores the template file in the repository under the context's technical name.</summary>
+        ''' <summary>Stores the template file in the repository under the context's technical name: like the server, only a name of letters, digits and underscores.</summary>
         Public Shared Function UploadTemplate(ByVal iFileName As String, ByVal iContext As WADObjectSaveContext) As Boolean
-            If Not CommunicationFactory.Connected Then Return False
+            If Not CommunicationFactory.Connected OrElse iContext.TechName = "" OrElse Not iContext.TechName.All(Function(c) Char.IsLetterOrDigit(c) OrElse c = "_"c) Then Return False
             Try
                 File.Copy(BExFileServices.ResolveFilename(iFileName), Path.Combine(CommunicationFactory.Repository, "TEMPLATE", iContext.TechName & ".xml"), True)
                 Return True

@@ -15,7 +15,13 @@ Namespace Global.com.sap.bi.et.wad.hosted
             Dim tXML As String = BExXMLShared.IndentString(iItemNode)
             If Not iServices.EditXML(tXML) Then Return IWADHostedForm.EnumMaintainItemRc.RC_CANCEL
             Dim tEdited As New XmlDocument
-            tEdited.LoadXml(tXML)
+            Try
+                tEdited.LoadXml(tXML)
+            Catch ex As XmlException
+                ' XML that is not well-formed leaves the item as it was, as on Cancel.
+                Message.MsgBox(ex.Message, MsgBoxStyle.Exclamation)
+                Return IWADHostedForm.EnumMaintainItemRc.RC_CANCEL
+            End Try
             BExXMLShared.AlignChildren(iItemNode, tEdited.DocumentElement)
             Return IWADHostedForm.EnumMaintainItemRc.RC_OK_WAIT
         End Function
