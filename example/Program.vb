@@ -23,6 +23,8 @@ Module Program
             Console.Error.WriteLine("usage: example JOB [TEMPLATE] [ARGS...]")
             Environment.Exit(2)
         End If
+        Dim tUsage As String = Nothing
+        If Usages.TryGetValue(If(args(0).ToLowerInvariant = "f4" AndAlso args.Length > 2 AndAlso args(2) = "F4:COMMAND", "f4 F4:COMMAND", args(0).ToLowerInvariant), tUsage) AndAlso args.Length <= tUsage.Split("["c)(0).Trim.Split(" "c).Length Then Fail("usage: example " & args(0).ToLowerInvariant & " " & tUsage)
         Application.EnableVisualStyles()
         Handlers.RegisterUnhandledExceptionsHandlers()
         If Environment.GetEnvironmentVariable("WAD_REPOSITORY") Is Nothing Then Environment.SetEnvironmentVariable("WAD_REPOSITORY", IO.Path.Combine(BExFileServices.GetEntryAssemblyDirectory, "repository"))
@@ -71,6 +73,16 @@ Module Program
 
         Print(tResult)
     End Sub
+
+    ''' <summary>The arguments of each job that reads any, as the README names them (an optional one in brackets); "f4 F4:COMMAND" is f4 on a command type.</summary>
+    Private ReadOnly Usages As New Dictionary(Of String, String) From {
+        {"functionname", "TEMPLATE PARAM"}, {"maintainitem", "TEMPLATE ITEM"}, {"selector", "TEMPLATE ITEM PARAM"},
+        {"commandwizard", "TEMPLATE ITEM PARAM"}, {"commandsequence", "TEMPLATE ITEM PARAM"}, {"text", "TEMPLATE ITEM PARAM"},
+        {"uri", "TEMPLATE ITEM PARAM"}, {"script", "TEMPLATE ITEM PARAM"}, {"loadtemplate", "TEMPLATE"},
+        {"generatetemplate", "TEMPLATE OUTPUT_FILE"}, {"templatetype", "TEMPLATE"}, {"uploadtemplate", "TEMPLATE"}, {"wizard", "TEMPLATE"},
+        {"f4", "TEMPLATE KEY [OLD_VALUE]"}, {"f4 F4:COMMAND", "TEMPLATE F4:COMMAND COMMAND_TYPE"}, {"pick", "TEMPLATE TYPE [OLD_VALUE]"},
+        {"f4param", "TEMPLATE NAME PARAM"}, {"characteristic", "TEMPLATE STATE:OBJECT:CHARACTERISTIC"}, {"itemproperty", "TEMPLATE ITEM"},
+        {"planningfunction", "TEMPLATE"}, {"customitem", "TEMPLATE ITEM"}, {"rtfvaluehelp", "TEMPLATE URN"}}
 
     Private Function FindNamed(ByVal iDoc As XmlDocument, ByVal iKind As String, ByVal iName As String) As XmlElement
         Return Found(iDoc.SelectSingleNode("//bi:" & iKind & "[@name='" & iName & "']", BINamespaceManager.xmlnsmgr), iKind & " " & iName)
@@ -133,6 +145,9 @@ Module Program
 
     ''' <summary>The wizard in the main window on the template; its document expanded on Finish, nothing on Cancel.</summary>
     Private Function RunWizard(ByVal iTemplate As WebTemplate) As XmlDocument
+        ' The designer opens the wizard only on a template of a pattern that its configuration holds.
+        If WADWizTemplateShared.DialogPathNode(iTemplate.CWTypeName) Is Nothing Then Fail("the template is no pattern of the configuration (its bi:pattern type: '" & iTemplate.CWTypeName & "')")
+
         Dim tForm As Form = BExWindowController.MainForm
         Dim tWizard As New WADctlEditViewTemplateWizard With {.Dock = DockStyle.Fill}
         tForm.ClientSize = New Drawing.Size(700, 640)
