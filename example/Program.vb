@@ -19,12 +19,9 @@ Imports com.sap.bi.et.wad.wiz
 Module Program
 
     Sub Main(ByVal args As String())
-        If args.Length < 1 Then
-            Console.Error.WriteLine("usage: example JOB [TEMPLATE] [ARGS...]")
-            Environment.Exit(2)
-        End If
-        Dim tUsage As String = Nothing
-        If Usages.TryGetValue(If(args(0).ToLowerInvariant = "f4" AndAlso args.Length > 2 AndAlso args(2) = "F4:COMMAND", "f4 F4:COMMAND", args(0).ToLowerInvariant), tUsage) AndAlso args.Length <= tUsage.Split("["c)(0).Trim.Split(" "c).Length Then Fail("usage: example " & args(0).ToLowerInvariant & " " & tUsage)
+        If args.Length < 1 Then Fail("usage: example JOB [TEMPLATE] [ARGS...]")
+        Dim tJob As String = args(0).ToLowerInvariant, tUsage As String = Nothing
+        If Usages.TryGetValue(If(tJob = "f4" AndAlso args.Length > 2 AndAlso args(2) = "F4:COMMAND", "f4 F4:COMMAND", tJob), tUsage) AndAlso args.Length <= tUsage.Split("["c)(0).Trim.Split(" "c).Length Then Fail("usage: example " & tJob & " " & tUsage)
         Application.EnableVisualStyles()
         Handlers.RegisterUnhandledExceptionsHandlers()
         If Environment.GetEnvironmentVariable("WAD_REPOSITORY") Is Nothing Then Environment.SetEnvironmentVariable("WAD_REPOSITORY", IO.Path.Combine(BExFileServices.GetEntryAssemblyDirectory, "repository"))
@@ -39,11 +36,12 @@ Module Program
             If File.Exists(tFile) Then tDoc.Load(tFile)
         Catch ex As XmlException
             ' The jobs that read the file by its name hand it to the library, which reports on it.
-            If Array.IndexOf({"loadtemplate", "generatetemplate", "templatetype"}, args(0).ToLowerInvariant) < 0 Then Fail(ex.Message)
+            If Array.IndexOf({"loadtemplate", "generatetemplate", "templatetype"}, tJob) < 0 Then Fail(ex.Message)
         End Try
         Dim tResult As Object = tDoc, tMsg As String = "", tName As String = "", tSecond As String = "", tTemplate As WebTemplate
 
-        Select Case args(0).ToLowerInvariant
+        Select Case tJob
+
             Case "functionname" : WADdlgFunctionName.Run(tDoc, FindNamed(tDoc, "param", args(2)), CType(FindNamed(tDoc, "param", args(2)).ParentNode, XmlElement), BExWindowController.MainForm)
             Case "maintainitem" : WADdlgMaintainMItem.MaintainItem(FindNamed(tDoc, "item", args(2)), BExWindowController.MainForm)
             Case "loadtemplate" : tResult = If(CObj(WADWizTemplateShared.LoadTemplate(tFile, tMsg)), tMsg)
