@@ -190,6 +190,7 @@ Public Class WADWizTemplateShared
         If OpenTemplate(FN, cMessage) Then
             Dim lT As WebTemplate = WADBackendTemplateServices.LoadTemplateBW(FN, " ", msTemplateFactory, "c:\", True, False)
             If lT Is Nothing Then
+                Cursor.Current = lCursor
                 Return Nothing
             End If
 
@@ -633,7 +634,7 @@ Public Class WADWizTemplateShared
         While Not lInitialPattern Is Nothing
             ' when the First pattern is empty, our template is destroyed
             If lInitialPattern Is lInitialPattern.OwnerDocument.DocumentElement Then
-                iTemplate.XML.LoadXml("")
+                iTemplate.XML.LoadXml("<bi:bisp xmlns:bi=""http://xml.sap.com/2005/01/bi/wad/bisp"" />")
                 Exit While
             End If
             BExXMLShared.StripNode(lInitialPattern)

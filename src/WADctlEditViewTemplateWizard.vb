@@ -597,8 +597,8 @@ Public Class WADctlEditViewTemplateWizard
 
         End Get
         Set(ByVal Value As pageobjects.WebTemplate)
-            oMyTemplate = Value
             If Not (Value Is oMyTemplate) Then
+                oMyTemplate = Value
                 OnTemplateSet(Value)
             End If
         End Set

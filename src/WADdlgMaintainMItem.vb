@@ -172,7 +172,11 @@ Partial Public Class WADdlgMaintainMItem
     End Sub
 
     Private Sub btnOK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOK.Click
-
+        ' After Back the button reads Next and returns to the parameter page.
+        If mStepNO = 0 Then
+            mStepNO = 1 : ctlMDItemParameter.Visible = True : btnOK.Text = WADR3Text.cOK : btnBack.Visible = True
+            Exit Sub
+        End If
 
         ' A reusable item needs a description, and the dialog stays open until one is entered.
         If Me.MDItemNode.HasAttribute("islibitem") Then
@@ -261,7 +265,7 @@ Partial Public Class WADdlgMaintainMItem
                 End If
             End If
         End If
-        lMDItemMainWiz.mXDOc = iParentNode.OwnerDocument
+        lMDItemMainWiz.mXDOc = If(iParentNode Is Nothing, iDoc, iParentNode.OwnerDocument)
 
         Dim lDiag As System.Windows.Forms.Form = lMDItemMainWiz
         If WADDialogStarter.ShowDialog(lDiag, Nothing, Nothing, Nothing) = DialogResult.OK Then

@@ -28,6 +28,19 @@ Public Class MaintainItemTests
         Assert.Equal("<bi:item type=""ANALYSIS_ITEM"" name=""T"" xmlns:bi=""http://xml.sap.com/2005/01/bi/wad/bisp""><bi:param name=""ROWS"" value=""50"" /><bi:param name=""VISIBLE"" value=""false"" /></bi:item>", tItem.OuterXml)
     End Sub
 
+    ''' <summary>Run without a parent node: the item alone is edited.</summary>
+    <Fact>
+    Public Sub RunWithoutAParentNodeEditsTheItem()
+        Dim tItem As XmlElement = LoadDoc("<bi:item xmlns:bi=""http://xml.sap.com/2005/01/bi/wad/bisp"" type=""ANALYSIS_ITEM"" name=""T"" />").DocumentElement
+        WhenShown(Of WADdlgMaintainMItem)(
+            Sub(f)
+                Find(Of DataGridView)(f, "grdParameters").Rows(2).Cells(1).Value = "30"
+                Click(f, "btnOK")
+            End Sub)
+        Assert.True(WADdlgMaintainMItem.Run(tItem.OwnerDocument, tItem, Nothing, Nothing))
+        Assert.Equal("<bi:item xmlns:bi=""http://xml.sap.com/2005/01/bi/wad/bisp"" type=""ANALYSIS_ITEM"" name=""T""><bi:param name=""ROWS"" value=""30"" /></bi:item>", tItem.OuterXml)
+    End Sub
+
     ''' <summary>The parameter model beneath the grid: a list's values nested below it; another option of a choice drops the old one's parameters, a value below the new one creates its elements.</summary>
     <Fact>
     Public Sub ChoosingAnOptionDropsTheOtherAndANestedValueCreatesItsElements()

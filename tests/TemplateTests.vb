@@ -134,6 +134,9 @@ Public Class TemplateTests
         Assert.True(WADWizTemplateShared.ExpandTemplate(tPlain))
         Assert.Equal("<bi:bisp xmlns:bi=""http://xml.sap.com/2005/01/bi/wad/bisp""><bi:param name=""TITLE"" value=""Mine"" /></bi:bisp>", tPlain.XML.OuterXml)
         Assert.Equal(0, tPlain.TemplateType)
+        tPlain.SetXMLFromStringDirect("<bi:initialpattern xmlns:bi=""http://xml.sap.com/2005/01/bi/wad/bisp""><bi:pattern type=""NO_TRANSFORM"" /></bi:initialpattern>")
+        Assert.True(WADWizTemplateShared.ExpandTemplate(tPlain))
+        Assert.Equal("<bi:bisp xmlns:bi=""http://xml.sap.com/2005/01/bi/wad/bisp"" />", tPlain.XML.OuterXml)
     End Sub
 
 End Class
