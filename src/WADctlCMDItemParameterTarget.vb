@@ -55,7 +55,7 @@ Partial Friend Class WADctlCMDItemParameterTarget
                 oMDItemNode = Value
 
                 If oMDItemNode IsNot Nothing Then
-                    Dim tNodeTarget As XmlElement = WADsBIXDoc.Simple.getParameterNode(oMDItemNode, CType("TARGET_ITEM_REF", String))
+                    Dim tNodeTarget As XmlElement = WADsBIXDoc.Simple.getParameterNode(oMDItemNode, If(WADcCommand.IsSetDPParameterCommand(oMDItemNode), "TARGET_DATA_PROVIDER_REF", "TARGET_ITEM_REF"))
                     If tNodeTarget IsNot Nothing Then
                         ' Snapshot of the current target reference, taken only when a node is
                         ' given, so UpdateItemTypeFromNode reacts only to later changes of the
@@ -376,12 +376,16 @@ Partial Friend Class WADctlCMDItemParameterTarget
         ' only now, when we know that it's one of those comands we are handling, do a string matching...
         ' this functionc could be called on any node change in the node tree
         mUpdateByMe = True
-        Dim tNodeTarget As XmlElement = WADsBIXDoc.Simple.getParameterNode(oMDItemNode, CType("TARGET_ITEM_REF", String))
+        Dim tNodeTarget As XmlElement = WADsBIXDoc.Simple.getParameterNode(oMDItemNode, If(WADcCommand.IsSetDPParameterCommand(oMDItemNode), "TARGET_DATA_PROVIDER_REF", "TARGET_ITEM_REF"))
         ' Acts only when the target reference XML differs from the last snapshot, so unrelated
         ' edits never touch the selected type.
         If tNodeTarget IsNot Nothing AndAlso tNodeTarget.OuterXml <> mLastXML Then
             mLastXML = tNodeTarget.OuterXml
-            tNodeTarget = WADsBIXDoc.dereferenceItemRefToItemNode(tNodeTarget)
+            If WADcCommand.IsSetDPParameterCommand(oMDItemNode) Then
+                tNodeTarget = WADsBIXDoc.dereferenceDPRefToDPNode(tNodeTarget)
+            Else
+                tNodeTarget = WADsBIXDoc.dereferenceItemRefToItemNode(tNodeTarget)
+            End If
             If tNodeTarget IsNot Nothing Then
                 Dim tItemType As String = tNodeTarget.GetAttribute("type")
                 ' A target without a type attribute leaves the selected type unchanged; the
@@ -457,7 +461,7 @@ Partial Friend Class WADctlCMDItemParameterTarget
                     Dim tNodeDP As XmlElement = WADsBIXDoc.Simple.getParameterNode(tNodeCommand, CType("TARGET_DATA_PROVIDER_REF", String))
                     If tNodeDP IsNot Nothing Then
                         Dim tDPName As String = tNodeDP.GetAttribute("value")
-                        Dim tWADDP As XmlElement = WADsBIXDoc.dereferenceItemRefToItemNode(tNodeDP)
+                        Dim tWADDP As XmlElement = WADsBIXDoc.dereferenceDPRefToDPNode(tNodeDP)
                         If tWADDP IsNot Nothing Then
                             Dim tDPType As String = tWADDP.GetAttribute("type")
                             If tParameterDPType <> tDPType Then

@@ -39,12 +39,12 @@ Friend Class WADctlMDCommandParameterTable
                                     ' A parameter set is only created for target types that have
                                     ' metadata.
                                     If Not (wadconst.WADcMetadata.getAllMItem(ltargetItemType) Is Nothing) Then
-                                        WADcCommand.AlignMItemParameterNodeCreating(oMDItemNode, ltargetItemType)
+                                        WADcCommand.AlignMItemParameterNodeCreating(mMItemNode, ltargetItemType)
                                     End If
                                 End If
                             End If
                         End If
-                        Value = WADcCommand.getMItemParameterNode(Value)
+                        Value = WADcCommand.getMItemParameterNode(mMItemNode)
                     End If
                     ' If Value is still Nothing here, SetItemNode below clears the table instead
                     ' of filling it.
@@ -60,12 +60,12 @@ Friend Class WADctlMDCommandParameterTable
                                 Dim lTargetDPType = lTargetDP.GetAttribute("type")
                                 If Not lTargetDPType = String.Empty Then
                                     If Not (wadconst.WADcMetadata.getAllMItem(lTargetDPType) Is Nothing) Then
-                                        WADcCommand.AlignMItemParameterNodeCreating(oMDItemNode, lTargetDPType)
+                                        WADcCommand.AlignMItemParameterNodeCreating(mMItemNode, lTargetDPType)
                                     End If
                                 End If
                             End If
                         End If
-                        Value = WADcCommand.getMItemParameterNode(Value)
+                        Value = WADcCommand.getMItemParameterNode(mMItemNode)
                     End If
                     Log.Debug.Assert(Not Value Is Nothing, "No information provided", "")
                 End If

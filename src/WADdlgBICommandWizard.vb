@@ -440,8 +440,8 @@ Public Class WADdlgBICommandWizard
 
 #Region "Form Level Functions called by external environment"
     ''' <summary>
-    ''' Edits cNode directly, without a copy. Returns True only for DialogResult.OK, so Delete
-    ''' (Abort) and Cancel both return False.
+    ''' Edits cNode directly. Returns True only for DialogResult.OK, so Delete (Abort) and Cancel
+    ''' both return False; these put cNode back in its place as it was, from the copy kept here.
     ''' </summary>
     Public Shared Function RunWithDoc(ByVal cDoc As XmlDocument, ByRef cNode As XmlElement, ByVal iAllowNextCommand As Boolean, ByVal iParentForm As System.Windows.Forms.Form) As Boolean
         Dim dialog As New WADdlgBICommandWizard()
@@ -450,11 +450,29 @@ Public Class WADdlgBICommandWizard
         dialog.AllowNextCommand = iAllowNextCommand
         dialog.CommandNode = cNode
         dialog.mXDoc = cDoc
+        Dim tParent As XmlNode = Nothing
+        Dim tNext As XmlNode = Nothing
+        Dim tSaved As XmlElement = Nothing
+        If cNode IsNot Nothing Then
+            tParent = cNode.ParentNode
+            tNext = cNode.NextSibling
+            tSaved = CType(cNode.CloneNode(True), XmlElement)
+        End If
 
         If WADDialogStarter.ShowDialog(CType(dialog, System.Windows.Forms.Form), iParentForm, Nothing, Nothing) = Windows.Forms.DialogResult.OK Then
             cNode = dialog.CommandNode
+            dialog.Dispose()
 
             Return True
+        End If
+        dialog.Dispose()
+
+        If tSaved IsNot Nothing Then
+            ' Another type picked in the dialog has detached cNode from its parent.
+            If cNode.ParentNode Is Nothing AndAlso tParent IsNot Nothing Then
+                tParent.InsertBefore(cNode, tNext)
+            End If
+            CommitNode(cNode, tSaved)
         End If
 
         Return False
@@ -499,6 +517,8 @@ Public Class WADdlgBICommandWizard
         dialog.mXDoc = iParentNode.OwnerDocument
 
         WADDialogStarter.ShowDialog(CType(dialog, System.Windows.Forms.Form), iParentForm, Nothing, Nothing)
+        ' Disposing keeps the fields read below (DialogResultCommand, CommandNode, GoOnEditSecond).
+        dialog.Dispose()
         Select Case dialog.DialogResultCommand
             Case WADdlgCommandSequence.EnumCommandEditResult.FinishedContinue, WADdlgCommandSequence.EnumCommandEditResult.Finished
                 Dim outputChildNode As XmlElement = dialog.CommandNode

@@ -144,7 +144,7 @@ Public Class WADdlgCommandSequence
             Else
                 With WADcMetadata.getMItem(lCommand.ToUpper)
                     lCaption = .Caption
-                    lDescription = .Caption
+                    lDescription = .Description
                     If lCaption = String.Empty Then lCaption = lCommand
                     If lDescription = String.Empty Then lDescription = lCommand
 
@@ -153,7 +153,7 @@ Public Class WADdlgCommandSequence
                 End With
             End If
             Me.SubItems.Add(New ListViewItem.ListViewSubItem(Me, _
-             iCommandNode.GetAttribute("type")))
+             lCaption))
             Me.SubItems.Add(New ListViewItem.ListViewSubItem(Me, _
                        lDescription))
 
@@ -194,7 +194,7 @@ Public Class WADdlgCommandSequence
             ' disable the buttons and blank the detail panel.
             lsvCommands_SelectedIndexChanged(Nothing, Nothing)
         Catch e As Exception
-            MsgBox("end", MsgBoxStyle.OkOnly, Nothing)
+            MsgBox(e.Message, MsgBoxStyle.OkOnly, Nothing)
         End Try
     End Sub
 
@@ -563,6 +563,7 @@ Public Class WADdlgCommandSequence
             lNxt.DialogResult = DialogResult.None
             Application.DoEvents()
             Dim ldRet As DialogResult = WADDialogStarter.ShowDialog(CType(lNxt, Form), iParentForm, Nothing, Nothing)
+            lNxt.Dispose()
             Select Case ldRet
                 Case DialogResult.OK
                     Return EnumCommandEditResult.Finished
@@ -701,6 +702,8 @@ Public Class WADdlgCommandSequence
 
         Application.DoEvents()
         WADDialogStarter.ShowDialog(CType(ldlg, Form), iParentForm, Nothing, Nothing)
+        ' Disposing keeps DialogCommandResult, read below.
+        ldlg.Dispose()
         ' The result is read from DialogCommandResult rather than from ShowDialog, because
         ' Delete All only hides the form without setting DialogResult.
         Select Case ldlg.DialogCommandResult

@@ -1,3 +1,4 @@
+Imports com.sap.bi.et.common
 Imports com.sap.bi.et.wad.wadconst
 Imports com.sap.bi.et.wad.wiz
 Imports Result = com.sap.bi.et.wad.wiz.WADdlgCommandSequence.EnumCommandEditResult
@@ -6,7 +7,7 @@ Imports Result = com.sap.bi.et.wad.wiz.WADdlgCommandSequence.EnumCommandEditResu
 Public Class CommandWizardTests
 
     Private Const Template As String =
-        "<bi:bisp xmlns:bi=""http://xml.sap.com/2005/01/bi/wad/bisp""><bi:item type=""ANALYSIS_ITEM"" name=""TABLE"" />" &
+        "<bi:bisp xmlns:bi=""http://xml.sap.com/2005/01/bi/wad/bisp""><bi:data_provider type=""QUERY_VIEW_DATA_PROVIDER"" name=""DP"" /><bi:item type=""ANALYSIS_ITEM"" name=""TABLE"" />" &
         "<bi:item type=""BUTTON_GROUP_ITEM"" name=""B""><bi:param name=""ACTION"" value=""%NV%"">{0}</bi:param></bi:item></bi:bisp>"
     Private Const Url As String = "<bi:command type=""OPEN_URL""><bi:param name=""URL"" value=""u"" /></bi:command>"
 
@@ -19,7 +20,7 @@ Public Class CommandWizardTests
         Find(Of DataGridView)(Find(Of Control)(iWizard, iPage), "grdParameters").Rows(iRow).Cells(1).Value = iValue
     End Sub
 
-    Private Shared Sub PickCommand(ByVal iWizard As WADdlgBICommandWizard, ByVal iType As String)
+    Friend Shared Sub PickCommand(ByVal iWizard As WADdlgBICommandWizard, ByVal iType As String)
         Find(Of WADctlSelectCommand)(iWizard, "ctlSelectCommand").SelectedTypeName = iType
         iWizard.btnNext.Enabled = True
         iWizard.btnNext.PerformClick()
@@ -87,6 +88,22 @@ Public Class CommandWizardTests
         WhenShown(Of WADdlgBICommandWizard)(Sub(f) Click(f, "btnDelete"))
         Assert.Equal(Result.Deleted, WADdlgBICommandWizard.Run(tNode, tParam, True, True, Nothing, Nothing))
         Assert.False(tParam.HasChildNodes)
+    End Sub
+
+    ''' <summary>The type of the data provider that a set-data-provider-parameters command targets is found: no warning that it cannot be determined.</summary>
+    <Fact>
+    Public Sub TheTargetDataProviderOfAParameterSetIsFound()
+        Dim tParam As XmlElement = Param("<bi:command type=""SET_DATA_PROVIDER_PARAMETERS""><bi:cmd_data_provider_parameters type=""QUERY_VIEW_DATA_PROVIDER"" /><bi:param name=""TARGET_DATA_PROVIDER_REF"" value=""DP"" /></bi:command>")
+        Dim tMain As Form = BExWindowController.MainForm
+        BExWindowController.MainForm = New Form
+        Try
+            WhenShown(Of WADdlgBICommandWizard)(Sub(f) Click(f, "btnCancel"))
+            Assert.Equal(Result.Cancel, WADdlgBICommandWizard.Run(CType(tParam.FirstChild, XmlElement), tParam, True, True, Nothing, Nothing))
+            Assert.Null(BExWindowController.MainForm.Controls("BExSB"))
+        Finally
+            BExWindowController.MainForm.Dispose()
+            BExWindowController.MainForm = tMain
+        End Try
     End Sub
 
 End Class

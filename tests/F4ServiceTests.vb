@@ -275,6 +275,22 @@ Public Class ItemEditorTests
         End Using
     End Sub
 
+    ''' <summary>F4:COMMAND cancelled after a parameter was edited and another type picked: the command stays in its place as it was.</summary>
+    <Fact>
+    Public Sub ACommandCancelledInTheWizardStaysAsItWas()
+        NewTemplate()
+        Dim tParam As XmlElement = LoadDoc("<bi:param xmlns:bi=""http://xml.sap.com/2005/01/bi/wad/bisp"" name=""ACTION""><bi:command type=""OPEN_URL""><bi:param name=""URL"" value=""u"" /></bi:command><bi:command type=""SET_ITEM_VISIBILITY"" /></bi:param>").DocumentElement
+        Dim tBefore As String = tParam.OuterXml
+        WhenShown(Of WADdlgBICommandWizard)(Sub(w)
+                                                CommandWizardTests.SetValue(w, "ctlCommandParameter", 1, "true")
+                                                Click(w, "btnBack")
+                                                CommandWizardTests.PickCommand(w, "SET_ITEM_VISIBILITY")
+                                                Click(w, "btnCancel")
+                                            End Sub)
+        Assert.Null(CType(F4Registry.ObtainF4Service("F4:COMMAND"), F4DialogReturnValuesService).RunF4(New Object() {tParam.OwnerDocument, tParam.FirstChild}, Nothing))
+        Assert.Equal(tBefore, tParam.OuterXml)
+    End Sub
+
     <Fact>
     Public Sub TheXMLAttributeIsEditedOrEmptyOnCancel()
         NewTemplate()
