@@ -182,7 +182,7 @@ Public Class WADdlgBIText
 
         ' This builds the per-language view shown in cmbTemplateKey. A key that has a row in the
         ' current language contributes only that row; rows of the same key in other languages are
-        ' skipped.
+        ' skipped. A key without one contributes a single placeholder row.
         TextsInThisLanguage = WADStatics.New_TMPLTEXTTABLE()
 
         Dim zAct1Lang As String
@@ -196,6 +196,7 @@ Public Class WADdlgBIText
                     TextsInThisLanguage.AddLOCALTEXTRow(aRow.KEY, aRow.LANG, aRow._TEXT, aRow.KEY_N_TEXT)
                 End If
             ElseIf irow Is Nothing AndAlso Not orow Is Nothing Then   'add a missing trans prefix
+                If Not BExCommonData.SelectSingleRow(TextsInThisLanguage, "KEY='" & aRow.KEY & "'") Is Nothing Then Continue For
                 Dim novalue As String = ""
                 novalue &= "%NO_TRANS% " & WADR3Text.WADText("X11", "Translation in this language Missing! Keep the prefix if you do not want to translate it!")
                 For Each tt As WADTmplLocalTexts.LOCALTEXTRow In MyTextsArray
@@ -485,15 +486,16 @@ Public Class WADdlgBIText
             f.rbnBExTextpool.Enabled = False
         End If
 
-        If (iDoc.FirstChild Is Nothing) Then
+        If (iDoc.DocumentElement Is Nothing) Then
             f.SetParentNode(iParentNode, Nothing)
-        ElseIf CType(iDoc.FirstChild, XmlElement).GetAttribute("islibitem") = "true" Then
-            f.SetParentNode(iParentNode, CType(iDoc.FirstChild, XmlElement).GetAttribute("name"))
+        ElseIf iDoc.DocumentElement.GetAttribute("islibitem") = "true" Then
+            f.SetParentNode(iParentNode, iDoc.DocumentElement.GetAttribute("name"))
         Else
             f.SetParentNode(iParentNode, Nothing)
         End If
 
         Dim returnValue As DialogResult = WADDialogStarter.ShowDialog(f, iParentForm)
+        f.Dispose()
         If returnValue = DialogResult.OK Then
             Return True
         Else

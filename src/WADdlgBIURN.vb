@@ -81,7 +81,7 @@ Public Class WADdlgBIURN
 
             If cNode.HasAttribute("type") Then
                 Me.rbnCommand.Checked = True
-                Me.txtCommand.Text = CStr(cNode.HasAttribute("type"))
+                Me.txtCommand.Text = cNode.GetAttribute("type")
             End If
         End If
 
@@ -213,17 +213,17 @@ Public Class WADdlgBIURN
     ' Run modle with modal window
     Public Shared Function Run(ByVal iDoc As System.Xml.XmlDocument, ByRef cNode As System.Xml.XmlElement, ByVal iParentNode As System.Xml.XmlElement, ByVal iParentForm As System.Windows.Forms.Form) As Boolean
 
-        Dim dlg As WADdlgBIURN
-        dlg = New WADdlgBIURN()
+        Using dlg As New WADdlgBIURN()
 
-        dlg.SetParentNode(iParentNode)
+            dlg.SetParentNode(iParentNode)
 
-        ' Only OK returns True. The node has already been changed by CommitNode by that point.
-        If WADDialogStarter.ShowDialog(dlg, iParentForm, Nothing, Nothing) = System.Windows.Forms.DialogResult.OK Then
-            Return True
-        Else
-            Return False
-        End If
+            ' Only OK returns True. The node has already been changed by CommitNode by that point.
+            If WADDialogStarter.ShowDialog(dlg, iParentForm, Nothing, Nothing) = System.Windows.Forms.DialogResult.OK Then
+                Return True
+            Else
+                Return False
+            End If
+        End Using
 
     End Function
 

@@ -52,6 +52,7 @@ Public Class WADdlgEscaped
             'the selector Has it's own way to tell me that it ended without a selection
             Run = False
         End If
+        _dlg.Dispose()
     End Function
 
     Private Sub WADdlgEscaped_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -77,7 +78,9 @@ Public Class WADdlgEscaped
             ContentUnescaped = ""
         End If
 
-        iprev = CType(PreviousNode.GetAttribute("value"), String)
+        If Not PreviousNode Is Nothing Then
+            iprev = CType(PreviousNode.GetAttribute("value"), String)
+        End If
 
         ' The previous value is used only when the current value is empty. A non-empty current
         ' value always wins.

@@ -43,6 +43,7 @@ Public Partial Class WADdlgFunctionName
         Else
             Result = False
         End If
+        vDialog.Dispose()
         Return (Result)
     End Function
 
@@ -165,11 +166,12 @@ Public Partial Class WADdlgFunctionName
         Dim MyMatches As MatchCollection = MyRegex.Matches(iString)
         For Each MyMatch As Match In MyMatches
             ' Captures(0) is the whole match, not the group. The prefix and the bracket are
-            ' therefore stripped by hand: "function foo(" loses 9 characters to give "foo(", then
-            ' the trailing "(" is trimmed to give "foo".
+            ' therefore stripped by hand: "function foo(" loses the keyword and the whitespace
+            ' after it (spaces, tabs or line breaks) to give "foo(", then the trailing "(" is
+            ' trimmed to give "foo".
             Dim Captured As String = MyMatch.Captures(0).Value
-            If Captured.ToUpper.StartsWith("FUNCTION ") Then
-                Captured = Captured.Substring(9)
+            If Captured.ToUpper.StartsWith("FUNCTION") Then
+                Captured = Captured.Substring(8).TrimStart()
             End If
             If Captured.ToUpper.EndsWith("(") Then
                 Captured = Captured.TrimEnd(New Char() {"("c})

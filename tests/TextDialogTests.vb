@@ -21,11 +21,11 @@ Public Class TextDialogTests
         Return WADdlgBIText.Run(tTemplate.XML, Nothing, oParam, Nothing)
     End Function
 
-    ''' <summary>The text replaces every child of the parameter, not only the first.</summary>
+    ''' <summary>The text replaces every child of the parameter, not only the first; the template starts with an XML declaration.</summary>
     <Fact>
     Public Sub ADirectTextOfTwoLinesIsStoredWithBr()
         Dim tParam As XmlElement = Nothing
-        Assert.True(Edit(Bisp & "<bi:param name=""CAPTION""><bi:text program=""ZSALES_TEXTS"" key=""001"">Sales by region</bi:text><bi:text localkey=""1"" /><bi:text localkey=""2"" /></bi:param></bi:bisp>",
+        Assert.True(Edit("<?xml version=""1.0"" encoding=""utf-8""?>" & Bisp & "<bi:param name=""CAPTION""><bi:text program=""ZSALES_TEXTS"" key=""001"">Sales by region</bi:text><bi:text localkey=""1"" /><bi:text localkey=""2"" /></bi:param></bi:bisp>",
                          Sub(f)
                              Find(Of RadioButton)(f, "rbnDirectText").Checked = True
                              Find(Of TextBox)(f, "txtDirect").Text = " Sales" & vbCrLf & "by region "
