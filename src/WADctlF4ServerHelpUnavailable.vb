@@ -13,9 +13,9 @@ Public Class WADctlF4ServerHelpUnavailable
 
     Private Sub btnDetails_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDetails.Click
 
-        ' The designer height is 235, so the first click grows the panel to 400 and later clicks
-        ' set 250.
-        If Me.Height < 250 Then
+        ' The designer height is 235, so the first click grows the panel to 400 and the next one
+        ' sets 250; the clicks then alternate between the two.
+        If Me.Height < 400 Then
             Me.Height = 400
         Else
             Me.Height = 250

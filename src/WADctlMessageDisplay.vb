@@ -38,7 +38,7 @@ Public Class WADctlMessageDisplay
 		lcoText.Text = WADR3Text.WADText("741", "Message text") 'Message text
 
 		' fill list
-		FillListView(Nothing)
+		FillListView(mList)
 		m_Initialized = True
 		Me.ResumeLayout(True)
 	End Sub
@@ -129,6 +129,7 @@ Public Class WADctlMessageDisplay
 				Return Me.lsvMsg.SelectedIndices(0)
 			End If
 		End If
+		Return -1
 	End Function
 	Private Sub dtgStyles_CurrentCellChanged(ByVal sender As Object, ByVal e As System.EventArgs)
 		Me.mSelectedObjectIndex = CurrentRowIndex()

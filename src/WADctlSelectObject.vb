@@ -483,7 +483,12 @@ Partial Friend Class WADctlSelectObject
         ' default image index.
         If File.Exists(iimgNamePath) Then
             Try
-                Dim bmp As Bitmap = New Bitmap(iimgNamePath)
+                Dim bmp As Bitmap
+                ' The list gets a copy, so the bitmap read from the file is disposed and the file
+                ' is not kept open.
+                Using tFile As New Bitmap(iimgNamePath)
+                    bmp = New Bitmap(tFile)
+                End Using
                 Me.imgSmall.Images.Add(bmp)
                 Dim iSizeIndx As Integer = imgSmall.Images.Count - 1
                 Name2IndexSmall.Add(iimgName, iSizeIndx)
@@ -510,7 +515,12 @@ Partial Friend Class WADctlSelectObject
         ' here. They go through ResolveBWURN like any other name.
         If File.Exists(iimgNamePath) Then
             Try
-                Dim bmp As Bitmap = New Bitmap(iimgNamePath)
+                Dim bmp As Bitmap
+                ' The list gets a copy, so the bitmap read from the file is disposed and the file
+                ' is not kept open.
+                Using tFile As New Bitmap(iimgNamePath)
+                    bmp = New Bitmap(tFile)
+                End Using
                 Me.imgLarge.Images.Add(bmp)
                 Dim iSizeIndx As Integer = Me.imgLarge.Images.Count - 1
                 Name2IndexLarge.Add(iimgName, iSizeIndx)
@@ -615,7 +625,7 @@ Partial Friend Class WADctlSelectObject
             Me.txtObjectLongText.Visible = True
             Try
                 If LoadLeafImages Then
-                    Me.pctObjectLogo.Image = Me.imgLarge.Images.Item(Me.SafeSmallImageIndex(iPicture))
+                    Me.pctObjectLogo.Image = Me.imgLarge.Images.Item(Me.SafeLargeImageIndex(iPicture))
                     Me.pctObjectLogo.Visible = True
                 Else
                     Me.pctObjectLogo.Visible = False

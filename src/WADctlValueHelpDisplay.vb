@@ -52,9 +52,10 @@ Public Class WADctlValueHelpDisplay
                 mLastValidFilter = ""
             Else
                 Dim lsNewFilter As String = ""
-                lsNewFilter = "KEY LIKE '" & lsPropFilter & "*'"
+                lsNewFilter = "KEY LIKE '" & lsPropFilter.Replace("'", "''") & "*'"
                 Try
                     dtvValues.RowFilter = lsNewFilter
+                    mLastValidFilter = lsPropFilter
                 Catch errException As Data.SyntaxErrorException
                     Message.MsgBox(WADR3Text.WADText("929", "This filter expression has incorrect syntax."), vbOKOnly, Nothing)
                 Catch errException As Data.EvaluateException
@@ -70,7 +71,6 @@ Public Class WADctlValueHelpDisplay
                     lsNewFilter = "KEY LIKE '" & mLastValidFilter & "*'"
                     txtPropName_TextChanged(Nothing, Nothing)
                 End Try
-                mLastValidFilter = lsPropFilter
             End If
             Refresh()
         Catch ex As Exception
@@ -132,9 +132,7 @@ Public Class WADctlValueHelpDisplay
             Return mSelectedObjectIndex
         End Get
         Set(ByVal Value As Integer)
-            If Value < 0 Then
-                Me.btnOK.Enabled = False
-            End If
+            Me.btnOK.Enabled = Value >= 0
             mSelectedObjectIndex = Value
         End Set
     End Property
@@ -147,12 +145,12 @@ Public Class WADctlValueHelpDisplay
     Friend Event SelectionChanged()
 
     Private Sub dtgValues_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtgValues.Click
-        mSelectedObjectIndex = Me.dtgValues.CurrentRowIndex
+        SelectedObjectIndex = Me.dtgValues.CurrentRowIndex
         RaiseEvent SelectionChanged()
     End Sub
 
     Private Sub dtgValues_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtgValues.GotFocus
-        mSelectedObjectIndex = Me.dtgValues.CurrentRowIndex
+        SelectedObjectIndex = Me.dtgValues.CurrentRowIndex
         RaiseEvent SelectionChanged()
     End Sub
 
@@ -162,7 +160,7 @@ Public Class WADctlValueHelpDisplay
     End Sub
 
     Private Sub dtgValues_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtgValues.DoubleClick
-        mSelectedObjectIndex = Me.dtgValues.CurrentRowIndex
+        SelectedObjectIndex = Me.dtgValues.CurrentRowIndex
         RaiseEvent SelectionChanged()
         ' A double-click selects the row and confirms it, raising Close(True).
         Me.btnOK_Click(Nothing, Nothing)
@@ -179,6 +177,6 @@ Public Class WADctlValueHelpDisplay
     Friend Event Close(ByVal iResult As Boolean)
 
     Private Sub dtgValues_CurrentCellChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles dtgValues.CurrentCellChanged
-        mSelectedObjectIndex = Me.dtgValues.CurrentRowIndex
+        SelectedObjectIndex = Me.dtgValues.CurrentRowIndex
     End Sub
 End Class

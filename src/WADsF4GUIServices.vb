@@ -53,7 +53,7 @@ Public Class WADsF4GUIServices
         Return WADBackend.WADOSDialogues.OpenTemplate(aTN, aMessage, BExWindowController.MainForm)
     End Function
     Public Shared Function OpenTemplate(ByRef aTN As String, ByRef aTText As String, ByRef aMessage As String) As Boolean
-        Return WADBackend.WADOSDialogues.OpenTemplate(aTN, aMessage, BExWindowController.MainForm)
+        Return WADBackend.WADOSDialogues.OpenSimpleObject(BExObjectType.WEBTEMPLT, aTN, aTText, BExWindowController.MainForm)
     End Function
     Public Shared Function OpenFilter(ByRef aTN As String, ByRef aTText As String, ByRef aMessage As String) As Boolean
         Return WADBackend.WADOSDialogues.OpenTemplate(aTN, aMessage, BExWindowController.MainForm)
@@ -983,7 +983,7 @@ Public Class WADsF4GUIServices
                     ' value set to "%NV%". The array is returned in either case.
                     If IChart.MaintainItem(chartitem, previtem, IHostServiceProvider, False) = IWADHostedForm.EnumMaintainItemRc.RC_OK_WAIT Then
                         paraminstance.ReAttachNode() ' gilt sinngemäß für Reports!
-                        Dim tmpParam As XmlElement = chartitem.SelectSingleNode("//bi:param[@name='CHART_CUSTOMIZING']", wadconst.BINamespaceManager.xmlnsmgr)
+                        Dim tmpParam As XmlElement = chartitem.SelectSingleNode(".//bi:param[@name='CHART_CUSTOMIZING']", wadconst.BINamespaceManager.xmlnsmgr)
                         If Not tmpParam Is Nothing Then
                             If tmpParam.HasAttribute("value") = False Then
                                 tmpParam.SetAttribute("value", "%NV%")

@@ -96,9 +96,12 @@ Public Class WADSelectorHost
                 'have to handle the modal  property (showing the dialog).
 
                 Handlers.UnRegisterUnhandledExceptionsHandlers()
-                ' Blocks until the dialog closes. True means the user confirmed with OK.
-                lContinue = mSelectorInstance.mSelectorDialog.ShowSelector()
-                Handlers.RegisterUnhandledExceptionsHandlers()
+                Try
+                    ' Blocks until the dialog closes. True means the user confirmed with OK.
+                    lContinue = mSelectorInstance.mSelectorDialog.ShowSelector()
+                Finally
+                    Handlers.RegisterUnhandledExceptionsHandlers()
+                End Try
 
                 If lContinue Then 'ok has been pressed
                     ' An OK with nothing chosen still returns a collection. Only Cancel gives
@@ -572,7 +575,7 @@ Public Class WADSelectorHost
     ''' </summary>
     Private Shared Sub AddSelectorMappingToCacheReplacing(ByRef iType As String, ByRef iTrigger As XmlElement, ByRef iSelectorMapping As SelectorMapping)
         Log.Trace.Assert(iSelectorMapping IsNot Nothing, "No information provided")
-        Log.Trace.Assert(iType IsNot Nothing OrElse Not iType.Equals(String.Empty), "No information provided")
+        Log.Trace.Assert(iType IsNot Nothing AndAlso Not iType.Equals(String.Empty), "No information provided")
         Log.Trace.Assert(iTrigger IsNot Nothing, "No information provided")
         Dim lTypeHashtable As Hashtable
         If lTypeCacheHashtable.ContainsKey(iType) Then

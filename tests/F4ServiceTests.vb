@@ -149,7 +149,7 @@ Public Class ParameterF4Tests
     <Theory>
     <InlineData("QUERY_VIEW", "SALES_BY_QUARTER", "value=""SALES_BY_QUARTER"" text=""Sales by Region, by quarter""")>
     <InlineData("FILTER", "REGION_NORTH", "value=""REGION_NORTH"" text=""Region North""")>
-    <InlineData("TEMPLATE", "SALES_OVERVIEW", "value=""SALES_OVERVIEW""")>
+    <InlineData("TEMPLATE", "SALES_OVERVIEW", "value=""SALES_OVERVIEW"" text=""Sales Overview""")>
     <InlineData("PLANNING_SEQUENCE", "PS_MONTHLY_PLAN", "value=""PS_MONTHLY_PLAN"" text=""Monthly Planning Round""")>
     Public Sub AnOpenDialogParameterGetsTheObjectChosen(ByVal iParam As String, ByVal iChoice As String, ByVal iWritten As String)
         Dim tParam As WADcParameterInstance = Instance(NewTemplate(Template.Replace("</bi:bisp>", Items)), "//bi:param[@name='" & iParam & "']")
