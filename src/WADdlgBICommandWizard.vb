@@ -442,6 +442,7 @@ Public Class WADdlgBICommandWizard
     ''' <summary>
     ''' Edits cNode directly. Returns True only for DialogResult.OK, so Delete (Abort) and Cancel
     ''' both return False; these put cNode back in its place as it was, from the copy kept here.
+    ''' On OK a command of another type stands in the old one's place and is handed back in cNode.
     ''' </summary>
     Public Shared Function RunWithDoc(ByVal cDoc As XmlDocument, ByRef cNode As XmlElement, ByVal iAllowNextCommand As Boolean, ByVal iParentForm As System.Windows.Forms.Form) As Boolean
         Dim dialog As New WADdlgBICommandWizard()
@@ -462,6 +463,8 @@ Public Class WADdlgBICommandWizard
         If WADDialogStarter.ShowDialog(CType(dialog, System.Windows.Forms.Form), iParentForm, Nothing, Nothing) = Windows.Forms.DialogResult.OK Then
             cNode = dialog.CommandNode
             dialog.Dispose()
+            ' A command of another type takes the place of the one the dialog detached.
+            If tParent IsNot Nothing AndAlso cNode.ParentNode Is Nothing Then tParent.InsertBefore(cNode, tNext)
 
             Return True
         End If

@@ -291,6 +291,21 @@ Public Class ItemEditorTests
         Assert.Equal(tBefore, tParam.OuterXml)
     End Sub
 
+    ''' <summary>F4:COMMAND with another type picked and OK: the new command stands in the old one's place.</summary>
+    <Fact>
+    Public Sub ACommandOfAnotherTypeTakesTheOldOnesPlace()
+        NewTemplate()
+        Dim tParam As XmlElement = LoadDoc("<bi:param xmlns:bi=""http://xml.sap.com/2005/01/bi/wad/bisp"" name=""ACTION""><bi:command type=""OPEN_URL""><bi:param name=""URL"" value=""u"" /></bi:command><bi:command type=""SET_ITEM_VISIBILITY"" /></bi:param>").DocumentElement
+        WhenShown(Of WADdlgBICommandWizard)(Sub(w)
+                                                Click(w, "btnBack")
+                                                CommandWizardTests.PickCommand(w, "OPEN_WEB_TEMPLATE")
+                                                Click(w, "btnNext")
+                                            End Sub)
+        Dim tResult As Object() = CType(F4Registry.ObtainF4Service("F4:COMMAND"), F4DialogReturnValuesService).RunF4(New Object() {tParam.OwnerDocument, tParam.FirstChild}, Nothing)
+        Assert.Same(tParam.FirstChild, tResult(1))
+        Assert.Equal("OPEN_WEB_TEMPLATE SET_ITEM_VISIBILITY", String.Join(" ", tParam.ChildNodes.Cast(Of XmlElement).Select(Function(c) c.GetAttribute("type"))))
+    End Sub
+
     <Fact>
     Public Sub TheXMLAttributeIsEditedOrEmptyOnCancel()
         NewTemplate()
