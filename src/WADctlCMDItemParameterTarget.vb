@@ -376,12 +376,13 @@ Partial Friend Class WADctlCMDItemParameterTarget
         ' only now, when we know that it's one of those comands we are handling, do a string matching...
         ' this functionc could be called on any node change in the node tree
         mUpdateByMe = True
-        Dim tNodeTarget As XmlElement = WADsBIXDoc.Simple.getParameterNode(oMDItemNode, If(WADcCommand.IsSetDPParameterCommand(oMDItemNode), "TARGET_DATA_PROVIDER_REF", "TARGET_ITEM_REF"))
+        Dim tIsDPCommand As Boolean = WADcCommand.IsSetDPParameterCommand(oMDItemNode)
+        Dim tNodeTarget As XmlElement = WADsBIXDoc.Simple.getParameterNode(oMDItemNode, If(tIsDPCommand, "TARGET_DATA_PROVIDER_REF", "TARGET_ITEM_REF"))
         ' Acts only when the target reference XML differs from the last snapshot, so unrelated
         ' edits never touch the selected type.
         If tNodeTarget IsNot Nothing AndAlso tNodeTarget.OuterXml <> mLastXML Then
             mLastXML = tNodeTarget.OuterXml
-            If WADcCommand.IsSetDPParameterCommand(oMDItemNode) Then
+            If tIsDPCommand Then
                 tNodeTarget = WADsBIXDoc.dereferenceDPRefToDPNode(tNodeTarget)
             Else
                 tNodeTarget = WADsBIXDoc.dereferenceItemRefToItemNode(tNodeTarget)
