@@ -1,7 +1,7 @@
 Imports com.sap.bi.et.wad.wiz
 Imports Result = com.sap.bi.et.wad.wiz.WADdlgCommandSequence.EnumCommandEditResult
 
-''' <summary>Job 3: the sequence of commands of a parameter.</summary>
+''' <summary>The sequence of commands of a parameter.</summary>
 Public Class CommandSequenceTests
 
     Private Shared Function Param(ByVal iCommands As String) As XmlElement

@@ -3,7 +3,7 @@ Imports com.sap.bi.et.wad.wadconst
 Imports com.sap.bi.et.wad.wiz
 Imports Result = com.sap.bi.et.wad.wiz.WADdlgCommandSequence.EnumCommandEditResult
 
-''' <summary>Job 2: the command wizard on a parameter of command type.</summary>
+''' <summary>The command wizard on a parameter of command type.</summary>
 Public Class CommandWizardTests
 
     Private Const Template As String =

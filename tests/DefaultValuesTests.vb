@@ -1,7 +1,7 @@
 Imports com.sap.bi.et.wad.wadconst
 Imports com.sap.bi.et.wad.wiz
 
-''' <summary>Job 4: the tree of defaults behind a command, an item and a command's parameter set.</summary>
+''' <summary>The tree of defaults behind a command, an item and a command's parameter set.</summary>
 Public Class DefaultValuesTests
 
     Private Const Template As String =

@@ -41,7 +41,7 @@ Friend Module F4Fixture
 
 End Module
 
-''' <summary>Job 1: the F4 registry hands out the services of the keys; job 2: the object pickers.</summary>
+''' <summary>The F4 registry hands out the services of the keys; the object pickers.</summary>
 Public Class F4RegistryTests
 
     <Fact>
@@ -116,7 +116,7 @@ Public Class F4RegistryTests
 
 End Class
 
-''' <summary>Job 3: the property grid's F4 dispatches by the parameter's metadata.</summary>
+''' <summary>The property grid's F4 dispatches by the parameter's metadata.</summary>
 Public Class ParameterF4Tests
 
     <Fact>
@@ -223,7 +223,7 @@ Public Class ParameterF4Tests
 
 End Class
 
-''' <summary>Job 5: item properties edited through the item maintenance; job 7: the hosted editors and the RTF value help.</summary>
+''' <summary>Item properties edited through the item maintenance; the hosted editors and the RTF value help.</summary>
 Public Class ItemEditorTests
 
     <Fact>

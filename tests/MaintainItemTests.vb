@@ -1,6 +1,6 @@
 Imports com.sap.bi.et.wad.wiz
 
-''' <summary>Job 1: the parameters of a web item maintained in the property grid.</summary>
+''' <summary>The parameters of a web item maintained in the property grid.</summary>
 Public Class MaintainItemTests
 
     ''' <summary>The grid's rows (name, value, default) after iEdit, then OK; the dialog's result.</summary>

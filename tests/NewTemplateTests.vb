@@ -3,7 +3,7 @@ Imports com.sap.bi.et.wad.pageobjects
 Imports com.sap.bi.et.wad.wadconst
 Imports com.sap.bi.et.wad.wiz
 
-''' <summary>Job 1: the "New Web Template" dialog and the favourites kept in the registry.</summary>
+''' <summary>The "New Web Template" dialog and the favourites kept in the registry.</summary>
 Public Class NewTemplateTests
     Implements IDisposable
 

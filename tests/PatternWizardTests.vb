@@ -3,7 +3,7 @@ Imports com.sap.bi.et.wad.pageobjects
 Imports com.sap.bi.et.wad.wadconst
 Imports com.sap.bi.et.wad.wiz
 
-''' <summary>Job 2: the pattern wizard on a new PT_SIMPLE_PAGE template, in a form that is the main window while it runs (it holds the status bar).</summary>
+''' <summary>The pattern wizard on a new PT_SIMPLE_PAGE template, in a form that is the main window while it runs (it holds the status bar).</summary>
 Public Class PatternWizardTests
 
     Private Function RunWizard(ByVal iAct As Action(Of WADctlEditViewTemplateWizard), ByRef oTemplate As WebTemplate) As DialogResult

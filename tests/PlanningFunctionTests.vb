@@ -5,7 +5,7 @@ Imports com.sap.bi.et.wad.wadconst
 Imports com.sap.bi.et.wad.WADServices
 Imports com.sap.bi.et.wad.wiz
 
-''' <summary>Job 6: the parameters of the planning function chosen for the execute-planning-function command.</summary>
+''' <summary>The parameters of the planning function chosen for the execute-planning-function command.</summary>
 Public Class PlanningFunctionTests
 
     Private Const FunctionParam As String = "//bi:command/bi:param[@name='PLANNING_FUNCTION']"

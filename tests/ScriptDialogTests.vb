@@ -1,6 +1,6 @@
 Imports com.sap.bi.et.wad.wiz
 
-''' <summary>Job 3: a script parameter edited in the script dialog, commands turned into script by the wizard.</summary>
+''' <summary>A script parameter edited in the script dialog, commands turned into script by the wizard.</summary>
 Public Class ScriptDialogTests
 
     ''' <summary>The dialog on the SCRIPT parameter (value iScript, default iDefault; Nothing: no default), answered by the action and OK; the parameter afterwards.</summary>

@@ -3,7 +3,7 @@ Imports com.sap.bi.et.wad.pageobjects
 Imports com.sap.bi.et.wad.wadconst
 Imports com.sap.bi.et.wad.wiz
 
-''' <summary>Job 1: the text of a parameter edited in the text dialog, in its four kinds.</summary>
+''' <summary>The text of a parameter edited in the text dialog, in its four kinds.</summary>
 Public Class TextDialogTests
 
     Private Const Bisp As String = "<bi:bisp xmlns:bi=""http://xml.sap.com/2005/01/bi/wad/bisp"">"

@@ -2,7 +2,7 @@ Imports com.sap.bi.et.common
 Imports com.sap.bi.et.common.BexMime
 Imports com.sap.bi.et.wad.wiz
 
-''' <summary>Job 2: a URI parameter set to a URL, a MIME file of the server or commands.</summary>
+''' <summary>A URI parameter set to a URL, a MIME file of the server or commands.</summary>
 Public Class URIDialogTests
 
     Public Sub New()

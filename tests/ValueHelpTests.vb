@@ -43,7 +43,7 @@ Friend Module ValueHelpFixture
 
 End Module
 
-''' <summary>Job 4: the value-help list of a parameter, from the server's values for it in its template.</summary>
+''' <summary>The value-help list of a parameter, from the server's values for it in its template.</summary>
 Public Class ValueHelpTests
 
     Private Const DropDownCharacteristic As String = "//bi:item/bi:param//bi:param[@name='CHARACTERISTIC']"
