@@ -38,7 +38,7 @@ Module Program
             ' The jobs that read the file by its name hand it to the library, which reports on it.
             If Array.IndexOf({"loadtemplate", "generatetemplate", "templatetype"}, tJob) < 0 Then Fail(ex.Message)
         End Try
-        Dim tResult As Object = tDoc, tMsg As String = "", tName As String = "", tSecond As String = "", tTemplate As WebTemplate
+        Dim tResult As Object = tDoc, tMsg As String = "", tName As String = "", tCube As String = "", tTemplate As WebTemplate
 
         Select Case tJob
 
@@ -49,7 +49,7 @@ Module Program
             Case "templatetype" : tResult = If(WADWizTemplateShared.FindTemplateType(tFile)?.CWTypeName, "unknown type")
             Case "opentemplate" : tResult = If(CObj(WADWizTemplateShared.OpenTemplate(tMsg)), tMsg)
             Case "uploadtemplate" : WADWizTemplateShared.UploadTemplate(WADWizTemplateShared.LoadTemplate(tFile, tMsg), tMsg, tName, BExWindowController.MainForm) : tResult = tMsg & " " & tName
-            Case "openquery" : tResult = If(WADWizTemplateShared.OpenQuery(tName, tSecond), tName & " " & tSecond, "cancelled")
+            Case "openquery" : tResult = If(WADWizTemplateShared.OpenQuery(tName, tCube), tName & " " & tCube, "cancelled")
             Case "openview" : tResult = If(WADWizTemplateShared.OpenView(tName), tName, "cancelled")
             Case "commandwizard" : Console.Error.WriteLine(WADdlgBICommandWizard.Run(Nothing, ItemParam(tDoc, args), True, True, BExWindowController.MainForm, Nothing).ToString)
             Case "commandsequence" : Console.Error.WriteLine(WADdlgCommandSequence.Run(ItemParam(tDoc, args), BExWindowController.MainForm, Nothing).ToString)
