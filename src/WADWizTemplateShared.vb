@@ -224,9 +224,9 @@ Public Class WADWizTemplateShared
         If iType Is Nothing OrElse iType = "" Then
             ' Without a type, the generator of the default outputfilter is used. Both lookups fall
             ' back to WebTemplate.cmd when the attribute is absent.
-            Return BExXMLServices.BExXMLShared.ParseStringVal(CType(sXMLConfig, XmlNode), "//tw:outputfilter[@default='true']/@outputgenerator", BINamespaceManager.xmlnsmgr, "WebTemplate.cmd")
+            Return BExXMLServices.BExXMLShared.ParseStringVal(sXMLConfig, "//tw:outputfilter[@default='true']/@outputgenerator", BINamespaceManager.xmlnsmgr, "WebTemplate.cmd")
         Else
-            Return BExXMLServices.BExXMLShared.ParseStringVal(CType(sXMLConfig, XmlNode), "//tw:dialogpaths/tw:dialogpath[@name='" + iType.ToUpper + "']/@outputgenerator", BINamespaceManager.xmlnsmgr, "WebTemplate.cmd")
+            Return BExXMLServices.BExXMLShared.ParseStringVal(sXMLConfig, "//tw:dialogpaths/tw:dialogpath[@name='" + iType.ToUpper + "']/@outputgenerator", BINamespaceManager.xmlnsmgr, "WebTemplate.cmd")
         End If
     End Function 'GetOutputGenerator
 
@@ -481,7 +481,7 @@ Public Class WADWizTemplateShared
 
             ' If the template has no bi:pattern, lPattern is Nothing, so the exception path strips
             ' the markers and returns False.
-            Dim lPattern As XmlNode = CType(iTemplate.XML, XmlNode).SelectSingleNode("//bi:pattern", BINamespaceManager.xmlnsmgr)
+            Dim lPattern As XmlNode = iTemplate.XML.SelectSingleNode("//bi:pattern", BINamespaceManager.xmlnsmgr)
             iTemplate.SetXMLFromStringDirect(lPattern.OuterXml)
             iTemplate.XML.TransformInplace(lTransform, New Xsl.XsltArgumentList())
             iTemplate.TemplateType = 6
@@ -505,7 +505,7 @@ Public Class WADWizTemplateShared
     Public Shared Function PreviewExpandTemplate(ByVal iTemplate As WebTemplate) As Boolean
 
         Dim lDoctoTransform As New BExXMLDoc
-        lDoctoTransform.LoadXml(CType(iTemplate.XML, XmlNode).OuterXml)
+        lDoctoTransform.LoadXml(iTemplate.XML.OuterXml)
         Dim lTypename As String = iTemplate.CWTypeName
         If lTypename = String.Empty Then
             Log.Debug.Fail("NO TYPE!", "")
@@ -527,7 +527,7 @@ Public Class WADWizTemplateShared
             lDoctoTransform.TransformInplace(lTransform, New Xsl.XsltArgumentList())
             Dim lTempFN As String = BExFileServices.GetTempFileNameFN + ".txt"
 
-            BExFileServices.StringToFileFN(lTempFN, CType(lDoctoTransform, XmlNode).OuterXml)
+            BExFileServices.StringToFileFN(lTempFN, lDoctoTransform.OuterXml)
             BExFileServices.ExecuteBatchFN("notepad", lTempFN, True, 5000)
 
         Catch ex As Exception
@@ -630,7 +630,7 @@ Public Class WADWizTemplateShared
     ''' </summary>
     Public Shared Sub StripInitialPattern(ByVal iTemplate As WebTemplate)
         Log.Debug.Assert((Not iTemplate Is Nothing), "No information provided", "")
-        Dim lInitialPattern As XmlNode = CType(iTemplate.XML, XmlNode).SelectSingleNode("//bi:initialpattern", BINamespaceManager.xmlnsmgr)
+        Dim lInitialPattern As XmlNode = iTemplate.XML.SelectSingleNode("//bi:initialpattern", BINamespaceManager.xmlnsmgr)
         While Not lInitialPattern Is Nothing
             ' when the First pattern is empty, our template is destroyed
             If lInitialPattern Is lInitialPattern.OwnerDocument.DocumentElement Then
@@ -638,10 +638,10 @@ Public Class WADWizTemplateShared
                 Exit While
             End If
             BExXMLShared.StripNode(lInitialPattern)
-            lInitialPattern = CType(iTemplate.XML, XmlNode).SelectSingleNode("//bi:initialpattern", BINamespaceManager.xmlnsmgr)
+            lInitialPattern = iTemplate.XML.SelectSingleNode("//bi:initialpattern", BINamespaceManager.xmlnsmgr)
         End While
 
-        lInitialPattern = CType(iTemplate.XML, XmlNode).SelectSingleNode("//bi:pattern", BINamespaceManager.xmlnsmgr)
+        lInitialPattern = iTemplate.XML.SelectSingleNode("//bi:pattern", BINamespaceManager.xmlnsmgr)
         While Not lInitialPattern Is Nothing
             ' when the First pattern is empty, our template is destroyed
             If lInitialPattern Is lInitialPattern.OwnerDocument.DocumentElement Then
@@ -650,7 +650,7 @@ Public Class WADWizTemplateShared
                 Exit While
             End If
             BExXMLShared.StripNode(lInitialPattern)
-            lInitialPattern = CType(iTemplate.XML, XmlNode).SelectSingleNode("//bi:pattern", BINamespaceManager.xmlnsmgr)
+            lInitialPattern = iTemplate.XML.SelectSingleNode("//bi:pattern", BINamespaceManager.xmlnsmgr)
         End While
 
     End Sub 'StripInitialPattern
