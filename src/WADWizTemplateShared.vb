@@ -441,8 +441,7 @@ Public Class WADWizTemplateShared
 
                 Dim lDsPtP As New BExXMLServices.BExXMLDoc
                 lDsPtP.Load(lDPath)
-                Dim lTypeNode As XmlNode = lDsPtP.SelectSingleNode("//tw:dialogpath[@name='" + iTypeName + "']", BINamespaceManager.xmlnsmgr)
-                Return lTypeNode
+                Return lDsPtP.SelectSingleNode("//tw:dialogpath[@name='" + iTypeName + "']", BINamespaceManager.xmlnsmgr)
             Catch ex As Exception
                 Log.Debug.Exception("$ Error accessing file: " + lDPath, ex)
                 Return Nothing
@@ -597,8 +596,7 @@ Public Class WADWizTemplateShared
     ''' This overload only runs the dialog; the one-argument overload also loads the template.
     ''' </summary>
     Public Shared Function OpenTemplate(ByRef aTN As String, ByRef aMessage As String) As Boolean
-        Dim lRC As Boolean = WADOSDialogues.OpenTemplate(aTN, aMessage, Form.ActiveForm)
-        Return lRC
+        Return WADOSDialogues.OpenTemplate(aTN, aMessage, Form.ActiveForm)
     End Function ' Opentemplate
 
     ''' <summary>
