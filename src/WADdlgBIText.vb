@@ -38,14 +38,11 @@ Public Class WADdlgBIText
         btnSave.Text = WADR3Text.WADText("017", "Save")
         ToolTip1.SetToolTip(btnMaintainBExTextpool, WADR3Text.WADText("226", "Maintain global texts in current language"))
         txtOrig.AccessibleName = WADR3Text.WADText("980", "Content")
-        Dim textHeader As String
         ' Without a connection, the header shows "??" in place of the language.
         If Communication.CommunicationFactory.Connected Then
-            textHeader = WADR3Text.WADText("904", "Edit Text in Language &1", WADStatics.CurrentISOLang)
-            txtTopName.Text = textHeader
+            txtTopName.Text = WADR3Text.WADText("904", "Edit Text in Language &1", WADStatics.CurrentISOLang)
         Else
-            textHeader = WADR3Text.WADText("904", "Edit Text in Language &1", "??")
-            txtTopName.Text = textHeader
+            txtTopName.Text = WADR3Text.WADText("904", "Edit Text in Language &1", "??")
         End If
         txtTopDescription.Text = WADR3Text.WADText("903", "Select the source for the text or type the text directly.")
         Me.Text = WADR3Text.WADText("902", "Text Editing")
@@ -330,8 +327,7 @@ Public Class WADdlgBIText
         ' An existing bi:text element is reused; a new one is created in the bi namespace only
         ' when none was read.
         If mbiTextNode Is Nothing Then
-            Dim nd As XmlElement = mParentNode.OwnerDocument.CreateElement("bi", "text", BINamespaceManager.STR_NAMESPACE_BI)
-            mbiTextNode = nd
+            mbiTextNode = mParentNode.OwnerDocument.CreateElement("bi", "text", BINamespaceManager.STR_NAMESPACE_BI)
         End If
         If mParentNode.ChildNodes.Count = 0 Then
             mParentNode.InsertBefore(mbiTextNode, Nothing)
