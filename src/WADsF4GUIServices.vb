@@ -288,11 +288,11 @@ Public Class WADsF4GUIServices
         Dim NodeID As String = "CHARACTERISTIC"
 
         Dim parameters As New com.sap.bi.et.Communication.RRXWS.RSWEBPUB_T_PARAMETER
-        Dim parameter1 As com.sap.bi.et.Communication.RRXWS.RSWEBPUB_S_PARAMETER
-        parameter1 = parameters.CreateNewRow
-        parameter1.PARAMETER = "ATR_NAME"
-        parameter1.VALUE = "CHARACTERISTIC"
-        parameters.Add(parameter1)
+        Dim parameter As com.sap.bi.et.Communication.RRXWS.RSWEBPUB_S_PARAMETER
+        parameter = parameters.CreateNewRow
+        parameter.PARAMETER = "ATR_NAME"
+        parameter.VALUE = "CHARACTERISTIC"
+        parameters.Add(parameter)
 
         ' Describes the CHARACTERISTIC parameter of a DROPDOWN_ITEM, so the value help answers as
         ' it would for that item.
