@@ -76,14 +76,14 @@ Friend Class WADPlanningFunctionValueHelps
         ' as it was.
         If oRC = 0 Then
 
-            Dim iNode2 As Xml.XmlElement
-            iNode2 = iNode.ContextNode
+            Dim lContextNode As Xml.XmlElement
+            lContextNode = iNode.ContextNode
             Dim SDoc As Common.BExXMLServices.BExXMLDoc = WADServices.WADsBIXDoc.LoadXMLForcingNamespaces(oTemplate, Nothing)
 
             ' The returned document is cleaned before its children are copied under the context
             ' node; keep this order.
             WADServices.WADsBIXDoc.RemoveBIParamChildNodes(SDoc)
-            WADServices.WADsBIXDoc.CopyChildren(iNode2, SDoc.DocumentElement)
+            WADServices.WADsBIXDoc.CopyChildren(lContextNode, SDoc.DocumentElement)
 
 
         End If
