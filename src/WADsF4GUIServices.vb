@@ -1021,10 +1021,10 @@ Public Class WADsF4GUIServices
 
 
                             'hier muss die LargeData wieder extrahiert werden 
-                            pageobjects.WADsLargeData.extractLargeData(CType(ret.Node, XmlNode))
+                            pageobjects.WADsLargeData.extractLargeData(ret.Node)
                             Return New Object() {ret, ret.Node}
                         Else
-                            pageobjects.WADsLargeData.extractLargeData(CType(ret.Node, XmlNode))
+                            pageobjects.WADsLargeData.extractLargeData(ret.Node)
                             Return Nothing
                         End If
                     Else
