@@ -1166,9 +1166,7 @@ general:
             End If
 
             If md.IsOpenDialog Then
-                Dim strTmp As String
-                strTmp = md.OD_Type
-                Select Case strTmp
+                Select Case md.OD_Type
                     Case "VW"
                         Dim strSel As String = paramNode.GetAttribute("value")
                         If OpenView(strSel) Then
