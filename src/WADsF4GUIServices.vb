@@ -675,7 +675,7 @@ Public Class WADsF4GUIServices
         End If
 
 
-        If WADdlgCommandSequence.Run(iRefNode, iDlg, Nothing) = 0 Then
+        If WADdlgCommandSequence.Run(iRefNode, iDlg, Nothing) = WADdlgCommandSequence.EnumCommandEditResult.Cancel Then
             Return Nothing
         Else
             Return iRefNode.OuterXml
@@ -1130,7 +1130,7 @@ general:
                             If iDlg Is Nothing Then
                                 iDlg = BExWindowController.MainForm
                             End If
-                            If WADdlgCommandSequence.Run(paraminstance, iDlg, Nothing, -1) <> 0 Then
+                            If WADdlgCommandSequence.Run(paraminstance, iDlg, Nothing, -1) <> WADdlgCommandSequence.EnumCommandEditResult.Cancel Then
                                 Return New Object() {True, Nothing, paraminstance.Node}
                             Else
                                 Return Nothing
@@ -1251,7 +1251,7 @@ general2:
                                 iDlg = BExWindowController.MainForm
                             End If
                             Log.Debug.Fail("strange F4Help, ok for bi.attirbute/hyperlink?")
-                            If WADdlgCommandSequence.Run(Nothing, paramNode, False, False, iDlg, -1) <> 0 Then
+                            If WADdlgCommandSequence.Run(Nothing, paramNode, False, False, iDlg, -1) <> WADdlgCommandSequence.EnumCommandEditResult.Cancel Then
                                 Return New Object() {True, paramNode.FirstChild, paramNode}
                             Else
                                 Return Nothing
