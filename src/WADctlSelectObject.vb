@@ -184,14 +184,14 @@ Partial Friend Class WADctlSelectObject
 
     Private Sub FillTreeRec(ByVal iParent As Windows.Forms.TreeNode, ByVal iNode As System.Xml.XmlNode, Optional ByVal iModeExpert As Boolean = False)
         Dim layoutnode As System.Xml.XmlNode
-        Dim unhidden As String = "CGR_HIDDEN"
+        Dim lHiddenGroup As String = "CGR_HIDDEN"
         Dim myNodeList As System.Xml.XmlNodeList
         ' Only direct children are selected, and the recursion below builds the hierarchy. A
         ' node in group CGR_HIDDEN is skipped together with its whole subtree.
         If PubSettings.AppSettings.UnhideHidden Then
             myNodeList = iNode.SelectNodes("./tw:layoutnode", BINamespaceManager.xmlnsmgr)
         Else
-            myNodeList = iNode.SelectNodes("./tw:layoutnode[not(@groupname='" & unhidden & "')]", BINamespaceManager.xmlnsmgr)
+            myNodeList = iNode.SelectNodes("./tw:layoutnode[not(@groupname='" & lHiddenGroup & "')]", BINamespaceManager.xmlnsmgr)
         End If
         For Each layoutnode In myNodeList
             Dim lSubNote As Windows.Forms.TreeNode = Me.MakeTreeNode(layoutnode)
@@ -220,7 +220,7 @@ Partial Friend Class WADctlSelectObject
 
     Private Function FillListView(ByVal iParent As Windows.Forms.TreeNode, ByVal iNode As System.Xml.XmlNode, Optional ByVal iModeExpert As Boolean = False) As Integer
         Dim layoutnode As System.Xml.XmlNode
-        Dim unhidden As String = "CGR_HIDDEN"
+        Dim lHiddenGroup As String = "CGR_HIDDEN"
         Dim myNodeList As System.Xml.XmlNodeList
         ' Unlike the tree, all descendants are flattened into one list and treeonly nodes are
         ' left out. The CGR_HIDDEN filter drops only nodes whose own groupname matches, not
@@ -228,7 +228,7 @@ Partial Friend Class WADctlSelectObject
         If PubSettings.AppSettings.UnhideHidden Then
             myNodeList = iNode.SelectNodes(".//tw:layoutnode[not(@treeonly='true')]", BINamespaceManager.xmlnsmgr)
         Else
-            myNodeList = iNode.SelectNodes(".//tw:layoutnode[not(@treeonly='true')][not(@groupname='" & unhidden & "')]", BINamespaceManager.xmlnsmgr)
+            myNodeList = iNode.SelectNodes(".//tw:layoutnode[not(@treeonly='true')][not(@groupname='" & lHiddenGroup & "')]", BINamespaceManager.xmlnsmgr)
         End If
         ' The first attribute whose values are all distinct becomes the sort key, because
         ' SortList keeps only one node per key. Mode 4 is used when none of them is unique.
