@@ -792,9 +792,9 @@ Partial Friend Class WADctlSelectObject
     ''' adding it here moves it out of the hidden tab control and lets it fill the whole area.
     ''' </summary>
     Public Sub SetFavouritesOnly()
-        Dim ntltn As Control
-        For Each ntltn In Me.Controls
-            ntltn.Visible = False
+        Dim lControl As Control
+        For Each lControl In Me.Controls
+            lControl.Visible = False
         Next
         Me.lsvLayouts.Dock = System.Windows.Forms.DockStyle.Fill
         Me.lsvLayouts.Visible = True
@@ -804,16 +804,16 @@ Partial Friend Class WADctlSelectObject
         If mInitializing Then Exit Sub
         Dim temp As String = Me.SelectedTypeName
         If Me.tabObjectsSelection.SelectedTab Is Me.tpgList Then
-            Dim dummy As String = Me.GetSelectedListItem()
-            If dummy IsNot Nothing Then
-                Me.SelectedTypeName = dummy
+            Dim lTypeName As String = Me.GetSelectedListItem()
+            If lTypeName IsNot Nothing Then
+                Me.SelectedTypeName = lTypeName
             Else
                 Me.SelectedTypeName = Nothing
             End If
         ElseIf Me.tabObjectsSelection.SelectedTab Is Me.tpgTree Then
-            Dim dummy As String = Me.GetSelectedTreeItem()
-            If dummy IsNot Nothing Then
-                Me.SelectedTypeName = dummy
+            Dim lTypeName As String = Me.GetSelectedTreeItem()
+            If lTypeName IsNot Nothing Then
+                Me.SelectedTypeName = lTypeName
             Else
                 Me.SelectedTypeName = Nothing
             End If
