@@ -679,7 +679,7 @@ Partial Friend Class WADctlSelectObject
         Dim ltn As ATreeNode = CType(Me.trvLayouts.SelectedNode, ATreeNode)
         If ltn IsNot Nothing Then
             Me.SetNodeInformation(ltn.CAPTION, ltn.Typename, ltn.DESCRIPTION, ltn.LargeImage)
-            Me.StartSelectedItem(CType(ltn, ATreeNode).Typename, CType(ltn, ATreeNode).Text)
+            Me.StartSelectedItem(ltn.Typename, ltn.Text)
         End If
     End Sub
 
@@ -771,17 +771,17 @@ Partial Friend Class WADctlSelectObject
     Private Function GetSelectedTreeItem() As String
         Dim ltn As ATreeNode = CType(Me.trvLayouts.SelectedNode, ATreeNode)
         If ltn Is Nothing Then Return Nothing
-        If CType(ltn, ATreeNode).Folder Then
+        If ltn.Folder Then
             Return Nothing
         End If
         ' This also updates SelectedTypeText whenever a leaf is selected.
-        Me.mSelectedTypeText = CType(ltn, ATreeNode).Text
-        Return CType(ltn, ATreeNode).Typename
+        Me.mSelectedTypeText = ltn.Text
+        Return ltn.Typename
     End Function
     Private Function GetSelectedTreeNode() As ATreeNode
         Dim ltn As ATreeNode = CType(Me.trvLayouts.SelectedNode, ATreeNode)
         If ltn Is Nothing Then Return Nothing
-        If CType(ltn, ATreeNode).Folder Then
+        If ltn.Folder Then
             Return Nothing
         End If
         Return ltn
@@ -821,14 +821,14 @@ Partial Friend Class WADctlSelectObject
             Me.SelectedTypeName = Nothing
         End If
         If Me.tabObjectsSelection.SelectedTab Is Me.tpgList Then
-            Dim ltn As AListViewItem = CType(Me.GetSelectedListNode(), AListViewItem)
+            Dim ltn As AListViewItem = Me.GetSelectedListNode()
             If ltn IsNot Nothing Then
                 Me.SetNodeInformation(ltn.Text, ltn.Typename, ltn.LongText, ltn.SmallImage)
             Else
                 Me.SetNodeInformation("", "", "", Nothing)
             End If
         ElseIf Me.tabObjectsSelection.SelectedTab Is Me.tpgTree Then
-            Dim ltn As ATreeNode = CType(Me.GetSelectedTreeNode(), ATreeNode)
+            Dim ltn As ATreeNode = Me.GetSelectedTreeNode()
             If ltn IsNot Nothing Then
                 Me.SetNodeInformation(ltn.CAPTION, ltn.Typename, ltn.DESCRIPTION, ltn.LargeImage)
             Else
@@ -866,10 +866,10 @@ Partial Friend Class WADctlSelectObject
         End If
     End Sub
     Private Sub lsvLayouts_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles lsvLayouts.KeyDown
-        If KeyShortCuts.cChangeListViewLayout.isKey(CType(e, KeyEventArgs)) Then
+        If KeyShortCuts.cChangeListViewLayout.isKey(e) Then
             Me.mCtxMenuEntry_Click(Nothing, Nothing)
             ' Setting Handled stops the list's default key processing for this key.
-            CType(e, KeyEventArgs).Handled = True
+            e.Handled = True
         End If
     End Sub
     Private Sub trvLayouts_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles trvLayouts.KeyPress
