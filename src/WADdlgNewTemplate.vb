@@ -57,7 +57,7 @@ Public Class WADdlgNewTemplate
 
         ' Any result other than OK, such as Cancel or closing the window, makes Run return
         ' Nothing.
-        If WADDialogStarter.ShowDialog(CType(sInstance, System.Windows.Forms.Form), iParentForm, Nothing, Nothing) = System.Windows.Forms.DialogResult.OK Then
+        If WADDialogStarter.ShowDialog(sInstance, iParentForm, Nothing, Nothing) = System.Windows.Forms.DialogResult.OK Then
             Return sInstance.MyTemplate
         End If
         Return Nothing
