@@ -80,7 +80,7 @@ Public Class WADctlEditViewTemplateWizard
     Private Sub FinishWizard(ByVal iSaveAs As Boolean)
 
         If Not CurrentControl Is Nothing Then
-            If Not (CType(CurrentControl, System.Windows.Forms.ContainerControl).Validate) Then
+            If Not (CurrentControl.Validate) Then
                 Exit Sub
             End If
         End If
@@ -112,8 +112,7 @@ Public Class WADctlEditViewTemplateWizard
             WADBackend.WADBackendTemplateServices.MergeTNTState(lTemplate)
             ' FirstChild of the template document is passed as the root, and every search below
             ' starts from it.
-            Dim lRootElement As Xml.XmlNode = lTemplate.XML().FirstChild
-            AdjustMetaTagIfNecessary(lRootElement)
+            AdjustMetaTagIfNecessary(lTemplate.XML().FirstChild)
             ' This only asserts that the expanded template contains a bi:pattern element. The
             ' finish event is raised either way.
             Log.Trace.Assert(CType(oMyTemplate.XML.SelectSingleNode("//bi:pattern", BINamespaceManager.xmlnsmgr), Xml.XmlElement) IsNot Nothing, "Pattern not included in generated Template!")
@@ -191,7 +190,7 @@ Public Class WADctlEditViewTemplateWizard
     ''' </summary>
     Sub btnValidate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnValidate.Click
         If Not CurrentControl Is Nothing Then
-            If Not (CType(CurrentControl, System.Windows.Forms.ContainerControl).Validate) Then
+            If Not (CurrentControl.Validate) Then
                 Exit Sub
             End If
         End If
@@ -215,7 +214,7 @@ Public Class WADctlEditViewTemplateWizard
             End If
         End If
         If Not CurrentControl Is Nothing Then
-            If Not (CType(CurrentControl, System.Windows.Forms.ContainerControl).Validate) Then
+            If Not (CurrentControl.Validate) Then
                 Exit Sub
             End If
         End If
