@@ -300,7 +300,7 @@ Public Class WADctlEditViewTemplateWizard
         ' tw:step children, in whatever order they appear. With five steps, step 2 gives the title
         ' "Step 2 of 5".
         Dim lCurrentStepNode As Xml.XmlNode = WADWizTemplateShared.DialogPathNode(oMyTemplate.CWTypeName).SelectSingleNode("./tw:step[@number=" & CurrentStep.ToString & "]", BINamespaceManager.xmlnsmgr)
-        Dim lDialogPathNode As Xml.XmlNodeList = WADWizTemplateShared.DialogPathNode(oMyTemplate.CWTypeName).SelectNodes("./tw:step", BINamespaceManager.xmlnsmgr)
+        Dim lStepNodeList As Xml.XmlNodeList = WADWizTemplateShared.DialogPathNode(oMyTemplate.CWTypeName).SelectNodes("./tw:step", BINamespaceManager.xmlnsmgr)
 
         'Retrieve General purpose info
         Dim lStepName As String = ""
@@ -329,11 +329,11 @@ Public Class WADctlEditViewTemplateWizard
             lStepDesc2 = BExTextPool.BWTextReport(BExXMLShared.ParseAttrStringVal(lStepDesc2Node, "TEXTPROGRAM", ""), BExXMLShared.ParseAttrStringVal(lStepDesc2Node, "TEXTKEY", ""), BExXMLShared.ParseAttrStringVal(lStepDesc2Node, "CaPTION", ""))
         End If
 
-        SetTitleInformation(lStepName, lStepDesc, lStepDesc2, CurrentStep, lDialogPathNode.Count)
+        SetTitleInformation(lStepName, lStepDesc, lStepDesc2, CurrentStep, lStepNodeList.Count)
 
         ' Stepping beyond the last configured step finishes the wizard instead of showing a page.
         ' This has the same effect as pressing Finish.
-        If mCurrentStep > lDialogPathNode.Count Then
+        If mCurrentStep > lStepNodeList.Count Then
             Log.Debug.Fail("Stepped past end ! ", "")
             btnFinish_Click(Nothing, Nothing)
             Exit Sub
@@ -346,15 +346,15 @@ Public Class WADctlEditViewTemplateWizard
         ' A step counts as last if it says so with @last, or if its number equals the step count.
         ' With 4 steps, step 4 is last even without @last.
         mOnLastPage = BExXMLShared.ParseAttrBoolVal(lCurrentStepNode, "last", False)
-        If mCurrentStep = lDialogPathNode.Count Then
+        If mCurrentStep = lStepNodeList.Count Then
             mOnLastPage = True
         End If
         Dim lSaveAsVisible As Boolean = BExXMLShared.ParseAttrBoolVal(lCurrentStepNode, "showsave", False)
 
 
-        Dim lCurNode As String = Nothing
+        Dim lControlName As String = Nothing
         Try
-            lCurNode = CType(lCurrentStepNode, Xml.XmlElement).GetAttribute("control")
+            lControlName = CType(lCurrentStepNode, Xml.XmlElement).GetAttribute("control")
         Catch ex As Exception
             Log.Debug.Assert(False, "No information provided", "")
             Log.Push("Malformed Configuration file: No @control for " & oMyTemplate.CWTypeName & " Step " & CurrentStep.ToString & " in current configuration file " & ControlChars.CrLf & WADWizTemplateShared.AssemblyInfo)
@@ -362,12 +362,12 @@ Public Class WADctlEditViewTemplateWizard
 
         End Try
 
-        Dim lCtl As WADCWControl = GetCWControl(lCurNode)
+        Dim lCtl As WADCWControl = GetCWControl(lControlName)
         If lCtl Is Nothing Then
             Log.Debug.Assert(True, "No information provided", "")
-            Log.Debug.Exception("Malformed Configuration file: Control " & lCurNode & " for " & oMyTemplate.CWTypeName & " Step " & CurrentStep.ToString & " in current configuration file " & ControlChars.CrLf & WADWizTemplateShared.AssemblyInfo & " not found", Nothing)
-            Log.Push("Malformed Configuration file: Control " & lCurNode & " for " & oMyTemplate.CWTypeName & " Step " & CurrentStep.ToString & " in current configuration file " & ControlChars.CrLf & WADWizTemplateShared.AssemblyInfo & " not found")
-            Message.MsgBox("Malformed Configuration File: Control " & lCurNode & " for " & oMyTemplate.CWTypeName & " Step " & CurrentStep.ToString & " in current configuration file " & ControlChars.CrLf & WADWizTemplateShared.AssemblyInfo & " not found", MsgBoxStyle.OkOnly, Nothing)
+            Log.Debug.Exception("Malformed Configuration file: Control " & lControlName & " for " & oMyTemplate.CWTypeName & " Step " & CurrentStep.ToString & " in current configuration file " & ControlChars.CrLf & WADWizTemplateShared.AssemblyInfo & " not found", Nothing)
+            Log.Push("Malformed Configuration file: Control " & lControlName & " for " & oMyTemplate.CWTypeName & " Step " & CurrentStep.ToString & " in current configuration file " & ControlChars.CrLf & WADWizTemplateShared.AssemblyInfo & " not found")
+            Message.MsgBox("Malformed Configuration File: Control " & lControlName & " for " & oMyTemplate.CWTypeName & " Step " & CurrentStep.ToString & " in current configuration file " & ControlChars.CrLf & WADWizTemplateShared.AssemblyInfo & " not found", MsgBoxStyle.OkOnly, Nothing)
             Exit Sub
         End If
 
