@@ -93,7 +93,7 @@ Public Class WADdlgEscaped
     End Sub
 
     Private mContentUnescaped As String
-    Private mNode As Xml.XmlElement
+    Private mPreviousNode As Xml.XmlElement
     Private pNode As Xml.XmlElement
     Private mParentNode As Xml.XmlElement
 
@@ -155,7 +155,7 @@ Public Class WADdlgEscaped
             Dim _objectNode As Xml.XmlElement
             Dim _node As Xml.XmlNode
 
-            If mNode Is Nothing Then
+            If mPreviousNode Is Nothing Then
                 Log.Debug.Fail("NIY", "")
                 _nodes = ParentNode.GetElementsByTagName("bi:param")
                 For Each _node In _nodes
@@ -164,13 +164,13 @@ Public Class WADdlgEscaped
                         _objectNode.GetAttribute("name").ToUpper.Equals("")
                     End If
                 Next
-                Return mNode
+                Return mPreviousNode
             Else
-                Return mNode
+                Return mPreviousNode
             End If
         End Get
         Set(value As Xml.XmlElement)
-            mNode = value
+            mPreviousNode = value
         End Set
     End Property
 
@@ -250,7 +250,7 @@ Public Class WADdlgEscaped
 
     Sub CreateWithWizard()
         Dim currentPos As Integer
-        Dim WADdlgCommandWizard As WADdlgCommandSequence.EnumCommandEditResult
+        Dim wizardResult As WADdlgCommandSequence.EnumCommandEditResult
         Dim cmdstring As String
 
         Dim iDoc As Xml.XmlDocument
@@ -282,8 +282,8 @@ Public Class WADdlgEscaped
         ' Node. Once they have been turned into text, they are removed below so that only the
         ' script string stays in the value attribute.
         commandNode = Node
-        WADdlgCommandWizard = WADdlgCommandSequence.Run(commandNode, Me, Nothing)
-        If WADdlgCommandWizard.Equals(WADdlgCommandSequence.EnumCommandEditResult.Finished) Then
+        wizardResult = WADdlgCommandSequence.Run(commandNode, Me, Nothing)
+        If wizardResult.Equals(WADdlgCommandSequence.EnumCommandEditResult.Finished) Then
             ' if we want to display the resulting command we parse out the command string
             ' this is actually not very likely to be so....
             ' in the opposite situation we send only the command sequence node to the 
@@ -327,7 +327,7 @@ Public Class WADdlgEscaped
         Else
             ' Only Finished and Cancel are expected. Any other result triggers a debug failure
             ' and leaves the text unchanged.
-            If Not WADdlgCommandWizard.Equals(WADdlgCommandSequence.EnumCommandEditResult.Cancel) Then
+            If Not wizardResult.Equals(WADdlgCommandSequence.EnumCommandEditResult.Cancel) Then
                 Log.Debug.Fail("what the heck is this result meant to mean? ", "")
             End If
         End If
