@@ -23,7 +23,6 @@ Public Class WADdlgEscaped
                                          ByVal cPreviousNode As Xml.XmlElement) As Boolean
 
         Dim _dlg As WADdlgEscaped
-        Dim _dlgt As Windows.Forms.Form
 
         _dlg = New WADdlgEscaped
         Log.Debug.Assert((Not iParentNode Is Nothing), "No information provided", "")
@@ -40,11 +39,9 @@ Public Class WADdlgEscaped
             _dlg.PreviousNode = cPreviousNode
         End If
 
-        _dlgt = _dlg
-
         ' On OK the dialog has already written the value into Node, so nothing is left to do
         ' here.
-        If WADDialogStarter.ShowDialog(_dlgt, iParentForm, Nothing, Nothing) = Windows.Forms.DialogResult.OK Then
+        If WADDialogStarter.ShowDialog(_dlg, iParentForm, Nothing, Nothing) = Windows.Forms.DialogResult.OK Then
 
             'do nothing here, the dialog does its job all by themselves
             Run = True
@@ -70,7 +67,7 @@ Public Class WADdlgEscaped
 
         Me.Text = WADR3Text.WADText("D03", "Script Editing")
 
-        astring = CType(Node.GetAttribute("value"), String)
+        astring = Node.GetAttribute("value")
         If Not astring Is Nothing Then
             ContentUnescaped = Unescape(astring)
         Else
@@ -79,7 +76,7 @@ Public Class WADdlgEscaped
         End If
 
         If Not PreviousNode Is Nothing Then
-            iprev = CType(PreviousNode.GetAttribute("value"), String)
+            iprev = PreviousNode.GetAttribute("value")
         End If
 
         ' The previous value is used only when the current value is empty. A non-empty current

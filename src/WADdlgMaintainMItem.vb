@@ -220,8 +220,7 @@ Partial Public Class WADdlgMaintainMItem
         ' The handler is removed on both OK and Cancel. Otherwise the shared event would keep this
         ' dialog reachable and keep calling it after it closes.
         AddHandler WebLibItemFactory.EventItemTagUpdated, AddressOf lMDItemMainWiz.ItemTagUpdated
-        Dim lDiag As System.Windows.Forms.Form = lMDItemMainWiz
-        If WADDialogStarter.ShowDialog(lDiag, iParentForm, Nothing, Nothing) = DialogResult.OK Then
+        If WADDialogStarter.ShowDialog(lMDItemMainWiz, iParentForm, Nothing, Nothing) = DialogResult.OK Then
             cNode = lMDItemMainWiz.MDItemNode
             Log.Debug.Assert(lParentNode Is cNode, "No information provided", "")
             RemoveHandler WebLibItemFactory.EventItemTagUpdated, AddressOf lMDItemMainWiz.ItemTagUpdated
@@ -238,8 +237,7 @@ Partial Public Class WADdlgMaintainMItem
         lMDItemMainWiz.IsLibItem = True
         lMDItemMainWiz.btnBack.Visible = False
         lMDItemMainWiz.MDItemNode = cNode
-        Dim lDiag As System.Windows.Forms.Form = lMDItemMainWiz
-        If WADDialogStarter.ShowDialog(lDiag, iParentForm, Nothing, Nothing) = DialogResult.OK Then
+        If WADDialogStarter.ShowDialog(lMDItemMainWiz, iParentForm, Nothing, Nothing) = DialogResult.OK Then
             ' No factory handler is attached on this path, so tag updates do not reach this
             ' dialog.
             cNode = lMDItemMainWiz.MDItemNode
@@ -267,8 +265,7 @@ Partial Public Class WADdlgMaintainMItem
         End If
         lMDItemMainWiz.mXDOc = If(iParentNode Is Nothing, iDoc, iParentNode.OwnerDocument)
 
-        Dim lDiag As System.Windows.Forms.Form = lMDItemMainWiz
-        If WADDialogStarter.ShowDialog(lDiag, Nothing, Nothing, Nothing) = DialogResult.OK Then
+        If WADDialogStarter.ShowDialog(lMDItemMainWiz, Nothing, Nothing, Nothing) = DialogResult.OK Then
             cNode = lMDItemMainWiz.MDItemNode
             Log.Debug.Assert(Not cNode Is Nothing, "No information provided", "")
             If Not iParentNode Is Nothing AndAlso Not cNode Is Nothing Then
