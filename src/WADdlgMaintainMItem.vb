@@ -211,7 +211,7 @@ Partial Public Class WADdlgMaintainMItem
     End Function
     Shared Function MaintainItem(ByRef cNode As XmlElement, ByVal iParentForm As System.Windows.Forms.Form) As Boolean
         Dim lMDItemMainWiz As WADdlgMaintainMItem
-        Dim lParentNode As XmlNode = cNode
+        Dim lSaveNode As XmlNode = cNode
         Log.Trace.Assert(cNode IsNot Nothing, "No information provided")
 
         lMDItemMainWiz = New WADdlgMaintainMItem()
@@ -222,7 +222,7 @@ Partial Public Class WADdlgMaintainMItem
         AddHandler WebLibItemFactory.EventItemTagUpdated, AddressOf lMDItemMainWiz.ItemTagUpdated
         If WADDialogStarter.ShowDialog(lMDItemMainWiz, iParentForm, Nothing, Nothing) = DialogResult.OK Then
             cNode = lMDItemMainWiz.MDItemNode
-            Log.Debug.Assert(lParentNode Is cNode, "No information provided", "")
+            Log.Debug.Assert(lSaveNode Is cNode, "No information provided", "")
             RemoveHandler WebLibItemFactory.EventItemTagUpdated, AddressOf lMDItemMainWiz.ItemTagUpdated
             MaintainItem = True
         Else
