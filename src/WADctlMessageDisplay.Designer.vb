@@ -36,7 +36,7 @@ Partial Class WADctlMessageDisplay
 	Friend WithEvents lsvMsg As UI.Forms.ListView
 	<System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
 		Me.components = New System.ComponentModel.Container()
-		Dim ListViewItem212 As UI.Forms.ListViewItem = New UI.Forms.ListViewItem(New String() {"S101", "This is the message"}, -1)
+		Dim ListViewItem1 As UI.Forms.ListViewItem = New UI.Forms.ListViewItem(New String() {"S101", "This is the message"}, -1)
 		Me.dtvStyles = New System.Data.DataView
 		Me.KeyValue1 = New KeyValue
 		Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
@@ -63,7 +63,7 @@ Partial Class WADctlMessageDisplay
 		Me.lsvMsg.Columns.AddRange(New System.Windows.Forms.ColumnHeader() {Me.lcoMsg, Me.lcoText})
 		Me.lsvMsg.FullRowSelect = True
 		Me.lsvMsg.GridLines = True
-		Me.lsvMsg.Items.AddRange(New System.Windows.Forms.ListViewItem() {ListViewItem212})
+		Me.lsvMsg.Items.AddRange(New System.Windows.Forms.ListViewItem() {ListViewItem1})
 		Me.lsvMsg.View = System.Windows.Forms.View.Details
 		Me.lsvMsg.Location = New System.Drawing.Point(0, 0)
 		Me.lsvMsg.Name = "lsvMsg"
