@@ -30,7 +30,7 @@ Public Class WADctlMessageDisplay
 
 #Region " event handlers "
 
-	Private Sub frmAlterStyle_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+	Private Sub WADctlMessageDisplay_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 		lsvMsg.LargeImageList = BExSharedImageList.SmallImageList
 		lsvMsg.SmallImageList = BExSharedImageList.SmallImageList
 

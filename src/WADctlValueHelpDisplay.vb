@@ -10,7 +10,7 @@ Public Class WADctlValueHelpDisplay
 
     Private m_Initialized As Boolean = False
 
-    Private Sub frmAlterStyle_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub WADctlValueHelpDisplay_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         FillAttributes()
         m_Initialized = True
         Me.ResumeLayout(True)

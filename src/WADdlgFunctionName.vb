@@ -52,7 +52,7 @@ Public Partial Class WADdlgFunctionName
     ''' and overwrites the text, so the stored value has to be set afterwards or it would be
     ''' replaced.
     ''' </summary>
-    Private Sub WADdlgEscaped_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub WADdlgFunctionName_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         'Set The Button Labels.
         Me.btnOK.Text = WADR3Text.cOK
         Me.btnHelp.Text = WADR3Text.cHELP
