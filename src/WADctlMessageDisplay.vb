@@ -55,8 +55,7 @@ Public Class WADctlMessageDisplay
 			Exit Sub
 		End If
 		For Each msg As BExSB.BExSBMsg In il
-			Dim lsi As MyMsgListViewItem = New MyMsgListViewItem(msg)
-			lsvMsg.Items.Add(lsi)
+			lsvMsg.Items.Add(New MyMsgListViewItem(msg))
 			Me.Visible = True
 		Next
 	End Sub
@@ -185,8 +184,7 @@ Public Class WADctlMessageDisplay
 			Me.Text = imsg.MsgNo & " (" & imsg.MsgClass & ")"
 			' The index refers to the shared small image list assigned in Load.
 			Me.ImageIndex = imsg.MsgIconIndex
-			Dim subItem As New System.Windows.Forms.ListViewItem.ListViewSubItem(Me, imsg.MsgDisplayText)
-			Me.SubItems.Add(subItem)
+			Me.SubItems.Add(New System.Windows.Forms.ListViewItem.ListViewSubItem(Me, imsg.MsgDisplayText))
 		End Sub
 	End Class
 #End Region

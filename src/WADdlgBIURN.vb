@@ -139,8 +139,7 @@ Public Class WADdlgBIURN
                 BExXMLServices.BExXMLShared.removeAllChildren(mParentNode)
                 Return
             Case BIURNType.MIME
-                Dim sUrn As String = Me.txtMime.Text
-                mParentNode.SetAttribute("value", sUrn)
+                mParentNode.SetAttribute("value", Me.txtMime.Text)
                 BExXMLServices.BExXMLShared.removeAllChildren(mParentNode)
                 Return
             Case BIURNType.CMD
