@@ -86,15 +86,15 @@ Partial Friend Class WADctlCMDItemParameterTarget
                     End If
                     ' The type row takes the top 32 pixels, so the table is moved down and
                     ' shrunk; with the designer height of 365 the table gets 333.
-                    Me.cmdTargetControl.Top = (CType(32, Integer))
-                    Me.cmdTargetControl.Height = (Me.Height - CType(32, Integer))
+                    Me.cmdTargetControl.Top = 32
+                    Me.cmdTargetControl.Height = (Me.Height - 32)
                     SetMItemType(Value)
                 Else
                     Me.cmbMItemType.Visible = False
                     Me.lblWebItemType.Visible = False
                     Me.chkChangeWebItemType.Visible = False
                     ' Without the type row the table fills the whole control.
-                    Me.cmdTargetControl.Top = (CType(0, Integer))
+                    Me.cmdTargetControl.Top = 0
                     Me.cmdTargetControl.Height = (Me.Height)
                 End If
 
@@ -213,9 +213,9 @@ Partial Friend Class WADctlCMDItemParameterTarget
     End Sub
 
     Private Sub ctlCMDItemParameterTarget_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Me.lblWebItemType.Text = WADR3Text.WADText(CType("807", String), CType("Web Item Type", String))
+        Me.lblWebItemType.Text = WADR3Text.WADText("807", "Web Item Type")
         'Bug7104
-        Me.chkChangeWebItemType.Text = WADR3Text.WADText(CType("X30", String), CType("Change Object Type (default)", String))
+        Me.chkChangeWebItemType.Text = WADR3Text.WADText("X30", "Change Object Type (default)")
     End Sub
 
     ''' <summary>
@@ -430,7 +430,7 @@ Partial Friend Class WADctlCMDItemParameterTarget
                     ' get the parameterset
                     Dim tNodeCommand As XmlElement = CType(tParameterNode.ParentNode, XmlElement)
                     Log.Debug.Assert((tNodeCommand IsNot Nothing), "No information provided", "")
-                    Dim tNodeItem As XmlElement = WADsBIXDoc.Simple.getParameterNode(tNodeCommand, CType("TARGET_ITEM_REF", String))
+                    Dim tNodeItem As XmlElement = WADsBIXDoc.Simple.getParameterNode(tNodeCommand, "TARGET_ITEM_REF")
                     If tNodeItem IsNot Nothing Then
                         Dim tItemName As String = tNodeItem.GetAttribute("value")
                         Dim tWADItem As XmlElement = WADsBIXDoc.dereferenceItemRefToItemNode(tNodeItem)
@@ -459,7 +459,7 @@ Partial Friend Class WADctlCMDItemParameterTarget
                     Log.Debug.Assert((tNodeCommand IsNot Nothing), "No information provided", "")
                     ' Data provider commands keep their target under TARGET_DATA_PROVIDER_REF
                     ' instead of TARGET_ITEM_REF.
-                    Dim tNodeDP As XmlElement = WADsBIXDoc.Simple.getParameterNode(tNodeCommand, CType("TARGET_DATA_PROVIDER_REF", String))
+                    Dim tNodeDP As XmlElement = WADsBIXDoc.Simple.getParameterNode(tNodeCommand, "TARGET_DATA_PROVIDER_REF")
                     If tNodeDP IsNot Nothing Then
                         Dim tDPName As String = tNodeDP.GetAttribute("value")
                         Dim tWADDP As XmlElement = WADsBIXDoc.dereferenceDPRefToDPNode(tNodeDP)
