@@ -460,7 +460,7 @@ Public Class WADdlgBICommandWizard
             tSaved = CType(cNode.CloneNode(True), XmlElement)
         End If
 
-        If WADDialogStarter.ShowDialog(CType(dialog, System.Windows.Forms.Form), iParentForm, Nothing, Nothing) = Windows.Forms.DialogResult.OK Then
+        If WADDialogStarter.ShowDialog(dialog, iParentForm, Nothing, Nothing) = Windows.Forms.DialogResult.OK Then
             cNode = dialog.CommandNode
             dialog.Dispose()
             ' A command of another type takes the place of the one the dialog detached.
@@ -519,7 +519,7 @@ Public Class WADdlgBICommandWizard
         Debug.Assert(cNode Is Nothing OrElse cNode.OwnerDocument Is iParentNode.OwnerDocument, "No information provided")
         dialog.mXDoc = iParentNode.OwnerDocument
 
-        WADDialogStarter.ShowDialog(CType(dialog, System.Windows.Forms.Form), iParentForm, Nothing, Nothing)
+        WADDialogStarter.ShowDialog(dialog, iParentForm, Nothing, Nothing)
         ' Disposing keeps the fields read below (DialogResultCommand, CommandNode, GoOnEditSecond).
         dialog.Dispose()
         Select Case dialog.DialogResultCommand

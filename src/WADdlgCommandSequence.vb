@@ -562,7 +562,7 @@ Public Class WADdlgCommandSequence
             lNxt.ParentNode = iParentNode
             lNxt.DialogResult = DialogResult.None
             Application.DoEvents()
-            Dim ldRet As DialogResult = WADDialogStarter.ShowDialog(CType(lNxt, Form), iParentForm, Nothing, Nothing)
+            Dim ldRet As DialogResult = WADDialogStarter.ShowDialog(lNxt, iParentForm, Nothing, Nothing)
             lNxt.Dispose()
             Select Case ldRet
                 Case DialogResult.OK
@@ -701,7 +701,7 @@ Public Class WADdlgCommandSequence
         ldlg.DialogResult = DialogResult.None
 
         Application.DoEvents()
-        WADDialogStarter.ShowDialog(CType(ldlg, Form), iParentForm, Nothing, Nothing)
+        WADDialogStarter.ShowDialog(ldlg, iParentForm, Nothing, Nothing)
         ' Disposing keeps DialogCommandResult, read below.
         ldlg.Dispose()
         ' The result is read from DialogCommandResult rather than from ShowDialog, because
