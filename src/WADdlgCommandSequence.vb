@@ -502,9 +502,9 @@ Public Class WADdlgCommandSequence
         ' commands beforehand.
         Dim lNodeAlreadyExisting As Boolean = WADsBIXDoc.countCommandChildren(cNode.Node) > 0
         Dim lRet As EnumCommandEditResult = Run(cNode.Node, iParentForm, iSize)
-        ' lRet 0 is Cancel: a cancelled edit of a parameter that had no commands marks it with
+        ' A cancelled edit of a parameter that had no commands marks it with
         ' "%NV%".
-        If lRet = 0 AndAlso Not lNodeAlreadyExisting Then
+        If lRet = EnumCommandEditResult.Cancel AndAlso Not lNodeAlreadyExisting Then
             cNode.setValue("%NV%", True)
         End If
         ' Any result that leaves no commands also sets the "%NV%" marker.
