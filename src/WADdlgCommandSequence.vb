@@ -246,7 +246,7 @@ Public Class WADdlgCommandSequence
 #End Region 'Custom Methods
 
 #Region " Event Handling "
-    Private Sub lsvCommands_DoubleClick1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lsvCommands.DoubleClick
+    Private Sub lsvCommands_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lsvCommands.DoubleClick
 
         If Not (lsvCommands.SelectedItems Is Nothing OrElse lsvCommands.SelectedItems.Count = 0) Then
             btnMaintain_Click(Nothing, Nothing)
