@@ -537,7 +537,7 @@ Public Class WADdlgCommandSequence
 #Region " private statics - multiple Command support (maintanance) "
 
 
-    Private Shared Function RunSingleCommandXXX(ByRef cNode As WADcParameterInstance, ByVal iParentForm As Form, Optional ByVal iIndex As Integer = -1) As EnumCommandEditResult
+    Private Shared Function RunSingleCommand(ByRef cNode As WADcParameterInstance, ByVal iParentForm As Form, Optional ByVal iIndex As Integer = -1) As EnumCommandEditResult
         cNode.createNode()
         Dim cLocal As XmlElement
         If RunSingleCommand(cLocal, cNode.Node, iParentForm, Nothing, iIndex) = EnumCommandEditResult.Cancel Then
@@ -551,7 +551,7 @@ Public Class WADdlgCommandSequence
 
     End Function
 
-    Private Shared Function RunSingleCommandOLX(ByRef cNode As XmlElement, ByVal iParentNode As XmlElement, ByVal iParentForm As Form, ByVal iSize() As Int32, Optional ByVal iIndex As Integer = -1) As EnumCommandEditResult
+    Private Shared Function RunSingleCommandThenSequence(ByRef cNode As XmlElement, ByVal iParentNode As XmlElement, ByVal iParentForm As Form, ByVal iSize() As Int32, Optional ByVal iIndex As Integer = -1) As EnumCommandEditResult
 
         Dim lRet As EnumCommandEditResult = WADdlgBICommandWizard.Run(cNode, iParentNode, True, True, iParentForm, iSize, -1)
         ' FinishedContinue opens the sequence dialog on the same parent. OK becomes Finished
