@@ -105,7 +105,7 @@ Public Class WADdlgCommandSequence
         End If
     End Function
 
-    Private Sub SetSelectedIndex(ByVal iInteger As Integer)
+    Private Sub SetSelectedIndex(ByVal iIndex As Integer)
     End Sub
 
 #End Region 'Properties 
