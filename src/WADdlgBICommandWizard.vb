@@ -361,18 +361,18 @@ Public Class WADdlgBICommandWizard
     ''' keeps its place and identity in the tree. If both serialise to the same OuterXml, nothing is
     ''' changed and no change event is raised.
     ''' </summary>
-    Public Shared Sub CommitNode(ByVal mOrigCommandNode As XmlElement, ByVal mCommandNode As XmlElement)
-        If mOrigCommandNode Is Nothing OrElse mCommandNode.OuterXml <> mOrigCommandNode.OuterXml Then
-            If mOrigCommandNode Is Nothing Then
+    Public Shared Sub CommitNode(ByVal iNodeTarget As XmlElement, ByVal iNodeSource As XmlElement)
+        If iNodeTarget Is Nothing OrElse iNodeSource.OuterXml <> iNodeTarget.OuterXml Then
+            If iNodeTarget Is Nothing Then
                 Log.Debug.Fail("NEVER", "")
-                mOrigCommandNode = mCommandNode
+                iNodeTarget = iNodeSource
                 Exit Sub
             End If
 
-            Call BExXMLShared.AlignElementAttributes(mOrigCommandNode, mCommandNode)
-            Call BExXMLShared.AlignChildren(mOrigCommandNode, mCommandNode)
+            Call BExXMLShared.AlignElementAttributes(iNodeTarget, iNodeSource)
+            Call BExXMLShared.AlignChildren(iNodeTarget, iNodeSource)
 
-            RaiseAfterChangeEvent(mOrigCommandNode)
+            RaiseAfterChangeEvent(iNodeTarget)
         End If
     End Sub
 
