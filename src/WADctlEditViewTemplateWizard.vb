@@ -821,8 +821,6 @@ Public Class WADctlEditViewTemplateWizard
     ''' </summary>
     Public Sub TemplateXML2HTMLEdit()
         If oTemplateChangedEventCausedByMe Then Exit Sub
-        Dim lTest As pageobjects.WebTemplate = MyTemplate
-
     End Sub
 
     Dim mParseCount As Integer

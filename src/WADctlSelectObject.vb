@@ -116,8 +116,6 @@ Partial Friend Class WADctlSelectObject
         Me.Name2IndexLarge.Clear()
         Me.Name2IndexSmall.Clear()
 
-        Dim ns As String = WADDirectories.WADMDLANGMDITEM
-
         ' The default image, or the blank one, is requested before any other, so while its
         ' file loads it takes index 0 in both lists. The fallbacks in SafeSmallImageIndex and
         ' SafeLargeImageIndex read the index stored under cDefaultSmall or cDefaultLarge; when
@@ -802,7 +800,6 @@ Partial Friend Class WADctlSelectObject
     End Sub
     Private Sub tabObjectsSelection_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tabObjectsSelection.SelectedIndexChanged
         If mInitializing Then Exit Sub
-        Dim temp As String = Me.SelectedTypeName
         If Me.tabObjectsSelection.SelectedTab Is Me.tpgList Then
             Dim lTypeName As String = Me.GetSelectedListItem()
             If lTypeName IsNot Nothing Then

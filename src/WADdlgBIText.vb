@@ -126,7 +126,6 @@ Public Class WADdlgBIText
         mOrigTextIsValid = False
 
         mParentNode = iParentNode
-        Dim conn As Boolean = Communication.CommunicationFactory.Connected
 
         ' At most one bi:text child is expected under the parent.
         Dim lTextList As XmlNodeList = mParentNode.SelectNodes("./bi:text", BINamespaceManager.xmlnsmgr)
@@ -672,12 +671,10 @@ Public Class WADdlgBIText
         If mInitializingComboBox Then
             Exit Sub
         End If
-        Dim key As String = cmbTemplateKey.SelectedKey
         Dim rw As WADTmplLocalTexts.LOCALTEXTRow = CType(BExCommonData.SelectSingleRow(MyTextsArray, "KEY='" & cmbTemplateKey.SelectedKey & "' AND LANG='" & LangConversion.Convert2to1(WADStatics.CurrentISOLang) & "'"), WADTmplLocalTexts.LOCALTEXTRow)
         If rw Is Nothing Then
             ' No row exists for the selected key in the current language. If the key is not empty
             ' and has no row in any language, the preview is cleared.
-            Dim desiredISOLang As String = LangConversion.Convert2to1(WADStatics.CurrentISOLang)
             'can happen if we press on new!
 
             If Not cmbTemplateKey.SelectedKey = String.Empty AndAlso CType(BExCommonData.SelectSingleRow(MyTextsArray, "KEY='" & cmbTemplateKey.SelectedKey & "'"), WADTmplLocalTexts.LOCALTEXTRow) Is Nothing Then
@@ -707,7 +704,6 @@ Public Class WADdlgBIText
         End If
     End Sub
     Private Sub cmbBExTextpoolKey_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs)
-        Dim tkey As String = cmbBExTextpoolKey.Text
         ' Unlike the template texts, the global table is matched on LANGU using the ISO language
         ' unconverted.
         Dim row As BExTextsServices.dtsBExTextPoolTexts.DTABEXTEXTPOOLRow = CType(BExCommonData.SelectSingleRow(BExTextsServices.BExdlgTextpoolMaintenance.DTABEXTexts, "KEY='" & cmbBExTextpoolKey.Text & "' AND LANGU='" & WADStatics.CurrentISOLang & "'"), BExTextsServices.dtsBExTextPoolTexts.DTABEXTEXTPOOLRow)

@@ -901,8 +901,6 @@ Public Class WADsF4GUIServices
             If md.IsOpenDialog Then
                 Select Case md.OD_Type
                     Case "VW"
-                        Dim strTmp As String = paraminstance.Value
-                        strTmp = strTmp
                         If OpenView(paraminstance) Then
                             Return New Object() {paraminstance, paraminstance.Node.OuterXml}
                         Else
@@ -911,7 +909,6 @@ Public Class WADsF4GUIServices
                     Case "HT"
                         Dim strTmp As String = paraminstance.Value
                         Dim strText As String
-                        strText = strText
                         Dim strMessage As String
                         If OpenTemplate(strTmp, strText, strMessage) Then
                             paraminstance.setValue(strTmp, strText)
@@ -920,8 +917,6 @@ Public Class WADsF4GUIServices
                             Return Nothing
                         End If
                     Case "SO"
-                        Dim strTmp As String = paraminstance.Value
-                        strTmp = strTmp
                         If OpenFilter(paraminstance) Then
                             Return New Object() {paraminstance, paraminstance.Node.OuterXml}
                         Else
@@ -1006,7 +1001,6 @@ Public Class WADsF4GUIServices
                     End If
                     Dim ret As WADServices.WADcParameterInstance = paraminstance
                     If TypeOf paraminstance.Node.OwnerDocument Is BExXMLServices.BExXMLDoc Then
-                        Dim baseDoc As BExXMLServices.BExXMLDoc = paraminstance.Node.OwnerDocument
                         'inject the biRelative node 
                         pageobjects.WADsLargeData.injectLargeData(ret.Node)
                         If WADdlgEscaped.Run(ret.ContextNode.OwnerDocument, _
