@@ -132,8 +132,8 @@ Public Class WADdlgValueHelpSelect
     ''' result other than OK returns False.
     ''' </summary>
     Friend Shared Function PickValueHelp(ByVal lps As WADcParameterInstance) As Boolean
-        Dim lDialog As System.Windows.Forms.Form = New WADdlgValueHelpSelect
-        CType(lDialog, WADdlgValueHelpSelect).Node = lps
+        Dim lDialog As New WADdlgValueHelpSelect
+        lDialog.Node = lps
         Dim lReturn As DialogResult = WADDialogStarter.ShowDialog(lDialog, Nothing, Nothing, Nothing)
 
         Dim lvalue As Boolean
