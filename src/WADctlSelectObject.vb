@@ -548,7 +548,7 @@ Partial Friend Class WADctlSelectObject
     ''' True when a type is selected, and False when a folder, nothing, or an entry that fails
     ''' is selected.
     ''' </summary>
-    Friend Event SelectedEntry(ByVal iTrue As Boolean)
+    Friend Event SelectedEntry(ByVal iSelected As Boolean)
     ''' <summary>
     ''' Raised only on a double click on an entry with a typename.
     ''' </summary>

@@ -433,8 +433,8 @@ Public Class WADdlgBICommandWizard
     End Sub
 
 
-    Private Sub SelectLayout_SelectedEntry(ByVal iTrue As Boolean) Handles ctlSelectCommand.SelectedEntry
-        btnNext.Enabled = iTrue
+    Private Sub ctlSelectCommand_SelectedEntry(ByVal iSelected As Boolean) Handles ctlSelectCommand.SelectedEntry
+        btnNext.Enabled = iSelected
     End Sub
 #End Region
 

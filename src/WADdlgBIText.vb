@@ -13,7 +13,7 @@ Imports System.Xml
 
 Public Class WADdlgBIText
 
-    Private Sub WADfrmCommandWizard_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
+    Private Sub WADdlgBIText_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         btnOK.Text = WADR3Text.cOK
         btnHelp.Text = WADR3Text.cHELP
         btnCancel.Text = WADR3Text.cCANCEL

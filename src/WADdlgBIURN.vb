@@ -153,7 +153,7 @@ Public Class WADdlgBIURN
         End Select
     End Sub
 
-    Private Sub rbnDirectText_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbnURL.CheckedChanged
+    Private Sub rbnURL_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbnURL.CheckedChanged
         If Me.rbnURL.Checked Then
             Me.rbnCommand.Checked = False
             Me.txtURLDirect.Enabled = True

@@ -218,8 +218,8 @@ Public Class WADdlgNewTemplate
     ''' <summary>
     ''' OK starts disabled in the designer and is only enabled while an entry is selected.
     ''' </summary>
-    Private Sub SelectLayout_SelectedEntry(ByVal iTrue As Boolean) Handles ctlSelectLayout.SelectedEntry
-        btnOK.Enabled = iTrue
+    Private Sub SelectLayout_SelectedEntry(ByVal iSelected As Boolean) Handles ctlSelectLayout.SelectedEntry
+        btnOK.Enabled = iSelected
     End Sub
 
     ''' <summary>
